@@ -27,9 +27,8 @@ Partial Public Class Form1
     Dim kousikicomecount As Long
     Dim thread As System.Threading.Thread
     Dim getkakocome As Integer
-    Dim bou As Bouyomi
+    Dim bou As New Bouyomi
     Dim comecount As Integer
-    Private Const THREAD_MESSAGE_FORMAT As String = "<thread thread=""{0}"" version=""20061206"" res_from=""{1}"" /> "
     Private Const CHAT_DATA_SYMBOL As String = "<chat thread="
     Private Const BUFFER_SIZE2 As Integer = 161840
     Dim postkey As String
@@ -354,7 +353,7 @@ Partial Public Class Form1
         Invoke(_dis)
 
         Try
-            vlckill()
+            VLCsetting.vlckill()
         Catch
         End Try
     End Sub

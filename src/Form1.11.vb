@@ -8,7 +8,6 @@ Imports System.Text
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Property tbl As DataTable
 
     '---------Localkoté--------------
     Dim cmd As SQLiteCommand

@@ -11,7 +11,6 @@ Imports System.Web
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Const FLASHW_TIMERNOFG As Integer = &HC
     Dim atname As Boolean
     Dim bromode As Boolean
     Dim rearltime As System.Threading.Thread

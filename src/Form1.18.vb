@@ -10,7 +10,6 @@ Imports System.Data.OleDb
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Const FLASHW_TIMERNOFG As Int32 = 12
     Private comentsql As SQLiteConnection
 
     Private firstcomentlist As List(Of String)
@@ -19,7 +18,6 @@ Partial Public Class Form1
     Private datagridviewsort2 As datagridviewsort
     Private logsaveflag As Boolean
 
-    Private Property tbl As System.Data.DataTable
 
     Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
         Try
@@ -253,12 +251,12 @@ Partial Public Class Form1
                     If saab < 0 Then
                         Label4.Text = "経過時間:-" + syame
                         StatusBar1.Refresh()
-                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & Form7.DataGridView1.Rows.Count & "人 " & seet & "-" & zaseki & "番"
+                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
                         StatusBar1.Refresh()
                     Else
                         StatusBar1.Refresh()
                         Label4.Text = "経過時間:" + syame
-                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & Form7.DataGridView1.Rows.Count & "人 " & seet & "-" & zaseki & "番"
+                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
                         StatusBar1.Refresh()
                     End If
 
@@ -293,7 +291,7 @@ Partial Public Class Form1
 
                     Label4.Text = "残り時間:" + hhmmss(saan)
                     StatusBar1.Refresh()
-                    StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & Form7.DataGridView1.Rows.Count & "人"
+                    StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人"
                     ' Once end_time has passed, the timer stops and the remaining time is shown as
                     ' zero.
                     If saan < 0 Then

@@ -102,7 +102,7 @@ Partial Public Class Form1
         Dim linesa As Long
         If IsDate(start_time) Then
             If nusi Then
-                linesa = DateDiff(DateInterval.Second, nowtime, Me.end_time)
+                linesa = DateDiff(DateInterval.Second, nowtime, end_time)
                 If linesa < 0 Then
                 End If
             End If
@@ -255,22 +255,22 @@ Partial Public Class Form1
             Select Case todayhour
                 Case 24
                     todayminit = 0
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case 25
                     todayminit = 1
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case 26
                     todayminit = 2
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case 27
                     todayminit = 3
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case 28
                     todayminit = 4
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case 29
                     todayminit = 5
-                    timelinea = DateAdd(DateInterval.Day, 1, timelinea)
+                    timelinea = DateAdd(DateInterval.Day, 1, CDate(timelinea))
                 Case Else
                     todayminit = todayItems(0).ToString
             End Select

@@ -127,7 +127,7 @@ Partial Public Class Form1
                     If ngcount2 = no And tbl.Rows.Count <> 0 Then
                         Exit Sub
                     End If
-                    Invoke(New ngchecktuuti(AddressOf _ngchecktuuti), CInt(no))
+                    Invoke(New ngchecktuuti(AddressOf __ngchecktuuti), CInt(no))
                     ngcount2 = no
                 End If
                 ' ngcount2 always tracks the latest numbered comment, whether or not a gap was
@@ -291,7 +291,7 @@ Partial Public Class Form1
             timeafter = dime
             Dim ownurl As String
             ownurl = userid
-            Invoke(New ativeview(AddressOf activev), timeafter, ownurl)
+            Invoke(New ativeview(AddressOf activecountview), timeafter, ownurl)
 
             Dim color As String
             color = "255,255,255"
@@ -301,7 +301,7 @@ Partial Public Class Form1
             HH = vpost / 100
             ' The vpos value is replaced by the seconds elapsed since start_time as passed to
             ' hhmmss. For example, 3725 seconds after start passes 3725.
-            vpost = hhmmss(DateDiff(DateInterval.Second, start_time, timeafter))
+            vpost = hhmmss(DateDiff(DateInterval.Second, CDate(start_time), CDate(timeafter)))
             Try
 
                 Dim kohohan() As Object
@@ -396,7 +396,7 @@ hatuu:
             End If
 
             ' Invoke blocks until comeh has added the row on the UI thread.
-            Invoke(New come(AddressOf comeh), no, comen, mail, dime, xmhosei, userid, preuser, prepre, vpost, color, kotemeeee, ip, memo2, locale, score)
+            Invoke(New come(AddressOf adddatagrid), no, comen, mail, dime, xmhosei, userid, preuser, prepre, vpost, color, kotemeeee, ip, memo2, locale, score)
             Dim jsonstring = ""
             If kotemeeee = "" Then
                 jsonstring = receiveData

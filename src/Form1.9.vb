@@ -496,7 +496,7 @@ Partial Public Class Form1
                         ' Uses the same 184 setting as BouyomiChan.
                         If bouuomi184.Checked And command.ToString.Contains("184") And prepre <> 3 Then
                         Else
-                            Aitalk(msg2, prepre)
+                            ai(msg2, prepre)
                         End If
 
                     End If

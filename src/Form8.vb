@@ -449,4 +449,32 @@ Public Class Form8
         prelocation = Me.Location.X & "/" & Me.Location.Y
                
     End Sub
+    ''' <summary>
+    ''' 投稿: Form1のButton14と同じく、放送主なら運営コメント、そうでなければ一般コメント(184)。
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If TextBox4.Text = "" Then Exit Sub
+        If nusi Then
+            uneicmd = TextBox3.Text
+            uneicome = TextBox4.Text
+            Dim th As New System.Threading.Thread(AddressOf Form1.postmastarcoment)
+            th.Start()
+        Else
+            ippancmd = If(CheckBox3.Checked, "184 ", "") & TextBox3.Text
+            ippancome = TextBox4.Text
+            Dim th As New System.Threading.Thread(AddressOf Form1.postippancome)
+            th.Start()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' TextBox1の文をTextBox2のコマンドで運営コメントにする。
+    ''' </summary>
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If TextBox1.Text = "" Then Exit Sub
+        uneicmd = TextBox2.Text
+        uneicome = TextBox1.Text
+        Dim th As New System.Threading.Thread(AddressOf Form1.postmastarcoment)
+        th.Start()
+    End Sub
 End Class

@@ -307,7 +307,7 @@ Public Class NwayStandingA
         End If
         Dim message As String = DataGridView1.Rows(selectedrowindex).Cells(1).Value.ToString
 
-        If IsNumeric(tbl(datagridindex)(6)) = True Then
+        If IsNumeric(tbl.Rows(datagridindex)(6)) = True Then
             IDから名前を取得.Visible = True
             ユーザーページを開くToolStripMenuItem.Visible = True
         Else

@@ -318,7 +318,7 @@ Public Class NwayStandingB
         cmin = datagridindex
         If cmin < 0 Then Exit Sub       '行がなき場合に処理終了
         Dim comment As String = DataGridView1.Rows(cmin).Cells(1).Value.ToString   '選択した行のコメントを取得
-        If IsNumeric(tbl(datagridindex).Item(6)) = True Then
+        If IsNumeric(tbl.Rows(datagridindex).Item(6)) = True Then
             IDから名前を取得.Visible = True
             ユーザーページを開くToolStripMenuItem.Visible = True
         Else

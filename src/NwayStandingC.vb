@@ -393,7 +393,7 @@ Public Class NwayStandingC
         msg = DataGridView1.Rows(i).Cells(1).Value
         ' tbl is indexed with the grid row index, which assumes the grid shows rows in table
         ' order. Name lookup and the user page are offered only for numeric user ids.
-        If IsNumeric(tbl(datagridindex)(6)) Then
+        If IsNumeric(tbl.Rows(datagridindex)(6)) Then
             IDから名前を取得.Visible = True
             ユーザーページを開くToolStripMenuItem.Visible = True
         Else

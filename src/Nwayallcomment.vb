@@ -894,7 +894,7 @@ Public Class Nwayallcomment
             Exit Sub
         End If
         Dim id As String = Total_DataGridView.Rows(index).Cells(1).Value
-        If IsNumeric(tbl(datagridindex)(6)) Then
+        If IsNumeric(tbl.Rows(datagridindex)(6)) Then
             IDから名前を取得.Visible = True
             ユーザーページを開くToolStripMenuItem.Visible = True
         Else

@@ -444,7 +444,7 @@ Public Class NwaystadingArena
 
         ' tbl is indexed here with a grid row index. The two match only while the grid order
         ' equals the table's insertion order.
-        If IsNumeric(tbl(datagridindex)(6)) = True Then
+        If IsNumeric(tbl.Rows(datagridindex)(6)) = True Then
             IDから名前を取得.Visible = True
             ユーザーページを開くToolStripMenuItem.Visible = True
         Else

@@ -37,7 +37,7 @@ Public Class VLCsetting
     ''' Id 0 means no tracked process. If the process has already exited, GetProcessById throws and
     ''' the id is still cleared.
     ''' </summary>
-    Private Sub vlckill()
+    Public Sub vlckill()
         Try
             If vlcproid = Nothing Then
                 Exit Sub

@@ -231,7 +231,7 @@ Partial Public Class Form1
                 Me.Invoke(_timerend)
             End If
 
-            Dim linez As Integer = DateDiff(DateInterval.Second, start_time, nowtime)
+            Dim linez As Integer = DateDiff(DateInterval.Second, CDate(start_time), nowtime)
 
             Select Case nusi
                 Case False
@@ -279,7 +279,7 @@ Partial Public Class Form1
                     End If
 
                     Me.Invoke(_nusiforlabel4, nusilinez, linez)
-                    lesttimercount(nusilinez, DateDiff(DateInterval.Second, start_time, nowtime))
+                    lesttimercount(nusilinez, DateDiff(DateInterval.Second, CDate(start_time), nowtime))
 
             End Select
 
@@ -459,7 +459,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub __nusistop(ByVal lestsecond As Long)
+    Private Sub __nusistop()
 
         Label4.Text = "残り時間:" + CStr(TimeSerial(0, 0, 0))
         Label44.Text = ""
