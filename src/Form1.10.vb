@@ -35,7 +35,7 @@ Partial Public Class Form1
     Dim ticket As String
     Dim kakocom As Boolean
     Dim nlestart As Boolean
-    Public comeh As come
+    Public comeh As New come(AddressOf adddatagrid)
     Private forboumsg As String
     ''' <summary>
     ''' Nothing is read unless a BouyomiChan process is running. Messages starting with
@@ -531,9 +531,9 @@ Partial Public Class Form1
     Private Sub givecolortodatagridview(ByVal row As Integer, ByVal color As Color)
         DataGridView1.Rows(row).DefaultCellStyle.BackColor = color
     End Sub
-    Private __givethcolor As _givethcolor
-    Dim _timerend As timerend
-    Dim _dis As dis
+    Private __givethcolor As New _givethcolor(AddressOf givecolortodatagridview)
+    Dim _timerend As New timerend(AddressOf __timerend)
+    Dim _dis As New dis(AddressOf disconnectsyori)
     Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         Try
             ' A right-click selects the clicked row and makes it current, so later menu actions

@@ -16,7 +16,7 @@ Partial Public Class Form1
     ''' </summary>
     Const FLASHW_TIMERNOFG As Integer = &HC
     Dim maintitle As String
-    Dim sql As SQLiteConnection
+    Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
     ''' <summary>
     ''' Kept apart from cmd for the per-broadcast comment table.
     ''' </summary>
@@ -263,6 +263,8 @@ Partial Public Class Form1
         Catch
 
         End Try
+        cmd.CommandText = "CREATE TABLE IF NOT EXISTS localnguser (id TEXT UNIQUE)"
+        cmd.ExecuteNonQuery()
 
     End Sub
     Private Sub comentdataCREAT()

@@ -20,7 +20,7 @@ Partial Public Class Form1
     Dim extendsoundfinename As String
     Dim archeck As Boolean
     Dim arthread As System.Threading.Thread
-    Dim ballootipgo As autocone
+    Dim ballootipgo As New autocone(AddressOf autocone2)
     Dim alerttcp As System.Net.Sockets.TcpClient
     Dim kengen As Boolean
     Dim uneikengentext As String

@@ -14,7 +14,7 @@ Partial Public Class Form1
     Dim atname As Boolean
     Dim bromode As Boolean
     Dim rearltime As System.Threading.Thread
-    Dim real As realtimetuti
+    Dim real As New realtimetuti(AddressOf tuti)
 
     Private Sub URLコぷーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim mline As Match

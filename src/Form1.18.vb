@@ -10,12 +10,12 @@ Imports System.Data.OleDb
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private comentsql As SQLiteConnection
+    Private comentsql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\comedata.db")
 
     Private firstcomentlist As List(Of String)
 
     Private columswiht As Boolean
-    Private datagridviewsort2 As datagridviewsort
+    Private datagridviewsort2 As New datagridviewsort(AddressOf datagridviewsortrun)
     Private logsaveflag As Boolean
 
 

@@ -286,7 +286,7 @@ Partial Public Class Form1
     Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
         taskbarflashstop()
     End Sub
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         vlcvisble = Button63.Visible
         backup()
         Try
@@ -295,10 +295,10 @@ Partial Public Class Form1
             Me.Visible = False
             StatusBar1.Text = "終了処理中"
             ' Threads still running would otherwise keep working while the form shuts down.
-            If thread.IsAlive Then
+            If thread IsNot Nothing AndAlso thread.IsAlive Then
                 thread.Abort()
             End If
-            arthread.Abort()
+            If arthread IsNot Nothing Then arthread.Abort()
             If broflag = False Then
                 If ComboBox1.Text = "その他IE系" Or ComboBox1.Text = "直接ログイン" Then
 

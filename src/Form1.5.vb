@@ -20,7 +20,7 @@ Imports CookieGetterSharp
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         CheckBox100.Visible = False
         _tabPageManager = New TabPageManager(TabControl1)
         _tabPageManager.ChangeTabPageVisible(0, False)
@@ -78,6 +78,8 @@ Partial Public Class Form1
         Dw = Screen.PrimaryScreen.WorkingArea.Width
 
         ' CREAT runs only after sql is opened.
+        cmd = sql.CreateCommand()
+        comecmd = comentsql.CreateCommand()
         sql.Open()
         CREAT()
         comentsql.Open()

@@ -12,9 +12,9 @@ Partial Public Class Form1
 
     Dim ippanthre As Thread
     Dim uneithre As Thread
-    Dim info As Liveinfo
-    Dim youtubepopup As youtube
-    Dim checkasbool As List(Of String)
+    Dim info As New Liveinfo
+    Dim youtubepopup As New youtube(AddressOf youtbehyouji)
+    Dim checkasbool As New List(Of String)
     Dim cosanka As Boolean
     Dim sijyou As Boolean
 

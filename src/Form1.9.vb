@@ -14,7 +14,7 @@ Partial Public Class Form1
     Dim chukei As Boolean
 
     Private WithEvents tamiope As TamioreRemoting.Remote.Socket.SocketClient
-    Private active As DataTable
+    Private active As New DataTable
     Private ngcomentcount As Integer
     Private last_res As String
     Private activecount As String

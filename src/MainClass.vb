@@ -18,7 +18,7 @@ Public Class MainClass
 
     End Sub
     Shared Sub Main()
-
+        Application.Run(Form1)
     End Sub
 
     ' オブジェクト読込処理
