@@ -1,0 +1,30 @@
+Imports WindowsApplication1
+
+<Collection("Form1")>
+Public Class StartTests
+    <Fact>
+    Public Sub ProgramLoadsItsMainForm()
+        Assert.Equal("Form1", GetType(Form1).Name)
+    End Sub
+
+    <Fact>
+    Public Sub LoadRunsToItsEnd()
+        Dim f = App.Main
+        Assert.Equal("Nway Ver3.66β", Ui(Function() f.Text))
+        Assert.Equal(17, Ui(Function() f.DataGridView1.Columns.Count))
+        Assert.False(Ui(Function() f.Button53.Enabled))
+        Assert.Equal("IE", Ui(Function() f.ComboBox1.Text))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsSurviveSaveAndLoad()
+        Dim f = App.Main
+        Dim path = IO.Path.Combine(App.ProgramFolder(), "config.sav")
+        Ui(Sub() f.TextBox29.Text = "after-extension.sh")
+        CallForm("configsave")
+        Assert.True(IO.File.Exists(path))
+        Ui(Sub() f.TextBox29.Text = "")
+        CallForm("configload")
+        Assert.Equal("after-extension.sh", Ui(Function() f.TextBox29.Text))
+    End Sub
+End Class
