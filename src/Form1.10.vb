@@ -242,7 +242,7 @@ Partial Public Class Form1
                                     comecount = 0
                                     last_res = 0
                                 End If
-                                ngcomentcount = last_res
+                                ngcount2 = last_res
                                 ticket = item.Attributes("ticket").Value
                                 Dim postkeyThr As New Threading.Thread(AddressOf liveInfo.getpostkeyl)
                                 postkeyThr.Start()
@@ -323,10 +323,9 @@ Partial Public Class Form1
             Loop Until ns.CanRead = False
             tcp.Close()
         Catch ex As Exception
-            ' Reconnection depends on this exact localized text of the receive-timeout error,
-            ' which fires after keepalivetime + 2000 ms with no data. Any other exception ends the
-            ' session.
-            If ex.Message.Contains("接続済みの呼び出し先が一定の時間を過ぎても正しく応答しなかったため、接続できませんでした。または接続済みのホストが応答しなかったため") Then
+            ' A receive timeout (keepalivetime + 2000 ms with no data) reconnects. Any other
+            ' exception ends the session.
+            If TypeOf ex Is IOException AndAlso TypeOf ex.InnerException Is SocketException AndAlso CType(ex.InnerException, SocketException).SocketErrorCode = SocketError.TimedOut Then
                 restart = True
                 ' Retry by recursion with restart set: the thread reply is ignored and only the
                 ' newest comment is re-requested. Only the innermost call reaches the disconnect

@@ -437,7 +437,7 @@ Partial Public Class Form1
     ''' Flips the check mark and column 0 together. The other column handlers follow the same
     ''' pattern with the indices used in configload.
     ''' </summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         If ToolStripMenuItem1.Checked = True Then
             ToolStripMenuItem1.Checked = False
             DataGridView1.Columns(0).Visible = False
@@ -447,7 +447,7 @@ Partial Public Class Form1
 
         End If
     End Sub
-    Private Sub MessageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MessageToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MessageToolStripMenuItem.Click
         If MessageToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(1).Visible = False
             MessageToolStripMenuItem.Checked = False
@@ -458,7 +458,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub IDNAMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IDNAMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDNAMEToolStripMenuItem.Click
         If IDNAMEToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(2).Visible = False
             IDNAMEToolStripMenuItem.Checked = False
@@ -468,7 +468,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TIMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TIMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TIMEToolStripMenuItem.Click
         If TIMEToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(3).Visible = False
             TIMEToolStripMenuItem.Checked = False
@@ -478,7 +478,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CommandToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CommandToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandToolStripMenuItem.Click
         If CommandToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(4).Visible = False
             CommandToolStripMenuItem.Checked = False
@@ -488,7 +488,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub NAMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NAMEToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NAMEToolStripMenuItem.Click
         If NAMEToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(5).Visible = False
             NAMEToolStripMenuItem.Checked = False
@@ -498,7 +498,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub IDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDToolStripMenuItem.Click
         If IDToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(6).Visible = False
             IDToolStripMenuItem.Checked = False
@@ -508,7 +508,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub PreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PreToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreToolStripMenuItem.Click
         If PreToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(7).Visible = False
             PreToolStripMenuItem.Checked = False
@@ -521,7 +521,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Also updates memo1visible, which configload sets from the saved file.
     ''' </summary>
-    Private Sub Memo1ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Memo1ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Memo1ToolStripMenuItem.Click
         If Memo1ToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(FLASHW_TIMERNOFG).Visible = False
             Memo1ToolStripMenuItem.Checked = False
@@ -534,7 +534,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Memo2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Memo2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Memo2ToolStripMenuItem.Click
         If Memo2ToolStripMenuItem.Checked = True Then
             DataGridView1.Columns(13).Visible = False
             Memo2ToolStripMenuItem.Checked = False
@@ -699,7 +699,7 @@ Partial Public Class Form1
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub 貼り付けて接続ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 貼り付けて接続ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 貼り付けて接続ToolStripMenuItem.Click
         ' GetText returns an empty string when the clipboard holds no text; neither pattern then
         ' matches and nothing happens.
         Dim cobp As String = Clipboard.GetText
@@ -721,7 +721,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub コピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub コピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コピーToolStripMenuItem.Click
 
         ' Clipboard.SetText throws on an empty string, so empty text is skipped here. The Try
         ' covers a clipboard held by another process.
@@ -737,7 +737,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub IDコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IDコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDコピーToolStripMenuItem.Click
         ' Copies only the ID part of TextBox1, preferring lv over co. With neither present, the
         ' clipboard is left unchanged.
         Dim twlv As Match = Regex.Match(TextBox1.Text, "\b(?<lv>lv[0-9]+)\b")

@@ -16,7 +16,7 @@ Partial Public Class Form1
     Dim rearltime As System.Threading.Thread
     Dim real As New realtimetuti(AddressOf tuti)
 
-    Private Sub URLコぷーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub URLコぷーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLコぷーToolStripMenuItem.Click
         Dim mline As Match
         Dim mco As Match
 
@@ -41,15 +41,15 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub 貼り付けToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 貼り付けToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 貼り付けToolStripMenuItem.Click
         TextBox1.Text = Clipboard.GetText
     End Sub
 
-    Private Sub すべて選択ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub すべて選択ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles すべて選択ToolStripMenuItem.Click
         TextBox1.Select(0, Len(TextBox1.Text))
     End Sub
 
-    Private Sub 切り取りToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 切り取りToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 切り取りToolStripMenuItem.Click
         If TextBox1.Text <> "" Then
             Clipboard.SetText(TextBox1.Text)
             TextBox1.Text = ""
@@ -79,13 +79,13 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Panel3_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs)
+    Private Sub Panel3_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs) Handles Panel3.MouseDoubleClick
         ' Double-clicking either panel swaps the two panels between x 0 and x 517.
         Panel3.Location = New Point(517, 0)
         Panel2.Location = New Point(0, 0)
     End Sub
 
-    Private Sub Panel2_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs)
+    Private Sub Panel2_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs) Handles Panel2.MouseDoubleClick
         Panel2.Location = New Point(517, 0)
         Panel3.Location = New Point(0, 0)
     End Sub
@@ -214,15 +214,15 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Panel4_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel4_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel4.MouseDoubleClick
         Button23_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub Panel5_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs)
+    Private Sub Panel5_MouseDoubleClick(sender As Object, e As Windows.Forms.MouseEventArgs) Handles Panel5.MouseDoubleClick
         Button23_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub CheckBox16_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox16_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox16.CheckedChanged
         If CheckBox16.Checked Then
             ' Wrapping column 1 needs AllCells row sizing to show the extra lines. Turning
             ' wrapping off restores fixed row heights.

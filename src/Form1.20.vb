@@ -41,7 +41,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown4.ValueChanged
         ' Seconds to milliseconds, e.g. 30 becomes 30000.
         keepalivetime = CInt(NumericUpDown4.Value * 1000)
     End Sub
@@ -150,8 +150,9 @@ Partial Public Class Form1
         Label28.Text = "vol=" & (TrackBar3.Value)
     End Sub
 
-    Private Sub CheckBox28_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox28_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox28.CheckedChanged, CheckBox13.CheckedChanged
         nggadd = CheckBox28.Checked
+        ungcheck = CheckBox28.Checked Or CheckBox13.Checked
     End Sub
 
     Private Sub Label16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

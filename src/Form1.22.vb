@@ -105,6 +105,8 @@ Partial Public Class Form1
         tbl.Clear()
         hatucom.Clear()
         ngcount2 = 0
+        keepalivetime = CInt(NumericUpDown4.Value * 1000)
+        getkakocome = NumericUpDown1.Value
         livepic(LIVEID, cookies)
         getapi(LIVEID, cookies)
         samneget(LIVEID)

@@ -201,7 +201,7 @@ Partial Public Class Form1
         getIECookie = cookieString
     End Function
 
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
         kakocom = CheckBox2.Checked
     End Sub
 

@@ -297,27 +297,27 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TextBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Click
         TextBox1.Select(0, Len(TextBox1.Text))
     End Sub
 
 
-    Private Sub TextBox1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub TextBox1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TextBox1.DragDrop
         TextBox1.Text = e.Data.GetData(DataFormats.Text)
         Button1_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub TextBox1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub TextBox1_DragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TextBox1.DragEnter
         e.Effect = DragDropEffects.Link
     End Sub
 
-    Private Sub TextBox1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBox1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         If e.KeyValue = 13 Then
             Button1_Click(Nothing, Nothing)
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         ' Marking Enter and Esc handled stops the text box's default handling of them. Enter is
         ' acted on in KeyDown.
         If e.KeyChar = vbCr OrElse e.KeyChar = Chr(27) Then
@@ -344,7 +344,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub StatusBar1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub StatusBar1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles StatusBar1.MouseDoubleClick
         Dim panelx As Integer
         Dim panely As Integer
         Dim bspponx As Integer
@@ -389,7 +389,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Panel1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDoubleClick
 
 
         Panel1.Visible = False
@@ -454,7 +454,7 @@ Partial Public Class Form1
     End Function
 
 
-    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
 
         If TextBox7.Text = "" Then
             Exit Sub
@@ -512,7 +512,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TextBox7_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub TextBox7_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         ' Enter is ignored while the box is empty.
         If TextBox7.Text = "" Then
             Exit Sub
@@ -522,14 +522,14 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub TextBox7_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox7_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox7.KeyPress
         If e.KeyChar = vbCr OrElse e.KeyChar = Chr(27) Then
             e.Handled = True
 
         End If
     End Sub
 
-    Private Sub CheckBox11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox11.CheckedChanged
         If CheckBox11.Checked Then
             ippan184 = True
 

@@ -17,6 +17,7 @@ Partial Public Class Form1
                 ' example, ngcount2 = 10 and no = 14 adds rows 11, 12 and 13.
                 For n = 1 To no - ngcount2 - 1
                     tbl.Rows.Add(ngcount2 + n, "*NGコメントです*", "", "", "", "", "", False, "", 99, "255,255,255")
+                    DataGridView1_RowsAdded(DataGridView1, New DataGridViewRowsAddedEventArgs(If(DataGridView1.SortOrder = SortOrder.Descending, 0, DataGridView1.RowCount - 1), 1))
                     les = DataGridView1.Rows.GetLastRow(DataGridViewElementStates.Displayed)
                     ' Auto-scroll only when the view already shows the last rows and the sort
                     ' is ascending, so a user reading older rows is not moved.
@@ -764,5 +765,43 @@ hatuu:
         ss1.Start()
         noo = Nothing
 
+    End Sub
+
+    '---------受信中に読む設定をコントロールから--------------
+    Private Sub TextBox8_TextChanged(sender As Object, e As EventArgs) Handles TextBox8.TextChanged
+        ngm = TextBox8.Text
+    End Sub
+
+    Private Sub ComboBox11_TextChanged(sender As Object, e As EventArgs) Handles ComboBox11.TextChanged
+        ' 無=0, 弱=1, 中=2, 強=3
+        ngshre = ComboBox11.Items.IndexOf(ComboBox11.Text)
+    End Sub
+
+    Private Sub oidasicheck_CheckedChanged(sender As Object, e As EventArgs) Handles oidasicheck.CheckedChanged
+        oidasi = oidasicheck.Checked
+    End Sub
+
+    Private Sub CheckBox10_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox10.CheckedChanged
+        nameget = CheckBox10.Checked
+    End Sub
+
+    Private Sub CheckBox88_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox88.CheckedChanged
+        hatucomeflag = CheckBox88.Checked
+    End Sub
+
+    Private Sub TextBox27_TextChanged(sender As Object, e As EventArgs) Handles TextBox27.TextChanged
+        hatucomestring = TextBox27.Text
+    End Sub
+
+    Private Sub CheckBox84_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox84.CheckedChanged
+        sotcpflag = CheckBox84.Checked
+    End Sub
+
+    Private Sub CheckBox70_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox70.CheckedChanged
+        sendurl = CheckBox70.Checked
+    End Sub
+
+    Private Sub CheckBox92_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox92.CheckedChanged
+        atnamerewrite = CheckBox92.Checked
     End Sub
 End Class

@@ -327,6 +327,8 @@ Partial Public Class Form1
                     Else
                         tbl.Rows.Add(no, message, name, vpost, command, onlyname, id, pre, time, prepre, color, "", memo1, memo2, locale, CStr(message).Length, socre)
                     End If
+                    ' Mono raises no RowsAdded for rows added through the bound table, so the new row is coloured here.
+                    DataGridView1_RowsAdded(DataGridView1, New DataGridViewRowsAddedEventArgs(If(DataGridView1.SortOrder = SortOrder.Descending, 0, DataGridView1.RowCount - 1), 1))
                 End If
 
 

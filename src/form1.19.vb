@@ -467,7 +467,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub BackgroundWorker4_DoWork(sender As Object, e As DoWorkEventArgs)
+    Private Sub BackgroundWorker4_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker4.DoWork
         posttime()
     End Sub
 
@@ -708,7 +708,7 @@ Partial Public Class Form1
         bouyomicancelstr = TextBox11.Text
     End Sub
 
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         If tcp.Connected = False Then
             Exit Sub
         End If
@@ -721,7 +721,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Panel6_MouseDoubleClick(sender As Object, e As MouseEventArgs)
+    Private Sub Panel6_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Panel6.MouseDoubleClick
         Panel1.Visible = False
         ' Panel6 is hidden along with Panel1 only when BSP is set.
         If BSP = True Then
