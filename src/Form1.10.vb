@@ -154,7 +154,7 @@ Partial Public Class Form1
         Catch ex As Exception
             Exit Sub
         End Try
-        Dim liveid As String = LIVEID
+        Dim liveid As String = Module1.LIVEID
         ' On a reconnect, skip the history request and ask for the latest comment only. The GoTo
         ' jumps past the kakocom branch.
         If restart = True Then
@@ -323,9 +323,10 @@ Partial Public Class Form1
             Loop Until ns.CanRead = False
             tcp.Close()
         Catch ex As Exception
-            ' A receive timeout (keepalivetime + 2000 ms with no data) reconnects. Any other
-            ' exception ends the session.
-            If TypeOf ex Is IOException AndAlso TypeOf ex.InnerException Is SocketException AndAlso CType(ex.InnerException, SocketException).SocketErrorCode = SocketError.TimedOut Then
+            ' A receive timeout (keepalivetime + 2000 ms with no data) reconnects: TimedOut on
+            ' Windows, WouldBlock under Mono. Any other exception ends the session.
+            Dim se As SocketException = TryCast(ex.InnerException, SocketException)
+            If TypeOf ex Is IOException AndAlso se IsNot Nothing AndAlso (se.SocketErrorCode = SocketError.TimedOut Or se.SocketErrorCode = SocketError.WouldBlock) Then
                 restart = True
                 ' Retry by recursion with restart set: the thread reply is ignored and only the
                 ' newest comment is re-requested. Only the innermost call reaches the disconnect
