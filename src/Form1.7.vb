@@ -512,7 +512,23 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TextBox7_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
+    ''' <summary>
+    ''' BSPパネル: BSPComboBoxの色、BSPNAMETEXTの名前でBSPCOMEを/press showの運営コメントにする。
+    ''' </summary>
+    Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
+        uneicmd = ""
+        uneicome = "/press show " & BSPComboBox.Text & " """ & BSPCOME.Text & """ """ & BSPNAMETEXT.Text & """"
+        uneithre = New Thread(AddressOf postmastarcoment)
+        uneithre.Start()
+        BSPCOME.Text = ""
+    End Sub
+
+    Private Sub TextBox6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox6.Click
+        command.Show()
+    End Sub
+
+    Private Sub TextBox7_KeyDown(
+ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox7.KeyDown
         ' Enter is ignored while the box is empty.
         If TextBox7.Text = "" Then
             Exit Sub

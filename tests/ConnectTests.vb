@@ -52,6 +52,17 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
+    Public Sub OwnerPostGoesAsOperatorComment()
+        Connect("lv1235")
+        Ui(Sub()
+               App.Main.Panel1.Visible = True
+               App.Main.TextBox7.Text = "owner-post"
+               App.Main.Button14.PerformClick()
+           End Sub)
+        Assert.True(WaitFor(Function() Stub("/chats?thread=1000012350").Split(vbLf).Any(Function(c) c.Contains(">owner-post<") AndAlso c.Contains("premium=""3"""))))
+    End Sub
+
+    <Fact>
     Public Sub StandInEndResetsButton()
         Connect("lv1237")
         Stub("/end?lv=1237")
