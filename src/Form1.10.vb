@@ -154,7 +154,7 @@ Partial Public Class Form1
         Catch ex As Exception
             Exit Sub
         End Try
-        Dim liveid As String = LIVEID
+        Dim liveid As String = Module1.LIVEID
         ' On a reconnect, skip the history request and ask for the latest comment only. The GoTo
         ' jumps past the kakocom branch.
         If restart = True Then
@@ -242,7 +242,7 @@ Partial Public Class Form1
                                     comecount = 0
                                     last_res = 0
                                 End If
-                                ngcomentcount = last_res
+                                ngcount2 = last_res
                                 ticket = item.Attributes("ticket").Value
                                 Dim postkeyThr As New Threading.Thread(AddressOf liveInfo.getpostkeyl)
                                 postkeyThr.Start()
@@ -323,10 +323,10 @@ Partial Public Class Form1
             Loop Until ns.CanRead = False
             tcp.Close()
         Catch ex As Exception
-            ' Reconnection depends on this exact localized text of the receive-timeout error,
-            ' which fires after keepalivetime + 2000 ms with no data. Any other exception ends the
-            ' session.
-            If ex.Message.Contains("接続済みの呼び出し先が一定の時間を過ぎても正しく応答しなかったため、接続できませんでした。または接続済みのホストが応答しなかったため") Then
+            ' A receive timeout (keepalivetime + 2000 ms with no data) reconnects: TimedOut on
+            ' Windows, WouldBlock under Mono. Any other exception ends the session.
+            Dim se As SocketException = TryCast(ex.InnerException, SocketException)
+            If TypeOf ex Is IOException AndAlso se IsNot Nothing AndAlso (se.SocketErrorCode = SocketError.TimedOut Or se.SocketErrorCode = SocketError.WouldBlock) Then
                 restart = True
                 ' Retry by recursion with restart set: the thread reply is ignored and only the
                 ' newest comment is re-requested. Only the innermost call reaches the disconnect
