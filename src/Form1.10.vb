@@ -429,7 +429,7 @@ Partial Public Class Form1
         End If
     End Function
     Dim restart As Boolean
-    Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
         With DataGridView1
             Dim line As Integer
             For Each row As DataGridViewRow In DataGridView1.SelectedRows
@@ -443,7 +443,20 @@ Partial Public Class Form1
             Shell(bropath & " ""http://www.nicovideo.jp/user/" & Replace(idh, """", "%22") & """", AppWinStyle.NormalFocus)
         End With
     End Sub
-    Private Sub DataGridView1_CellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If ColorDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim c As Color = ColorDialog1.Color
+        Dim rgbstr As String = c.R & "," & c.G & "," & c.B
+        givecolor(DataGridView1.CurrentRow.Cells(6).Value, c, rgbstr)
+        colorinsert(DataGridView1.CurrentRow.Cells(6).Value, DataGridView1.CurrentRow.Cells(5).Value, rgbstr)
+    End Sub
+    Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        Clipboard.SetText(DataGridView1.CurrentRow.Cells(1).Value)
+    End Sub
+    Private Sub IDをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDをコピーToolStripMenuItem.Click
+        Clipboard.SetText(DataGridView1.CurrentRow.Cells(6).Value)
+    End Sub
+    Private Sub DataGridView1_CellMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDoubleClick
         Try
             Dim sw As New Stopwatch
             sw.Start()
@@ -515,7 +528,7 @@ Partial Public Class Form1
         For cline As Integer = 0 To DataGridView1.Rows.Count - 1
             colorcome = dt.Rows(cline)(6).ToString
             If colorcome = givecolorid Then
-                dt.Rows(cline)(10) = givecolorrgb
+                dt.Rows(cline)(10) = givergb
                 ' Row colours are set on the UI thread.
                 Invoke(__givethcolor, cline, givecolorcolor)
             End If
@@ -534,7 +547,7 @@ Partial Public Class Form1
     Private __givethcolor As New _givethcolor(AddressOf givecolortodatagridview)
     Dim _timerend As New timerend(AddressOf __timerend)
     Dim _dis As New dis(AddressOf disconnectsyori)
-    Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseDown
         Try
             ' A right-click selects the clicked row and makes it current, so later menu actions
             ' use that row. RowIndex -1 is the header.

@@ -13,7 +13,7 @@ Partial Public Class Form1
     Dim cmd As SQLiteCommand
     '-----------NG-------------------
     Dim datagridindex As Long ''datagridviewのインデックス、新着コメのタイムスタンプを示している。
-    Private Sub IDから名前を取得ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub IDから名前を取得ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles IDから名前を取得ToolStripMenuItem.Click
 
         Dim index As Integer
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
@@ -142,7 +142,7 @@ Partial Public Class Form1
             Next
         End With
     End Sub
-    Private Sub 名前をつけるToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub 名前をつけるToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
         Form2.Text = "名前をつける"
         ' This local copy shadows the field, so the field is never changed here.
         Dim datagridindex As Long = Me.datagridindex
@@ -203,7 +203,7 @@ Partial Public Class Form1
             End If
         Next
     End Sub
-    Private Sub このユーザの放送内コメントToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub このユーザの放送内コメントToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles このユーザの放送内コメントToolStripMenuItem.Click
         ' An open window is closed first so it is filled again for the newly chosen user.
         If NowcastUser.Visible = True Then
             NowcastUser.Close()
@@ -262,7 +262,7 @@ Partial Public Class Form1
         NowcastUser.DataGridView1.DataSource = dt
         NowcastUser.Show()
     End Sub
-    Private Sub NwayローカルNGに追加_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub NwayローカルNGに追加_Click(sender As System.Object, e As System.EventArgs) Handles NwayローカルNGに追加.Click
         Dim index As Integer
         ' With no selected row, index keeps its default of 0 and the first row is used.
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
@@ -279,7 +279,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub NGユーザーと追加ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub NGユーザーと追加ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NGユーザーと追加ToolStripMenuItem.Click
         Dim index As Integer
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
             index = dr.Index
@@ -367,7 +367,7 @@ Partial Public Class Form1
         DataGridView1.Rows(index).Cells(3).Value = "再生済"
     End Sub
 
-    Private Sub とりあえずマイリストToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub とりあえずマイリストToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles とりあえずマイリストToolStripMenuItem.Click
         Dim title As String = ""
         Dim xml As String
         Try
@@ -404,7 +404,7 @@ Partial Public Class Form1
         DataGridView1.CurrentCell = Nothing
     End Sub
 
-    Private Sub URLを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub URLを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
         Dim index As Integer
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
             index = dr.Index

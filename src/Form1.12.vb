@@ -100,7 +100,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub MEMO1ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MEMO1ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles MEMO1ToolStripMenuItem1.Click
         Form2.Text = "MEMO１を追加"
         Dim i As Long
         i = datagridindex
@@ -137,7 +137,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub MEMO2ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub MEMO2ToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles MEMO2ToolStripMenuItem1.Click
         Form2.Text = "MEMO２を追加"
         Dim com, memo2, memotext As String
         Dim i As Long
@@ -348,7 +348,7 @@ Partial Public Class Form1
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@id", id)
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     ' id is UNIQUE, so at most one row is read.
                     memo1select = sdr.GetString(0)
@@ -384,7 +384,7 @@ Partial Public Class Form1
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@id", id)
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     memo2select = sdr.GetString(0)
                 End While
@@ -406,7 +406,7 @@ Partial Public Class Form1
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@id", id)
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     Dim m1, m2 As String
                     m1 = "" : m2 = ""
@@ -463,7 +463,7 @@ Partial Public Class Form1
             cmd.Parameters.Clear()
             cmd.Parameters.AddWithValue("@id", kote)
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     colorselect = sdr.GetString(0)
                 End While
@@ -482,7 +482,7 @@ Partial Public Class Form1
         cmd.Parameters.AddWithValue("@id", kote)
         Try
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     coteselect = sdr.GetString(0)
                 End While
@@ -505,7 +505,7 @@ Partial Public Class Form1
         cmd.Parameters.AddWithValue("@id", kote)
         Try
             sdr = cmd.ExecuteReader()
-            If Not sdr.IsDBNull(0) Then
+            If sdr.HasRows Then
                 While sdr.Read()
                     Dim k1, c1 As String
                     k1 = "" : c1 = ""

@@ -231,6 +231,7 @@ Partial Public Class Form1
                 End If
                 Label16.Text = "放送名：" & title
                 maintitle = title
+                comentdataCREAT()
                 If default_community <> "" Then
                     Dim name As String = coname(default_community)
 

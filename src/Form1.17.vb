@@ -281,7 +281,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub AlertWindow1_Click(sender As Object, e As EventArgs)
+    Private Sub AlertWindow1_Click(sender As Object, e As EventArgs) Handles AlertWindow1.Click
         ' The alert title decides what a click does. These two titles do nothing on click.
         If AlertWindow1.Title = "Nwayアラート連携作動" Then
             Exit Sub
@@ -645,7 +645,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox4_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox4.CheckedChanged
         atname = CheckBox4.Checked
     End Sub
 

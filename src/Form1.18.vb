@@ -19,7 +19,7 @@ Partial Public Class Form1
     Private logsaveflag As Boolean
 
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
         Try
             Dim i As Integer = e.RowIndex
 
@@ -312,11 +312,14 @@ Partial Public Class Form1
         comesave(e.Argument)
     End Sub
 
-    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
         If TopMost Then
             TopMost = False
         End If
         oldlogform.Show()
+    End Sub
+    Private Sub logsavecheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles logsavecheck.CheckedChanged
+        logsaveflag = logsavecheck.Checked
     End Sub
     Private Sub comesave(ByVal _come As comentyou)
         Dim no As Integer = _come._no
@@ -326,10 +329,6 @@ Partial Public Class Form1
         Dim vpost As String = _come._vpost
         Dim prepre As String = _come._prepre
 
-        ' Single quotes are doubled before the text is handed on. The other fields are passed
-        ' unchanged.
-        coment = Replace(coment, "'", "''")
-
         Call comentINSERT(no, coment, id, mail, vpost, prepre)
 
     End Sub
@@ -337,7 +336,7 @@ Partial Public Class Form1
     Private Sub commentsave()
         If Not logsaveflag Then Exit Sub
         ' This runs only while logsaveflag is set.
-        Dim manevesql As New SQLiteConnection("Data Source=comedata.db")
+        Dim manevesql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\comedata.db")
         Dim ssql As SQLiteCommand = comentsql.CreateCommand()
         manevesql.Open()
         Dim tuple As SQLiteTransaction = manevesql.BeginTransaction()

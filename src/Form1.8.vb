@@ -236,6 +236,7 @@ Partial Public Class Form1
             End If
 
             xm = userid
+            If localngcheck(userid) Then Exit Sub
 
             dime = info.unixtogmt(CInt(xmlele.Attributes("date").Value))
 
@@ -633,7 +634,7 @@ hatuu:
             reader = cmd.ExecuteReader()
             Dim dd As String
             dd = ""
-            If Not reader.IsDBNull(0) Then
+            If reader.HasRows Then
                 While reader.Read()
 
                     dd = reader.GetString(0)

@@ -8,7 +8,7 @@ Public Class Form4
 
     Friend WithEvents ListBox1 As New ListBox With {.Dock = DockStyle.Fill}
     Friend WithEvents Button1 As New Button With {.Text = "削除", .Dock = DockStyle.Bottom}
-    Dim sql As New SQLiteConnection("Data Source=test.db")
+    Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
 
     Public Sub New()
         Text = "NG管理"

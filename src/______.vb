@@ -6,7 +6,7 @@ Public Class コテハン管理
     ''' Shared by the helpers below; each one opens it, resets CommandText and Parameters, and
     ''' closes it again.
     ''' </summary>
-    Dim sql As New SQLiteConnection("Data Source=test.db")
+    Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
     Dim cmd As SQLiteCommand = sql.CreateCommand
     Private Sub コテハン管理_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         If Form1.CheckBox7.Checked Then
@@ -25,7 +25,7 @@ Public Class コテハン管理
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         '表示クリア
         DataGridView1.Rows.Clear()
-        Dim sql As New SQLiteConnection("Data Source=test.db")
+        Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
         Dim cmd As SQLiteCommand
         Dim reader As SQLiteDataReader
         cmd = sql.CreateCommand

@@ -6,8 +6,8 @@ Public Class oldlogform
     ''' comedata.db holds one table per broadcast log. test.db holds the kote table that maps a user
     ''' ID to a kote name and a colour.
     ''' </summary>
-    Dim comentsql As New SQLiteConnection("Data Source=comedata.db")
-    Dim sql As New SQLiteConnection("Data Source=test.db")
+    Dim comentsql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\comedata.db")
+    Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
     Dim tbl2 As DataTable
     Dim comecmd As SQLiteCommand = comentsql.CreateCommand()
     Dim cmd As SQLiteCommand = sql.CreateCommand()

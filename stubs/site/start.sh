@@ -18,6 +18,11 @@ for h in msg101 msg102 msg103 msg104 msg105; do
     fi
 done
 
+# The browser stand-in enters itself in the registry's App Paths, where the program looks browsers up.
+browser="$here/../browser/bin/Debug/net48/NwayBrowser.exe"
+[ -f "$browser" ] || dotnet build "$here/../browser/Browser.vbproj" >/dev/null
+mono "$browser" --register
+
 if [ -f "$pidfile" ] && kill -0 "$(cat "$pidfile")" 2>/dev/null; then
     echo "NwaySite already running (pid $(cat "$pidfile"))"
     exit 0
