@@ -455,6 +455,7 @@ Public Class oldlogform
         NowcastUser.Label3.Text = id
         NowcastUser.Label4.Text = coteselect(id)
         NowcastUser.Label6.Text = mer.Rows.Count
+        NowcastUser.Label7.Text = "main"
         NowcastUser.DataGridView1.AutoGenerateColumns = True
         NowcastUser.DataGridView1.DataSource = mer
         NowcastUser.Show()
