@@ -22,7 +22,12 @@ Public Module Chats
         Return Ui(Function() App.Main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(6).Value) = id).ToList())
     End Function
 
+    ''' <summary>The program's default instance of a form (My.Forms keeps one per thread: the window's thread).</summary>
     Public Function DefaultForm(name As String) As Form
+        Return Ui(Function() DefaultFormHere(name))
+    End Function
+
+    Private Function DefaultFormHere(name As String) As Form
         Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
         Return forms.GetType().GetProperty(name).GetValue(forms)
     End Function
@@ -72,6 +77,9 @@ Public Class GridTests
         Chat("502", "三")
         Dim last = RowsOf("502").Last()
         Assert.Equal(rgb, Ui(Function() CStr(last.Cells(10).Value)))
+        For Each r In RowsOf("502")
+            Console.WriteLine("DBG " & r.Index & " " & Ui(Function() CStr(r.Cells(10).Value) & " " & r.DefaultCellStyle.BackColor.ToString & " " & f.DataGridView1.Rows(r.Index).DefaultCellStyle.BackColor.ToString))
+        Next
         Assert.Equal(Ui(Function() row.DefaultCellStyle.BackColor), Ui(Function() last.DefaultCellStyle.BackColor))
     End Sub
 

@@ -55,7 +55,7 @@ Public Class LogTests
         Ui(Sub() CType(Member(o, "Button2"), Button).PerformClick())
         Dim ds As New DataSet()
         ' Read as 過去ログ's XML入力 (Button4) reads the file XML出力 wrote.
-        Using sr As New IO.StreamReader("Commentlogxml\" & o.GetType().GetMethod("FilenameEscape", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {log.TableName}) & ".xml", Text.Encoding.UTF8)
+        Using sr As New IO.StreamReader("Commentlogxml\" & CStr(o.GetType().GetMethod("FilenameEscape", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {log.TableName})) & ".xml", Text.Encoding.UTF8)
             ds.ReadXml(sr)
         End Using
         Assert.Equal(log.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Message"))).ToArray(), ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Message"))).ToArray())
