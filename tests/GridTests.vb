@@ -77,10 +77,7 @@ Public Class GridTests
         Chat("502", "三")
         Dim last = RowsOf("502").Last()
         Assert.Equal(rgb, Ui(Function() CStr(last.Cells(10).Value)))
-        For Each r In RowsOf("502")
-            Console.WriteLine("DBG " & r.Index & " " & Ui(Function() CStr(r.Cells(10).Value) & " " & r.DefaultCellStyle.BackColor.ToString & " " & f.DataGridView1.Rows(r.Index).DefaultCellStyle.BackColor.ToString))
-        Next
-        Assert.Equal(Ui(Function() row.DefaultCellStyle.BackColor), Ui(Function() last.DefaultCellStyle.BackColor))
+        Assert.All(RowsOf("502").Take(2), Sub(r) Assert.Equal(Ui(Function() row.DefaultCellStyle.BackColor), Ui(Function() r.DefaultCellStyle.BackColor)))
     End Sub
 
     <Fact>

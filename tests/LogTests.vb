@@ -23,7 +23,8 @@ Public Class LogTests
 
     ''' <summary>Opens 過去ログ, double-clicks the broadcast's table in its list and returns the loaded rows.</summary>
     Private Function OpenLog(o As Form, lv As String) As DataTable
-        Ui(Sub() App.Main.Button17.PerformClick())
+        ' Button17 sits on a tab page that is not shown, so its Click is raised as a click on it would.
+        Ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(App.Main.Button17, {EventArgs.Empty}))
         Dim list As DataGridView = Member(o, "DataGridView1")
         Ui(Sub()
                Dim row = list.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).StartsWith(lv & "_"))
