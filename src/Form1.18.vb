@@ -19,7 +19,7 @@ Partial Public Class Form1
     Private logsaveflag As Boolean
 
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
         Try
             Dim i As Integer = e.RowIndex
 

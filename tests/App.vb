@@ -12,11 +12,15 @@ Public Module App
         Get
             SyncLock GetType(App)
                 If started Is Nothing Then
-                    Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                    Dim form As Form1 = forms.GetType().GetProperty("Form1").GetValue(forms)
                     Dim shown As New ManualResetEvent(False)
-                    AddHandler form.Shown, Sub() shown.Set()
-                    Dim ui As New Thread(Sub() Application.Run(form))
+                    Dim form As Form1 = Nothing
+                    ' My.Forms' default instances belong to a thread: take Form1 on the window's own thread, as Main does.
+                    Dim ui As New Thread(Sub()
+                                             Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                                             form = forms.GetType().GetProperty("Form1").GetValue(forms)
+                                             AddHandler form.Shown, Sub() shown.Set()
+                                             Application.Run(form)
+                                         End Sub)
                     ui.IsBackground = True
                     ui.SetApartmentState(ApartmentState.STA)
                     ui.Start()
@@ -30,8 +34,10 @@ Public Module App
 
     ''' <summary>Runs code on the window's thread.</summary>
     Public Function ProgramFolder() As String
-        Dim my = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return my.Info.DirectoryPath
+        Return Ui(Function()
+                      Dim my = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                      Return CStr(my.Info.DirectoryPath)
+                  End Function)
     End Function
 
     Public Function Ui(Of T)(f As Func(Of T)) As T

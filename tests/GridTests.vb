@@ -29,8 +29,6 @@ Public Module Chats
 
     Private Function DefaultFormHere(name As String) As Form
         Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        ' App.Main took Form1 from the test thread's My.Forms; forms that use Form1 on the window's thread must get the same one.
-        forms.GetType().GetField("m_Form1", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).SetValue(forms, App.Main)
         Return forms.GetType().GetProperty(name).GetValue(forms)
     End Function
 
