@@ -490,9 +490,7 @@ Partial Public Class Form1
                 Button1.Text = "接続"
 
 
-                ' Fails with an exception if the tcp field was never created. The outer Catch
-                ' swallows it and nothing after this runs.
-                If tcp.Connected Then
+                If tcp IsNot Nothing AndAlso tcp.Connected Then
                     Try
                         tcp.Close()
 
@@ -508,7 +506,7 @@ Partial Public Class Form1
                     ' The reading thread and Timer1 are stopped before reconnecting. The 500 ms
                     ' pause gives them time to wind down before Button1_Click starts a new
                     ' connection.
-                    If thread.IsAlive Then
+                    If thread IsNot Nothing AndAlso thread.IsAlive Then
                         thread.Abort()
                     End If
 
@@ -641,4 +639,30 @@ Partial Public Class Form1
     Dim brocheck As Boolean
     Dim brid As Integer
     Dim alertnewwindow As Boolean
+    Dim tcpin As ttcpin
+
+    Private Sub CheckBox95_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox95.CheckedChanged
+        alertnewwindow = CheckBox95.Checked
+    End Sub
+
+    Private Sub CheckBox84_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox84.CheckedChanged
+        sotcpflag = CheckBox84.Checked
+    End Sub
+
+    Private Sub CheckBox85_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox85.CheckedChanged
+        If CheckBox85.Checked Then
+            tcpin = New ttcpin
+            tcpin.start()
+        ElseIf tcpin IsNot Nothing Then
+            tcpin.ukestop()
+        End If
+    End Sub
+
+    Private Sub Button24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button24.Click, Button33.Click
+        alertcomform.Show()
+    End Sub
+
+    Private Sub アラート連携リストに追加ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles アラート連携リストに追加ToolStripMenuItem.Click
+        alertcomform.samne(default_community)
+    End Sub
 End Class

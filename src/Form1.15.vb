@@ -143,12 +143,12 @@ Partial Public Class Form1
             End Using
         Catch ex As Exception
             Console.WriteLine(ex.Message)
-            ' Only an exception whose message contains this exact text closes the client and
-            ' starts a fresh alertreconnect thread. Any other failure is only written to the
-            ' console and leaves the listener stopped.
-            If ex.Message.Contains("転送接続からデータを読み取れません: 接続済みの呼び出し先が一定の時間を過ぎても正しく応答しなかったため、接続できませんでした。または接続済みのホストが応答しなかったため、確立された接続は失敗しました。") Then
+            ' Only a read that timed out (IOException) closes the client and starts a fresh
+            ' alertreconnect thread. Any other failure is only written to the console and leaves
+            ' the listener stopped.
+            If TypeOf ex Is IOException Then
                 alerttcp.Close()
-                Dim arthread = New System.Threading.Thread(AddressOf alertreconnect)
+                arthread = New System.Threading.Thread(AddressOf alertreconnect)
                 arthread.Start()
             End If
         End Try
@@ -206,12 +206,12 @@ Partial Public Class Form1
         Return result
     End Function
 
-    Private Sub CheckBox6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox6.CheckedChanged
         ' Keeps archeck in step with the checkbox.
         archeck = CheckBox6.Checked
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         ' Every error in this handler is ignored and execution continues with the next statement.
         On Error Resume Next
         ' An empty target does nothing in either state.

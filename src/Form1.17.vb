@@ -624,7 +624,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button16_Click(sender As Object, e As EventArgs)
+    Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
         ' Measuring is limited to the broadcaster, which nusi marks.
         If nusi = False Then
             Msgboxform.Text = "エラー"

@@ -154,7 +154,7 @@ Partial Public Class Form1
         nggadd = CheckBox28.Checked
     End Sub
 
-    Private Sub Label16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Label16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label16.Click
         ' The tag page needs a broadcast ID, so nothing opens while TextBox1 is empty.
         If TextBox1.Text = "" Then Exit Sub
         tagview.WebBrowser1.ScriptErrorsSuppressed = True
@@ -169,6 +169,55 @@ Partial Public Class Form1
         Else
             tagview.Show()
         End If
+    End Sub
+
+    Private Sub 放送詳細表示ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 放送詳細表示ToolStripMenuItem.Click
+        makehtmlzero()
+    End Sub
+
+    Private Sub 市場表示編集不可ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 市場表示編集不可ToolStripMenuItem.Click
+        ichiba.Show()
+    End Sub
+
+    Private Sub 放送詳細変更ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 放送詳細変更ToolStripMenuItem.Click
+        editstreams.Show()
+        editstreams.WebBrowser1.Navigate("http://live.nicovideo.jp/editstream/" & LIVEID)
+    End Sub
+
+    Private Sub 広告をするToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 広告をするToolStripMenuItem.Click
+        adswindow.Show()
+    End Sub
+
+    Private Sub コミュに参加するToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コミュに参加するToolStripMenuItem.Click
+        coadd.add(default_community)
+    End Sub
+
+    Private Sub コミュを退会するToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コミュを退会するToolStripMenuItem.Click
+        coadd.del(default_community)
+    End Sub
+
+    Private Sub Button66_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button66.Click
+        ichibarank.Show()
+    End Sub
+
+    Private Sub Button63_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button63.Click
+        VLCsetting.Show()
+    End Sub
+
+    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem3.Click
+        preview512.notnewwindow(RegularExpressions.Regex.Match(DataGridView1.CurrentRow.Cells(1).Value, "[a-z]{2}\d+").Value)
+    End Sub
+
+    Private Sub ToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem4.Click
+        preview320.notnewwindow(RegularExpressions.Regex.Match(DataGridView1.CurrentRow.Cells(1).Value, "[a-z]{2}\d+").Value)
+    End Sub
+
+    Private Sub 約512384ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 約512384ToolStripMenuItem.Click
+        previewyoutube512.playyoutube(DataGridView1.CurrentRow.Cells(1).Value)
+    End Sub
+
+    Private Sub 約320240ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 約320240ToolStripMenuItem.Click
+        previewyoutube320.playyoutube(DataGridView1.CurrentRow.Cells(1).Value)
     End Sub
 
     Private Function mypage() As String

@@ -215,7 +215,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         ' IE-based browser choices skip this. For the others, the nicovideo cookies are passed to
         ' iecookieset.
         If broflag = False Then

@@ -696,7 +696,7 @@ Partial Public Class Form1
         uneikengencmd = CheckBox19.Checked
     End Sub
 
-    Private Sub CheckBox20_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox20_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox20.CheckedChanged
         brocheck = CheckBox20.Checked
     End Sub
 

@@ -1,0 +1,122 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports WindowsApplication1
+
+<Collection("Form1")>
+Public Class AlertTests
+    ''' <summary>A default instance (My.Forms), read on the window's thread.</summary>
+    Friend Shared Function MyForm(name As String) As Form
+        Return Ui(Function()
+                      Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                      Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
+                  End Function)
+    End Function
+
+    Friend Shared Function Ctl(f As Object, name As String) As Object
+        Return f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(f)
+    End Function
+
+    ''' <summary>A click as the control raises it (PerformClick does nothing on a hidden tab), on the window's thread.</summary>
+    Friend Shared Sub Click(c As Object)
+        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
+    End Sub
+
+    Friend Shared Sub SetGlobal(name As String, value As Object)
+        GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    <Fact>
+    Public Sub SetFollowsTheTargetsNewBroadcast()
+        Dim f = App.Main
+        Ui(Sub()
+               f.ComboBox2.SelectedIndex = 1
+               f.TextBox5.Text = "co2"
+           End Sub)
+        Click(f.Button9)
+        Assert.Equal("解除", Ui(Function() f.Button9.Text))
+        Assert.True(WaitFor(Function() Field("alerttcp") IsNot Nothing AndAlso CType(Field("alerttcp"), TcpClient).Connected))
+        Call New WebClient().DownloadString("http://nway.stub/alert?lv=4")
+        Assert.True(WaitFor(Function() Ui(Function() f.TextBox1.Text) = "lv4"))
+        Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
+        Click(f.Button1)
+        Click(f.Button9)
+        Assert.Equal("セット", Ui(Function() f.Button9.Text))
+    End Sub
+
+    <Fact>
+    Public Sub AlertActsOnlyForTheTargetAndADigitNumber()
+        Dim f = App.Main
+        SetGlobal("arobject", "2000")
+        Ui(Sub() f.TextBox1.Text = "lv1")
+        CallForm("autocone2", "6,co2,3000")
+        CallForm("autocone2", "x6,co2,2000")
+        Assert.Equal("lv1", Ui(Function() f.TextBox1.Text))
+        SetGlobal("arobject", "")
+    End Sub
+
+    <Fact>
+    Public Sub ListAddsAndDeletesInATLdb()
+        Dim f = App.Main
+        Click(f.Button24)
+        Dim a = MyForm("alertcomform")
+        Ui(Sub()
+               Ctl(a, "ComboBox1").Text = "コミュ"
+               Ctl(a, "TextBox1").Text = "co3"
+           End Sub)
+        Click(Ctl(a, "Button1"))
+        Ui(Sub() a.Close())
+        Click(f.Button33)
+        a = MyForm("alertcomform")
+        Dim grid As DataGridView = Ctl(a, "DataGridView1")
+        Dim row = Ui(Function() grid.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CStr(r.Cells(1).Value) = "co3"))
+        Assert.NotNull(row)
+        Assert.Equal("ユーザー3000", Ui(Function() CStr(row.Cells(3).Value)))
+        Ui(Sub()
+               grid.ClearSelection()
+               row.Selected = True
+               Click(Ctl(a, "削除ToolStripMenuItem"))
+               a.Close()
+           End Sub)
+        Click(f.Button24)
+        a = MyForm("alertcomform")
+        grid = Ctl(a, "DataGridView1")
+        Assert.False(Ui(Function() grid.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(1).Value) = "co3")))
+        Ui(Sub() a.Close())
+    End Sub
+
+    <Fact>
+    Public Sub CommentIsForwardedTo20890()
+        Dim f = App.Main
+        Dim l As New TcpListener(IPAddress.Loopback, 20890)
+        l.Start()
+        SetGlobal("start_time", "2026/12/15 0:00:00")
+        Ui(Sub() f.CheckBox84.Checked = True)
+        CallForm("OnReceiveChat", "<chat thread=""1"" no=""3"" vpos=""100"" date=""1"" user_id=""77"" premium=""1"">hello20890</chat>")
+        Assert.True(WaitFor(Function() l.Pending()))
+        Dim text As String
+        Using c = l.AcceptTcpClient(), r As New IO.StreamReader(c.GetStream())
+            text = r.ReadToEnd()
+        End Using
+        l.Stop()
+        Ui(Sub() f.CheckBox84.Checked = False)
+        Assert.StartsWith("<chat ", text)
+        Assert.EndsWith(">hello20890</chat>", text)
+    End Sub
+
+    <Fact>
+    Public Sub ChatOn20891IsPostedAsOperatorComment()
+        Dim f = App.Main
+        SetGlobal("nusi", True)
+        SetGlobal("LIVEID", "lv11")
+        SetGlobal("token", "tok11")
+        Ui(Sub() f.CheckBox85.Checked = True)
+        Using c As New TcpClient("127.0.0.1", 20891)
+            Dim b = Text.Encoding.UTF8.GetBytes("<chat cmd=""red"" name=""bot"">from20891</chat>")
+            c.GetStream().Write(b, 0, b.Length)
+        End Using
+        Dim web As New WebClient With {.Encoding = Text.Encoding.UTF8}
+        Assert.True(WaitFor(Function() web.DownloadString("http://nway.stub/chats?thread=1000000110").Contains("from20891")))
+        Ui(Sub() f.CheckBox85.Checked = False)
+    End Sub
+End Class
