@@ -615,6 +615,7 @@ Partial Public Class Form1
             Dim sr As New System.IO.StreamReader(resStream, myEncoding)
             'HTMLを得ます。
             Dim h As String = sr.ReadToEnd()
+            requ.Close()
             'Xmlを解析して、運営情報として取得する値を得ます。
             Dim xmlDoc As New System.Xml.XmlDocument()
             xmlDoc.XmlResolver = Nothing

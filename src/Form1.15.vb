@@ -51,6 +51,7 @@ Partial Public Class Form1
                 Dim resStream As Stream = res.GetResponseStream()
                 Dim sr As New StreamReader(resStream, Encode)
                 Dim html As String = sr.ReadToEnd()
+                res.Close()
                 Dim doc As New XmlDocument()
                 doc.LoadXml(html)
                 Dim elem As XmlNode = doc("getalertstatus")

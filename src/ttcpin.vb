@@ -159,6 +159,7 @@ Public Class ttcpin
             Dim sr As New System.IO.StreamReader(Rstream, enc)
             'HTMLを取得
             Dim [resStr] As [String] = sr.ReadToEnd()
+            res.Close()
 
         Catch
         End Try

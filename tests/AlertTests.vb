@@ -118,5 +118,6 @@ Public Class AlertTests
         Dim web As New WebClient With {.Encoding = Text.Encoding.UTF8}
         Assert.True(WaitFor(Function() web.DownloadString("http://nway.stub/chats?thread=1000000110").Contains("from20891")))
         Ui(Sub() f.CheckBox85.Checked = False)
+        SetGlobal("nusi", False)
     End Sub
 End Class
