@@ -646,10 +646,6 @@ Partial Public Class Form1
         alertnewwindow = CheckBox95.Checked
     End Sub
 
-    Private Sub CheckBox84_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox84.CheckedChanged
-        sotcpflag = CheckBox84.Checked
-    End Sub
-
     Private Sub CheckBox85_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox85.CheckedChanged
         If CheckBox85.Checked Then
             tcpin = New ttcpin
