@@ -383,6 +383,7 @@ Partial Public Class Form1
         NwayStandingG.Close()
         NwayStandingH.Close()
         NwayStandingI.Close()
+        Nwayallcomment.Close()
         ' Clearing restart lets the next connection request history normally.
         restart = False
     End Sub

@@ -1,4 +1,4 @@
-Imports System.Runtime.InteropServices
+﻿Imports System.Runtime.InteropServices
 Imports System.Drawing.Drawing2D
 Imports System.Collections.Concurrent
 Imports System.Text.RegularExpressions
@@ -49,7 +49,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button53_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button53.Click
         ' kakocount is taken from NumericUpDown1 before the server check, so it changes even when
         ' no window opens.
         kakocount = NumericUpDown1.Value
@@ -67,7 +67,7 @@ Partial Public Class Form1
     ''' Button54 through Button75 below repeat the pattern of Button53_Click, each checking its own
     ''' server string.
     ''' </summary>
-    Private Sub Button54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button54_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button54.Click
         kakocount = NumericUpDown1.Value
         If StadingA_Messagesever = "" Then
         Else
@@ -76,7 +76,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button55_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button55_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button55.Click
         kakocount = NumericUpDown1.Value
         If StadingB_Messagesever = "" Then
         Else
@@ -86,7 +86,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button56_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button56_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button56.Click
         kakocount = NumericUpDown1.Value
         If StadingC_Messagesever = "" Then
         Else
@@ -96,7 +96,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         kakocount = NumericUpDown1.Value
         If StadingD_Messagesever = "" Then
         Else
@@ -105,7 +105,7 @@ Partial Public Class Form1
             NwayStandingD.Show()
         End If
     End Sub
-    Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button70_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button70.Click
         kakocount = NumericUpDown1.Value
         If StadingE_Messagesever = "" Then
         Else
@@ -115,7 +115,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button71_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button71.Click
 
         ' Unlike the seat buttons, this shows the window with no server check and leaves the
         ' button enabled.
@@ -123,7 +123,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button72_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button72_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button72.Click
         kakocount = NumericUpDown1.Value
         If StadingF_Messagesever = "" Then
         Else
@@ -133,16 +133,16 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button73_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button73.Click
         kakocount = NumericUpDown1.Value
         If StadingG_Messagesever = "" Then
         Else
             Button73.Enabled = False
-            NwayStandingF.Show()
+            NwayStandingG.Show()
         End If
     End Sub
 
-    Private Sub Button74_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button74_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button74.Click
         kakocount = NumericUpDown1.Value
         If StadingH_Messagesever = "" Then
         Else
@@ -151,7 +151,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button75_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button75_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button75.Click
         kakocount = NumericUpDown1.Value
         If StadingI_Messagesever = "" Then
         Else

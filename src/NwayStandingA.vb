@@ -126,6 +126,7 @@ Public Class NwayStandingA
                     Dim SeedByte As Byte() = Encoding.UTF8.GetBytes(stream)
                     SeedByte(SeedByte.Length - 1) = 0
                     ns.Write(SeedByte, 0, SeedByte.Length)
+                    Dim prerecord As String = ""
                     Do
                         Dim checkByteString(4095) As Byte
                         Dim checkReadSize As Int32 = ns.Read(checkByteString, 0, checkByteString.Length)
@@ -133,7 +134,6 @@ Public Class NwayStandingA
                             Exit Do
                         End If
                         Dim checkString As String = enc.GetString(checkByteString)
-                        Dim prerecord As String = ""
                         checkString = prerecord & checkString
                         prerecord = ""
                         Dim checks As String() = checkString.Split(New [String]() {ChrW(0)}, StringSplitOptions.RemoveEmptyEntries)
@@ -250,7 +250,7 @@ Public Class NwayStandingA
             DataGridView1.ResumeLayout()
         End If
     End Sub
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim index As Integer
 
@@ -590,7 +590,7 @@ Public Class NwayStandingA
             selectedrowindex = r.Index
         Next
         Dim id As String
-        id = DataGridView1.Rows(selectedrowindex).Cells(2).Value
+        id = DataGridView1.Rows(selectedrowindex).Cells(6).Value
         Dim str As String = id & "をＮＧユーザーに追加しますか？"
         If MessageBox.Show( _
             str, _

@@ -138,6 +138,7 @@ Public Class NwayStandingB
                     stream.Write(sndData, 0, sndData.Length)
 
                     Dim sp() As String
+                    Dim rest As String = ""
                     Do
                         Dim rcvData(4095) As Byte
                         Dim bytes As Integer = stream.Read(rcvData, 0, rcvData.Length)
@@ -145,7 +146,6 @@ Public Class NwayStandingB
                             Exit Do
                         End If
                         Dim rcvMsg As String = u8.GetString(rcvData)
-                        Dim rest As String = ""
                         rcvMsg = rest & rcvMsg
                         rest = ""
 
@@ -266,7 +266,7 @@ Public Class NwayStandingB
         End If
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As System.Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim i As Integer = e.RowIndex
             Dim s As String

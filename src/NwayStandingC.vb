@@ -179,7 +179,6 @@ Public Class NwayStandingC
                         ' All 4096 bytes are decoded, not just resSize. The unused bytes are zero,
                         ' become NUL chars, and are dropped by the split below.
                         serverData = encode.GetString(resBytes)
-                        RowData2 = ""
                         serverData = RowData2 + serverData
                         RowData2 = ""
                         splitReceiveData = serverData.Split(New [String]() {vbNullChar}, StringSplitOptions.RemoveEmptyEntries)
@@ -330,7 +329,7 @@ Public Class NwayStandingC
         End If
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim selectrowid As Integer = e.RowIndex
             ' Premium 2 or 3 shows the message text in orange. Premium 6 or 7 shows it in blue.

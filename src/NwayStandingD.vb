@@ -188,7 +188,6 @@ Public Class NwayStandingD
                         End If
 
                         receiveData = utile.GetString(buffer) & "" '念のため、空文字を連結
-                        lastdata = "" '最後の不完全なXMLデータを格納する変数を初期化
 
                         receiveData = lastdata & receiveData
                         lastdata = "" '使いきったデータは初期化
@@ -380,7 +379,7 @@ Public Class NwayStandingD
 
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
 
             Dim pa As Integer = e.RowIndex

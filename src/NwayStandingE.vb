@@ -204,6 +204,7 @@ Public Class NwayStandingE
                     stream.Write(sendBytes, 0, sendBytes.Length)
 
                     Dim flament As String
+                    Dim before As String = ""
                     Do
 
                         ' A new zeroed buffer is used on each pass. The whole buffer is decoded,
@@ -214,7 +215,6 @@ Public Class NwayStandingE
                         If resSize = 0 Then Exit Do
                         flament = enc.GetString(resBytes)
 
-                        Dim before As String = ""
                         flament = before & flament
 
                         before = ""
@@ -392,7 +392,7 @@ Public Class NwayStandingE
     ''' column 4 sets the background. Any failure leaves the default colours. Only e.RowIndex is
     ''' styled, which covers the one-row adds of adddatagridview.
     ''' </summary>
-    Private Sub DataGridView1_RowsAdded(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As System.Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim colorpart As String
             Dim colorrgbvalue As String

@@ -180,6 +180,7 @@ Public Class NwayStandingF
                     ' the request with the NUL terminator and keeps the closing "/>" intact.
                     sendBytes(sendBytes.Length - 1) = 0 '末端NULL
                     ns.Write(sendBytes, 0, sendBytes.Length)
+                    Dim oldData As String = ""
                     Do
 
                         'サーバーから送られたデータを受信する
@@ -198,7 +199,6 @@ Public Class NwayStandingF
                         Dim receiveData As String = enc.GetString(rcvBytes)
 
 
-                        Dim oldData As String = ""
                         ' rcvBytes is new on every pass, so the bytes after the received count are
                         ' zero; they decode to NUL characters, and the split below drops them as
                         ' empty entries.
@@ -411,7 +411,7 @@ Public Class NwayStandingF
     ''' "255,128,0" gives index1 "255", index3 "128" and index4 "0". A value without two commas
     ''' makes Mid throw, and the row keeps the default background.
     ''' </summary>
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim index As Integer
             Dim index2 As String

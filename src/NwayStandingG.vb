@@ -159,11 +159,11 @@ Public Class NwayStandingG
         Try
 
             Dim enc As Encoding = Encoding.UTF8
-            Using client As TcpClient = New TcpClient(StadingF_Messagesever, StadingF_Messageport)
+            Using client As TcpClient = New TcpClient(StadingG_Messagesever, StadingG_Messageport)
                 Using ns As NetworkStream = client.GetStream()
                     ' The format ends in a space so that the byte overwritten with 0 below is that
                     ' space and the tag stays intact.
-                    Dim ins As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""{1}"" /> ", StadingF_thread, -10)
+                    Dim ins As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""{1}"" /> ", StadingG_thread, -10)
                     Dim bytes As Byte() = Encoding.UTF8.GetBytes(ins)
                     ' The server delimits messages with NUL, so the request is NUL-terminated the
                     ' same way.
@@ -340,7 +340,7 @@ Public Class NwayStandingG
         End If
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(sender As System.Object, e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(sender As System.Object, e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim index As Integer = e.RowIndex
             ' Column 5 holds the premium value: 2 or 3 colors the message orange-red, 6 or 7 blue.

@@ -111,9 +111,9 @@ Public Class NwayStandingH
     Private Sub Startrecivechat()
         Try
             Dim encoding As Encoding = System.Text.Encoding.UTF8
-            Using tcpClient As New TcpClient(StadingF_Messagesever, StadingF_Messageport)
+            Using tcpClient As New TcpClient(StadingH_Messagesever, StadingH_Messageport)
                 Using ns As NetworkStream = tcpClient.GetStream()
-                    Dim data As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""{1}"" /> ", StadingF_thread, -10)
+                    Dim data As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""{1}"" /> ", StadingH_thread, -10)
                     Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(data)
                     bytes(bytes.Length - 1) = 0
                     ns.Write(bytes, 0, bytes.Length)
@@ -127,7 +127,6 @@ Public Class NwayStandingH
                             Exit Do
                         End If
                         w = encoding.GetString(readBytes)
-                        buf = ""
                         w = buf + w
                         buf = ""
                         words = w.Split(New [String]() {vbNullChar}, StringSplitOptions.RemoveEmptyEntries)
@@ -249,7 +248,7 @@ Public Class NwayStandingH
             DataGridView1.ResumeLayout()
         End If
     End Sub
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim index As Integer
             index = e.RowIndex

@@ -135,15 +135,16 @@ Public Class NwayStandingI
     Private Sub Startrecivechat()
         Try
             Dim Encode As Encoding = Encoding.UTF8
-            Using Connect As New TcpClient(StadingF_Messagesever, StadingF_Messageport)
+            Using Connect As New TcpClient(StadingI_Messagesever, StadingI_Messageport)
                 Using Response As NetworkStream = Connect.GetStream
                     ' The message server reads null-terminated messages. The trailing space is a
                     ' placeholder: it is one byte in UTF-8, so overwriting the last byte with 0
                     ' turns it into the terminator.
-                    Dim PostData = $"<thread thread=""{StadingF_thread}"" version=""20061206"" res_from=""{-10}"" /> "
+                    Dim PostData = $"<thread thread=""{StadingI_thread}"" version=""20061206"" res_from=""{-10}"" /> "
                     Dim query() As Byte = Encoding.UTF8.GetBytes(PostData)
                     query(query.Length - 1) = 0
                     Response.Write(query, 0, query.Length)
+                    Dim sala As String = ""
                     Do
                         Dim rbuff(4095) As Byte
                         Dim cnt As Integer = Response.Read(rbuff, 0, rbuff.Length)
@@ -152,7 +153,6 @@ Public Class NwayStandingI
                         ' The whole 4096-byte buffer is decoded. Unused zero bytes past cnt become
                         ' null chars, which the split below drops as empty entries.
                         Dim res As String = Encode.GetString(rbuff)
-                        Dim sala As String = ""
                         res = sala + res
                         sala = ""
                         ' Each null char ends one server message.
@@ -297,7 +297,7 @@ Public Class NwayStandingI
 
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
 
         Try
             Dim index As Integer = e.RowIndex

@@ -592,9 +592,9 @@ Public Class Nwayallcomment
         Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
 
         If pre = 3 Then
-            tbl.Rows.Add("主" & no, message, name, "", color, id2)
+            tbl.Rows.Add("主" & no, message, name, "", color, pre, id2)
         Else
-            tbl.Rows.Add("ア" & no, message, name, "", color, id2)
+            tbl.Rows.Add("ア" & no, message, name, "", color, pre, id2)
         End If
 
         Dim ageru2 As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
@@ -609,13 +609,12 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StA(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            ' Needs at least one row in tbl, because Rows(Count - 1) on an empty table throws. A
-            ' comment whose message and shown name equal the last row's is dropped, so
+            ' A comment whose message and shown name equal the last row's is dropped, so
             ' back-to-back repeats appear once.
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("A" & no, message, name, "", color, id2)
+            tbl.Rows.Add("A" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -627,10 +626,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StB(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("B" & no, message, name, "", color, id2)
+            tbl.Rows.Add("B" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -642,10 +641,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StC(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("C" & no, message, name, "", color, id2)
+            tbl.Rows.Add("C" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -657,10 +656,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StD(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("D" & no, message, name, "", color, id2)
+            tbl.Rows.Add("D" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -672,10 +671,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StE(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("E" & no, message, name, "", color, id2)
+            tbl.Rows.Add("E" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -688,10 +687,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StF(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("F" & no, message, name, "", color, id2)
+            tbl.Rows.Add("F" & no, message, name, "", color, pre, id2)
 
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
@@ -704,10 +703,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StG(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("G" & no, message, name, "", color, id2)
+            tbl.Rows.Add("G" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -719,10 +718,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StH(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("H" & no, message, name, "", color, id2)
+            tbl.Rows.Add("H" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -734,10 +733,10 @@ Public Class Nwayallcomment
     End Sub
     Private Sub Add_StI(ByVal no As Long, ByVal message As String, ByVal pre As Integer, ByVal color As String, ByVal name As String, ByVal id2 As String)
         If Not pre = 3 Or Not pre = 2 Then
-            If tbl.Rows(tbl.Rows.Count - 1)(1) = message And tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
+            If tbl.Rows.Count > 0 AndAlso tbl.Rows(tbl.Rows.Count - 1)(1) = message AndAlso tbl.Rows(tbl.Rows.Count - 1)(2) = name Then
                 Exit Sub
             End If
-            tbl.Rows.Add("I" & no, message, name, "", color, id2)
+            tbl.Rows.Add("I" & no, message, name, "", color, pre, id2)
             Dim ageru As Integer = Total_DataGridView.Rows.GetLastRow(DataGridViewElementStates.Displayed)
             If Total_DataGridView.Rows.Count <> 0 And ageru >= Total_DataGridView.Rows.Count - 2 Then
                 Total_DataGridView.FirstDisplayedScrollingRowIndex = Total_DataGridView.RowCount - 1
@@ -754,7 +753,7 @@ Public Class Nwayallcomment
 #Region "色付”
 
 
-    Private Sub Total_DataGridView_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles Total_DataGridView.RowsAdded
+    Private Sub Total_DataGridView_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles Total_DataGridView.RowsAdded, Total_DataGridView.CellFormatting
         Dim index As Integer = e.RowIndex
         If Convert.ToString(Total_DataGridView.Rows(index).Cells(0).Value).Contains("ア") Then
             Total_DataGridView.Rows(index).DefaultCellStyle.ForeColor = System.Drawing.Color.Black

@@ -192,7 +192,6 @@ Public Class NwaystadingArena
                             Exit Do
                         End If
                         data = enc.GetString(receivedByte)
-                        result = ""
                         data = result & data
                         result = ""
                         ' NUL separates server messages. RemoveEmptyEntries also discards the runs
@@ -366,7 +365,7 @@ Public Class NwaystadingArena
     ''' 6 or 7 makes it blue. Column 4 "12,34,56" splits into 12, 34 and 56 for the back colour. Any
     ''' parse failure leaves the default colours.
     ''' </summary>
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
         Try
             Dim rowIndex As Integer
             rowIndex = e.RowIndex

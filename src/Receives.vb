@@ -77,14 +77,15 @@ Public Class Receives
         If Arena_Messagesever = "" Then
             Exit Sub
         End If
-        ' The client connects to the room's message server here. It is kept in the shared field so
-        ' Recive_Start can close it from another thread.
-        Arena_tcp = New TcpClient(Arena_Messagesever, Arena_Messageport)
+        ' The client is kept in the shared field so Recive_Start can close it from another thread.
+        ' It connects inside the Try, so a refused room ends only this thread.
+        Arena_tcp = New TcpClient
 
         ' Any exception in the loop falls to this Catch, which closes the connection and lets the
         ' thread end. That covers a failed read, a forced close and a parse error. The room then
         ' receives nothing until Recive_Start starts a new thread.
         Try
+            Arena_tcp.Connect(Arena_Messagesever, Arena_Messageport)
             Dim ns As NetworkStream = Arena_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The format string ends with a space, which is one byte in UTF-8. Overwriting that
@@ -261,9 +262,10 @@ Public Class Receives
         ' The request names StadingA_thread, and its trailing space becomes the NUL terminator
         ' below.
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingA_thread)
-        StadingA_tcp = New TcpClient(StadingA_Messagesever, StadingA_Messageport)
+        StadingA_tcp = New TcpClient
 
         Try
+            StadingA_tcp.Connect(StadingA_Messagesever, StadingA_Messageport)
             Dim ns As NetworkStream = StadingA_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' Replaces the final space byte with 0 so the request ends with a NUL terminator.
@@ -394,9 +396,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingB_thread)
-        StadingB_tcp = New TcpClient(StadingB_Messagesever, StadingB_Messageport)
+        StadingB_tcp = New TcpClient
 
         Try
+            StadingB_tcp.Connect(StadingB_Messagesever, StadingB_Messageport)
             Dim ns As NetworkStream = StadingB_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The last byte is the format's trailing space and becomes the NUL terminator.
@@ -518,9 +521,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingC_thread)
-        StadingC_tcp = New TcpClient(StadingC_Messagesever, StadingC_Messageport)
+        StadingC_tcp = New TcpClient
 
         Try
+            StadingC_tcp.Connect(StadingC_Messagesever, StadingC_Messageport)
             Dim ns As NetworkStream = StadingC_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator of the request.
@@ -645,9 +649,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingD_thread)
-        StadingD_tcp = New TcpClient(StadingD_Messagesever, StadingD_Messageport)
+        StadingD_tcp = New TcpClient
 
         Try
+            StadingD_tcp.Connect(StadingD_Messagesever, StadingD_Messageport)
             Dim ns As NetworkStream = StadingD_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
@@ -765,9 +770,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingE_thread)
-        StadingE_tcp = New TcpClient(StadingE_Messagesever, StadingE_Messageport)
+        StadingE_tcp = New TcpClient
 
         Try
+            StadingE_tcp.Connect(StadingE_Messagesever, StadingE_Messageport)
             Dim ns As NetworkStream = StadingE_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
@@ -885,9 +891,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingF_thread)
-        StadingF_tcp = New TcpClient(StadingF_Messagesever, StadingF_Messageport)
+        StadingF_tcp = New TcpClient
 
         Try
+            StadingF_tcp.Connect(StadingF_Messagesever, StadingF_Messageport)
             Dim ns As NetworkStream = StadingF_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
@@ -1005,9 +1012,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingG_thread)
-        StadingG_tcp = New TcpClient(StadingG_Messagesever, StadingG_Messageport)
+        StadingG_tcp = New TcpClient
 
         Try
+            StadingG_tcp.Connect(StadingG_Messagesever, StadingG_Messageport)
             Dim ns As NetworkStream = StadingG_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
@@ -1125,9 +1133,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingH_thread)
-        StadingH_tcp = New TcpClient(StadingH_Messagesever, StadingH_Messageport)
+        StadingH_tcp = New TcpClient
 
         Try
+            StadingH_tcp.Connect(StadingH_Messagesever, StadingH_Messageport)
             Dim ns As NetworkStream = StadingH_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
@@ -1245,9 +1254,10 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingI_thread)
-        StadingI_tcp = New TcpClient(StadingI_Messagesever, StadingI_Messageport)
+        StadingI_tcp = New TcpClient
 
         Try
+            StadingI_tcp.Connect(StadingI_Messagesever, StadingI_Messageport)
             Dim ns As NetworkStream = StadingI_tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.

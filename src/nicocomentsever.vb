@@ -389,9 +389,7 @@ Public Class nicocomentsever
                 Case "立ち見E列"
                     em = em - 5
                     ethreadid = ThreadId - 5
-                ' This case label uses a full-width "Ｆ". Select Case compares strings exactly, so
-                ' a seat name with an ordinary "F" does not match here and falls to Case Else.
-                Case "立ち見Ｆ列"
+                Case "立ち見F列"
                     em = em - 6
                     ethreadid = ThreadId - 6
                 Case "立ち見G列"
@@ -574,7 +572,7 @@ Public Class nicocomentsever
                     ethreadid = ThreadId - 4
                 Case "立ち見E列"
                     ethreadid = ThreadId - 5
-                Case "立ち見Ｆ列"
+                Case "立ち見F列"
                     ethreadid = ThreadId - 6
                 Case "立ち見G列"
                     ethreadid = ThreadId - 7
