@@ -363,16 +363,6 @@ Partial Public Class Form1
 
         nusi = False
         Button1.Text = "接続"
-        Button53.Enabled = False
-        Button54.Enabled = False
-        Button55.Enabled = False
-        Button56.Enabled = False
-        Button15.Enabled = False
-        Button70.Enabled = False
-        Button72.Enabled = False
-        Button73.Enabled = False
-        Button74.Enabled = False
-        Button75.Enabled = False
         NwaystadingArena.Close()
         NwayStandingA.Close()
         NwayStandingB.Close()
@@ -384,6 +374,16 @@ Partial Public Class Form1
         NwayStandingH.Close()
         NwayStandingI.Close()
         Nwayallcomment.Close()
+        Button53.Enabled = False
+        Button54.Enabled = False
+        Button55.Enabled = False
+        Button56.Enabled = False
+        Button15.Enabled = False
+        Button70.Enabled = False
+        Button72.Enabled = False
+        Button73.Enabled = False
+        Button74.Enabled = False
+        Button75.Enabled = False
         ' Clearing restart lets the next connection request history normally.
         restart = False
     End Sub

@@ -67,7 +67,7 @@ Public Class NwayStandingA
         tbl.Columns.Add("ID&NAME")
         tbl.Columns.Add("TIME")
         tbl.Columns.Add("color")
-        tbl.Columns.Add("ID")
+        tbl.Columns.Add("pre") ' not "ID": Mono binds one column per name, case-insensitively, and "id" follows
 
         col = New DataColumn
         col.DataType = System.Type.GetType("System.Boolean")

@@ -204,10 +204,10 @@ Public Class NwayStandingI
                 vpos = Convert.ToInt32(elmChat.Attributes("no").Value)
             End If
             msg = elmChat.InnerText
-            user_id = elmChat.Attributes.Item("user_id").Value
+            user_id = elmChat.Attributes("user_id").Value
             time = 0
-            If elmChat.Attributes.Item("vpos") IsNot Nothing Then
-                time = elmChat.Attributes.Item("vpos").Value
+            If elmChat.Attributes("vpos") IsNot Nothing Then
+                time = elmChat.Attributes("vpos").Value
             End If
             ' szRoomLabel becomes the display text (stored name or id), while no keeps the raw id
             ' for the ano column.
@@ -234,8 +234,8 @@ Public Class NwayStandingI
             If elmChat.Attributes("mail") IsNot Nothing Then
                 mail = elmChat.Attributes("mail").Value
             End If
-            If elmChat.Attributes.Item("premium") IsNot Nothing Then
-                premium = elmChat.Attributes.Item("premium").Value
+            If elmChat.Attributes("premium") IsNot Nothing Then
+                premium = elmChat.Attributes("premium").Value
             Else
                 ' premium is a String. The comparisons below convert it to a number, so a
                 ' non-numeric value throws and the whole comment is dropped by the Catch.
@@ -534,7 +534,7 @@ Public Class NwayStandingI
                     xdoc.XmlResolver = Nothing
                     xdoc.LoadXml(str)
                     Dim xml As System.Xml.XmlNode = xdoc.Item("response_ngword")
-                    If xml.Attributes.Item("status").Value = "ok" Then
+                    If xml.Attributes("status").Value = "ok" Then
 
                     End If
                 End Using

@@ -123,7 +123,7 @@ Public Class Nwayallcomment
         tbl.Columns.Add("ID&NAME")
         tbl.Columns.Add("TIME")
         tbl.Columns.Add("color")
-        tbl.Columns.Add("ID")
+        tbl.Columns.Add("pre") ' not "ID": Mono binds one column per name, case-insensitively, and "id" follows
 
         Column1 = New DataColumn()
 

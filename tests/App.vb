@@ -12,11 +12,15 @@ Public Module App
         Get
             SyncLock GetType(App)
                 If started Is Nothing Then
-                    Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                    Dim form As Form1 = forms.GetType().GetProperty("Form1").GetValue(forms)
+                    ' My.Forms is per thread, so the default Form1 is taken on the window's thread, as the seat windows reach it there.
+                    Dim form As Form1 = Nothing
                     Dim shown As New ManualResetEvent(False)
-                    AddHandler form.Shown, Sub() shown.Set()
-                    Dim ui As New Thread(Sub() Application.Run(form))
+                    Dim ui As New Thread(Sub()
+                                             Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                                             form = forms.GetType().GetProperty("Form1").GetValue(forms)
+                                             AddHandler form.Shown, Sub() shown.Set()
+                                             Application.Run(form)
+                                         End Sub)
                     ui.IsBackground = True
                     ui.SetApartmentState(ApartmentState.STA)
                     ui.Start()
@@ -30,8 +34,10 @@ Public Module App
 
     ''' <summary>Runs code on the window's thread.</summary>
     Public Function ProgramFolder() As String
-        Dim my = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return my.Info.DirectoryPath
+        Return Ui(Function()
+                      Dim my = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                      Return CStr(my.Info.DirectoryPath)
+                  End Function)
     End Function
 
     Public Function Ui(Of T)(f As Func(Of T)) As T

@@ -1,0 +1,78 @@
+Imports System.Reflection
+Imports WindowsApplication1
+
+<Collection("Form1")>
+Public Class SeatTests
+    ''' <summary>Sets the rooms of lvN as Form1's connect does (getstadingadd from the seat the site gave: F) and enables the seat buttons as the watch page's level 229 does.</summary>
+    Private Sub Connect(n As Integer)
+        Dim slot = n Mod 50
+        Dim m = GetType(Form1).Assembly.GetType("WindowsApplication1.Module1")
+        m.GetField("LIVEID").SetValue(Nothing, "lv" & n)
+        m.GetField("MessageServerAddress").SetValue(Nothing, "msg10" & ((slot + 6) \ 10 + 1) & ".live.nicovideo.jp")
+        m.GetField("MessageServerPort").SetValue(Nothing, 2805 + slot + 6)
+        m.GetField("ThreadId").SetValue(Nothing, CStr(1000000000L + n * 10L + 6))
+        m.GetMethod("getstadingadd").Invoke(Nothing, {"立ち見F列", m.GetField("MessageServerAddress").GetValue(Nothing), 2805 + slot + 6, "", "co1"})
+        GetType(Form1).GetField("provider_type", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(App.Main, "community")
+        CallForm("tamihantei", 229)
+    End Sub
+
+    Private Sub Post(n As Integer, room As Integer, text As String)
+        Call New Net.WebClient().DownloadString("http://nway.stub/post?lv=" & n & "&room=" & room & "&user=" & (500 + room) & "&text=" & text)
+    End Sub
+
+    Private Function Rows(formName As String, grid As String) As String
+        Return Ui(Function()
+                      Dim f = Application.OpenForms(formName)
+                      If f Is Nothing Then Return ""
+                      Dim g As DataGridView = f.GetType().GetProperty(grid, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(f)
+                      Return String.Join("|", g.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & ":" & r.Cells(1).Value))
+                  End Function)
+    End Function
+
+    <Fact>
+    Public Sub SeatWindowsListTheirOwnRoom()
+        Dim f = App.Main
+        Connect(41)
+        Ui(Sub()
+               f.Button4.PerformClick()
+               f.Button72.PerformClick()
+               f.Button73.PerformClick()
+               f.Button74.PerformClick()
+               f.Button75.PerformClick()
+           End Sub)
+        Threading.Thread.Sleep(1500)
+        For k = 6 To 9
+            Post(41, k, "room" & k)
+        Next
+        Dim names = {"NwayStandingF", "NwayStandingG", "NwayStandingH", "NwayStandingI"}
+        For k = 6 To 9
+            Dim name = names(k - 6), text = "room" & k
+            Assert.True(WaitFor(Function() Rows(name, "DataGridView1").Contains(text)), name & ": " & Rows(name, "DataGridView1"))
+            Assert.Equal(1, Rows(name, "DataGridView1").Split("|"c).Length)
+        Next
+        Ui(Sub() Application.OpenForms("NwayStandingG").Close())
+        Assert.True(Ui(Function() f.Button73.Enabled))
+        CallForm("disconnectsyori")
+        Assert.Null(Ui(Function() Application.OpenForms("NwayStandingF")))
+        Assert.False(Ui(Function() f.Button72.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub AllSeatsWindowListsEveryRoomWithPrefixes()
+        Dim f = App.Main
+        Connect(43)
+        Ui(Sub()
+               f.Button4.PerformClick()
+               f.Button71.PerformClick()
+           End Sub)
+        Threading.Thread.Sleep(1500)
+        Post(43, 1, "inA")
+        Post(43, 2, "inB")
+        Dim all = Function() Rows("Nwayallcomment", "Total_DataGridView")
+        Assert.True(WaitFor(Function() all().Contains(":inA") AndAlso all().Contains(":inB")), all())
+        Assert.Matches("(^|\|)A\d+:inA", all())
+        Assert.Matches("(^|\|)B\d+:inB", all())
+        Assert.True(WaitFor(Function() Ui(Function() CType(Application.OpenForms("Nwayallcomment").Controls.Find("Total_DataGridView", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) r.DefaultCellStyle.ForeColor = Drawing.Color.Green))), "room B rows are coloured")
+        CallForm("disconnectsyori")
+    End Sub
+End Class
