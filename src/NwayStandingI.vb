@@ -135,15 +135,16 @@ Public Class NwayStandingI
     Private Sub Startrecivechat()
         Try
             Dim Encode As Encoding = Encoding.UTF8
-            Using Connect As New TcpClient(StadingF_Messagesever, StadingF_Messageport)
+            Using Connect As New TcpClient(StadingI_Messagesever, StadingI_Messageport)
                 Using Response As NetworkStream = Connect.GetStream
                     ' The message server reads null-terminated messages. The trailing space is a
                     ' placeholder: it is one byte in UTF-8, so overwriting the last byte with 0
                     ' turns it into the terminator.
-                    Dim PostData = $"<thread thread=""{StadingF_thread}"" version=""20061206"" res_from=""{-10}"" /> "
+                    Dim PostData = $"<thread thread=""{StadingI_thread}"" version=""20061206"" res_from=""{-10}"" /> "
                     Dim query() As Byte = Encoding.UTF8.GetBytes(PostData)
                     query(query.Length - 1) = 0
                     Response.Write(query, 0, query.Length)
+                    Dim sala As String = ""
                     Do
                         Dim rbuff(4095) As Byte
                         Dim cnt As Integer = Response.Read(rbuff, 0, rbuff.Length)
@@ -152,7 +153,6 @@ Public Class NwayStandingI
                         ' The whole 4096-byte buffer is decoded. Unused zero bytes past cnt become
                         ' null chars, which the split below drops as empty entries.
                         Dim res As String = Encode.GetString(rbuff)
-                        Dim sala As String = ""
                         res = sala + res
                         sala = ""
                         ' Each null char ends one server message.
@@ -204,10 +204,10 @@ Public Class NwayStandingI
                 vpos = Convert.ToInt32(elmChat.Attributes("no").Value)
             End If
             msg = elmChat.InnerText
-            user_id = elmChat.Attributes.Item("user_id").Value
+            user_id = elmChat.Attributes("user_id").Value
             time = 0
-            If elmChat.Attributes.Item("vpos") IsNot Nothing Then
-                time = elmChat.Attributes.Item("vpos").Value
+            If elmChat.Attributes("vpos") IsNot Nothing Then
+                time = elmChat.Attributes("vpos").Value
             End If
             ' szRoomLabel becomes the display text (stored name or id), while no keeps the raw id
             ' for the ano column.
@@ -234,8 +234,8 @@ Public Class NwayStandingI
             If elmChat.Attributes("mail") IsNot Nothing Then
                 mail = elmChat.Attributes("mail").Value
             End If
-            If elmChat.Attributes.Item("premium") IsNot Nothing Then
-                premium = elmChat.Attributes.Item("premium").Value
+            If elmChat.Attributes("premium") IsNot Nothing Then
+                premium = elmChat.Attributes("premium").Value
             Else
                 ' premium is a String. The comparisons below convert it to a number, so a
                 ' non-numeric value throws and the whole comment is dropped by the Catch.
@@ -297,7 +297,7 @@ Public Class NwayStandingI
 
     End Sub
 
-    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView1.RowsAdded
+    Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As Object) Handles DataGridView1.RowsAdded, DataGridView1.CellFormatting
 
         Try
             Dim index As Integer = e.RowIndex
@@ -344,11 +344,76 @@ Public Class NwayStandingI
 
 
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows   '選択した行のindexを取得
+            datagridindex = r.Index
+        Next
+        Dim cmin As Integer
+        cmin = datagridindex
+        If cmin < 0 Then Exit Sub       '行がなき場合に処理終了
+        Dim comment As String = DataGridView1.Rows(cmin).Cells(1).Value.ToString   '選択した行のコメントを取得
+        If IsNumeric(tbl.Rows(datagridindex).Item(6)) = True Then
+            IDから名前を取得.Visible = True
+            ユーザーページを開くToolStripMenuItem.Visible = True
+        Else
+            IDから名前を取得.Visible = False
+            ユーザーページを開くToolStripMenuItem.Visible = False
+        End If
+        NGユーザーに追加ToolStripMenuItem.Visible = nusi
+
+        If InStr(1, comment, "http://") >= 1 Then
+            URLを開くToolStripMenuItem.Visible = True
+        Else
+            URLを開くToolStripMenuItem.Visible = False
+        End If
 
     End Sub
 
     Private Sub 名前をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        Form2.Text = "名前をつける"
+        Dim i As Integer
+        Dim x As String
+        Dim name As String
+        Dim id As String
+        i = datagridindex
+        Dim ismsg As String
+        i = Me.DataGridView1.CurrentRow.Index
 
+        id = DataGridView1.Rows(i).Cells(6).Value.ToString
+        name = DataGridView1.Rows(i).Cells(2).Value.ToString
+        x = DataGridView1.Rows(i).Cells(1).Value.ToString
+        If name <> "" Then
+            Form2.TextBox1.Text = name
+        End If
+        If InStr(1, x, "＠") > 0 Then
+            Form2.TextBox1.Text = Mid$(x, InStr(1, x, "＠") + 1, Len(x))
+        End If
+        If InStr(1, x, "@") > 0 Then
+            Form2.TextBox1.Text = Mid$(x, InStr(1, x, "@") + 1, Len(x))
+        End If
+        Form2.TextBox1.TabIndex = 0 '初始設定(連続名前入れ用)
+        Form2.TextBox1.Focus()
+        Form2.ShowDialog()
+        ismsg = Form2.TextBox1.Text
+        Form2.TextBox1.Text = ""
+        If ismsg = "" Then Exit Sub
+        If ismsg = "/delete/" Then
+
+            Sqlclass.cmd.CommandText = String.Format("DELETE FROM kote WHERE id = '{0}'", Replace(id, "'", "''"))
+            Sqlclass.cmd.ExecuteNonQuery()
+            deleteuser(id)
+        Else
+
+
+            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
+            Dim s As String
+
+
+            Dim iro As Color
+            iro = DataGridView1.Rows(i).DefaultCellStyle.BackColor
+            s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
+            giveaname(id, ismsg)
+            Call Sqlclass.KOTEINSERT(id, ismsg, s)
+        End If
     End Sub
 
     Private Sub deleteuser(ByVal id As String)
@@ -374,7 +439,41 @@ Public Class NwayStandingI
     End Sub
 
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        Dim i As Integer
+        With DataGridView1
+            i = datagridindex
 
+            Dim id As String = DataGridView1.Rows(i).Cells(6).Value.ToString
+            Dim name As String = DataGridView1.Rows(i).Cells(2).Value.ToString
+
+
+            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
+
+            i = Me.DataGridView1.CurrentRow.Index
+            Dim sccd As New ColorDialog
+            Dim bk As Color
+            sccd.Reset()
+            bk = DataGridView1.Rows(i).DefaultCellStyle.BackColor
+            sccd.Color = bk
+            sccd.FullOpen = True
+            If sccd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                Dim iro As Color
+                iro = sccd.Color
+                DataGridView1.Rows(i).DefaultCellStyle.BackColor = iro
+                Dim s As String
+                s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
+                '色をデータベースに書き込む 
+                Sqlclass.colorinsert(id, name, s)
+                givenameid = id
+                givecolor2 = iro
+                givecolorrgb = s
+                DataGridView1.CurrentCell = Nothing
+                Call givecolor(id, iro, s)
+            Else
+                DataGridView1.Rows(i).DefaultCellStyle.BackColor = bk
+            End If
+        End With
+        DataGridView1.CurrentCell = Nothing
     End Sub
 
     Private Sub givecolor(ByVal id As String, ByVal color As Color, ByVal colorrgb As String)
@@ -432,7 +531,27 @@ Public Class NwayStandingI
     End Sub
 
     Private Sub IDから名前を取得_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDから名前を取得.Click
+        Dim name As String
+        Dim i As Integer
+        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows
+            i = r.Index
+        Next
+        i = Me.DataGridView1.CurrentRow.Index
+        With DataGridView1
+            name = getuser(.Rows(i).Cells(6).Value.ToString)
+            If name = "" Then Exit Sub
+            .Rows(i).Cells(2).Value = name
+            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
 
+            Dim iro As Color
+            Dim s As String
+            iro = .Rows(i).DefaultCellStyle.BackColor
+            s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
+            givenameid = .Rows(i).Cells(6).Value.ToString
+            givenamename = name
+            giveaname(givenameid, name)
+            Call Sqlclass.KOTEINSERT(.Rows(i).Cells(6).Value, name, s)
+        End With
     End Sub
     Private Function getuser(ByVal userid As String) As String
         Dim url As String = "http://ext.nicovideo.jp/thumb_user/" & userid & "/friend"
@@ -534,7 +653,7 @@ Public Class NwayStandingI
                     xdoc.XmlResolver = Nothing
                     xdoc.LoadXml(str)
                     Dim xml As System.Xml.XmlNode = xdoc.Item("response_ngword")
-                    If xml.Attributes.Item("status").Value = "ok" Then
+                    If xml.Attributes("status").Value = "ok" Then
 
                     End If
                 End Using
@@ -547,7 +666,59 @@ Public Class NwayStandingI
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If NowcastUser.Visible = True Then
+            NowcastUser.Close()
+        End If
+        Dim i As Integer
+        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows
+            i = r.Index
+        Next
+        i = Me.DataGridView1.CurrentRow.Index
+        Dim userid As String = DataGridView1.Rows(i).Cells(6).Value.ToString
+        Dim tb As New DataTable
+        Dim col As DataColumn
+        col = New DataColumn
+        col.DataType = System.Type.GetType("System.Int32")
+        col.ColumnName = "No"
+        col.AutoIncrement = False
+        col.Caption = "No"
+        col.ReadOnly = True
+        col.Unique = False
+        tb.Columns.Add(col)
+        tb.Columns.Add("Message")
 
+
+        For a As Integer = 0 To tbl.Rows.Count - 1
+            If tbl.Rows(a)(6).ToString = userid Then
+                tb.Rows.Add(tbl.Rows(a)(0), tbl.Rows(a)(1))
+            End If
+        Next
+        Dim changeurl As String
+        Dim req As HttpWebRequest
+        changeurl = "http://www.nicovideo.jp/user/" & userid & "/friend"
+        req = CType(HttpWebRequest.Create(changeurl), HttpWebRequest)
+        req.CookieContainer = Module1.cookies
+        Try
+            Dim s As String
+            Using res As HttpWebResponse = CType(req.GetResponse(), HttpWebResponse)
+                Using sr As New IO.StreamReader(res.GetResponseStream())
+                    s = sr.ReadToEnd()
+                End Using
+            End Using
+
+            Dim imgurl As String
+            imgurl = Mid$(s, InStr(1, s, "http://usericon.nimg.jp/usericon/"), Len(s))
+            imgurl = Mid$(imgurl, 1, InStr(1, imgurl, """") - 1)
+            NowcastUser.PictureBox1.Load(imgurl)
+        Catch
+        End Try
+        NowcastUser.Label3.Text = userid
+        NowcastUser.Label4.Text = Sqlclass.coteselect(userid)
+        NowcastUser.Label6.Text = tb.Rows.Count
+        NowcastUser.Label7.Text = "立ち見I"
+        NowcastUser.DataGridView1.AutoGenerateColumns = True
+        NowcastUser.DataGridView1.DataSource = tb
+        NowcastUser.Show()
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
