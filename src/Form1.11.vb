@@ -319,12 +319,12 @@ Partial Public Class Form1
         End If
     End Sub
     '再生時再生済みに固定
-    Private Sub メインToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub メインToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles メインToolStripMenuItem.Click
 
 
         ' sm holds the video id from the last clicked comment. The cell is marked played whatever
         ' the request returns.
-        mastercoment(LIVEID, "", sm, cookies)
+        mastercoment(LIVEID, "", "/play " + sm, cookies)
         Dim index As Integer
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
             index = dr.Index
@@ -333,7 +333,7 @@ Partial Public Class Form1
         DataGridView1.Rows(index).Cells(3).Value = "再生済"
     End Sub
 
-    Private Sub メイン音のみToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub メイン音のみToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles メイン音のみToolStripMenuItem.Click
 
         ' The "/playsound " prefix plays sound only. The " sub" suffix on the other items targets
         ' the sub player.
@@ -346,7 +346,7 @@ Partial Public Class Form1
         DataGridView1.Rows(index).Cells(3).Value = "再生済"
     End Sub
 
-    Private Sub サブToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub サブToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles サブToolStripMenuItem.Click
 
         mastercoment(LIVEID, "", "/play " + sm + " sub", cookies)
         Dim index As Integer
@@ -357,7 +357,7 @@ Partial Public Class Form1
         DataGridView1.Rows(index).Cells(3).Value = "再生済"
     End Sub
 
-    Private Sub サブ音のみToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub サブ音のみToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles サブ音のみToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/playsound " + sm + " sub", cookies)
         Dim index As Integer
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows

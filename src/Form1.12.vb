@@ -78,12 +78,12 @@ Partial Public Class Form1
     End Function
 
 
-    Private Sub デフォルトに戻すToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub デフォルトに戻すToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles デフォルトに戻すToolStripMenuItem.Click
         DataGridView1.RowsDefaultCellStyle.Font = New System.Drawing.Font("MS UI Gothic", 11)
         DataGridView1.RowTemplate.Height = 21
     End Sub
 
-    Private Sub 設定ダイアログToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub 設定ダイアログToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 設定ダイアログToolStripMenuItem.Click
 
         Dim g As New FontDialog
         g.Font = DataGridView1.RowsDefaultCellStyle.Font

@@ -615,84 +615,84 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Choice A sends index 0, running up to I, which sends 8. Items(10) is picked by position, so
+    ''' Choice A sends index 0, running up to I, which sends 8. Items(14) (アンケートに答える) is picked by position, so
     ''' adding or removing entries above it in ContextMenuStrip1 changes which item gets hidden.
     ''' </summary>
-    Private Sub AToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AToolStripMenuItem.Click
         ankekaitou(LIVEID, "0", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub BToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BToolStripMenuItem.Click
         ankekaitou(LIVEID, "1", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub CToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CToolStripMenuItem.Click
         ankekaitou(LIVEID, "2", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub DToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DToolStripMenuItem.Click
         ankekaitou(LIVEID, "3", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub EToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EToolStripMenuItem.Click
         ankekaitou(LIVEID, "4", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub FToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FToolStripMenuItem.Click
         ankekaitou(LIVEID, "5", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub GToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GToolStripMenuItem.Click
         ankekaitou(LIVEID, "6", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub HToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HToolStripMenuItem.Click
         ankekaitou(LIVEID, "7", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False
         DToolStripMenuItem.Visible = False
     End Sub
 
-    Private Sub IToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub IToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IToolStripMenuItem.Click
         ankekaitou(LIVEID, "8", cookies)
-        ContextMenuStrip1.Items(10).Visible = False
+        ContextMenuStrip1.Items(14).Visible = False
         AToolStripMenuItem.Visible = False
         BToolStripMenuItem.Visible = False
         CToolStripMenuItem.Visible = False

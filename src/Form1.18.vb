@@ -520,7 +520,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
         ' Fetching runs on its own thread so that the socket and HTTP calls do not block the form.
         Dim kakoth As New System.Threading.Thread(AddressOf kakokome)
         kakoth.Start()

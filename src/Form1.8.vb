@@ -540,6 +540,11 @@ hatuu:
             If (nusi = True And InStr(comen, "/vote start") And prepre = 3) Then
                 ankestart = True
             End If
+            ' A viewer gets アンケートに答える with one item (A-I) per answer of "/vote start Q A1 A2 ...".
+            If (nusi = False And InStr(comen, "/vote start") And prepre = 3) Then
+                ContextMenuStrip1.Items(14).Visible = True
+                For k = 0 To 8 : アンケートに答えるToolStripMenuItem.DropDownItems(k).Visible = k < UBound(Split(comen, " ")) - 2 : Next
+            End If
             If (nusi = True And InStr(comen, "/vote showresult per  ") And ankestart = True And prepre = 3) Then
                 Ankekekka(comen)
             End If

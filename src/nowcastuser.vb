@@ -102,6 +102,30 @@ Public Class NowcastUser
                 MessageAddress = StadingC_Messagesever
                 Messageport = StadingC_Messageport
                 threadno = StadingC_thread
+            ElseIf hantei = "立ち見D" Then
+                MessageAddress = StadingD_Messagesever
+                Messageport = StadingD_Messageport
+                threadno = StadingD_thread
+            ElseIf hantei = "立ち見E" Then
+                MessageAddress = StadingE_Messagesever
+                Messageport = StadingE_Messageport
+                threadno = StadingE_thread
+            ElseIf hantei = "立ち見F" Then
+                MessageAddress = StadingF_Messagesever
+                Messageport = StadingF_Messageport
+                threadno = StadingF_thread
+            ElseIf hantei = "立ち見G" Then
+                MessageAddress = StadingG_Messagesever
+                Messageport = StadingG_Messageport
+                threadno = StadingG_thread
+            ElseIf hantei = "立ち見H" Then
+                MessageAddress = StadingH_Messagesever
+                Messageport = StadingH_Messageport
+                threadno = StadingH_thread
+            ElseIf hantei = "立ち見I" Then
+                MessageAddress = StadingI_Messagesever
+                Messageport = StadingI_Messageport
+                threadno = StadingI_thread
             End If
             Dim enc As Encoding = System.Text.Encoding.UTF8
             Using client As New TcpClient(MessageAddress, Messageport)

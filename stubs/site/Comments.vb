@@ -26,6 +26,7 @@ Public Class Chat
     Public Name As String
     Public Locale As String
     Public Anonymity As Boolean
+    Public Score As String
 
     Public Function ToXml() As String
         Dim sb As New StringBuilder()
@@ -35,6 +36,7 @@ Public Class Chat
         If Anonymity Then sb.Append(" anonymity=""1""")
         If Not String.IsNullOrEmpty(Name) Then sb.Append(" name=""").Append(Esc(Name)).Append("""")
         If Not String.IsNullOrEmpty(Locale) Then sb.Append(" locale=""").Append(Esc(Locale)).Append("""")
+        If Not String.IsNullOrEmpty(Score) Then sb.Append(" score=""").Append(Esc(Score)).Append("""")
         sb.Append(">").Append(Esc(Text)).Append("</chat>")
         Return sb.ToString()
     End Function

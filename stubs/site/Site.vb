@@ -17,7 +17,7 @@
 '
 ' Run: mono bin/Debug/net48/NwaySite.exe [proxy-port]  (or start.sh / stop.sh), then the program
 ' with http_proxy=http://127.0.0.1:8280. Control (through the proxy, or straight to the port):
-'   GET http://nway.stub/post?thread=T&user=U&text=...&premium=0&mail=&name=
+'   GET http://nway.stub/post?thread=T&user=U&text=...&premium=0&mail=&name=&score=S (NG-share score)
 '   GET http://nway.stub/post?lv=N[&room=k]&user=U&text=...     (room k: 0 arena, 1 = A ... 9 = I)
 '   GET http://nway.stub/end?lv=N        /disconnect (premium 2) to arena and rooms; lvN is ended
 '   GET http://nway.stub/alert?lv=N      "N,coK,owner" on the alert thread (getalertinfo)
@@ -158,9 +158,9 @@ Public Module Site
     End Function
 
     ''' <summary>Control: a comment from another user (or the system) into thread t.</summary>
-    Public Function ControlPost(t As Long, user As String, text As String, premium As String, mail As String, name As String) As Chat
+    Public Function ControlPost(t As Long, user As String, text As String, premium As String, mail As String, name As String, Optional score As String = Nothing) As Chat
         Dim c As New Chat With {.UserId = If(String.IsNullOrEmpty(user), "2001", user), .Text = If(text, ""),
-                                .Premium = If(String.IsNullOrEmpty(premium), "0", premium), .Mail = If(mail, ""), .Name = name}
+                                .Premium = If(String.IsNullOrEmpty(premium), "0", premium), .Mail = If(mail, ""), .Name = name, .Score = score}
         Dim b As Broadcast = Nothing
         SyncLock Gate
             ThreadOwner.TryGetValue(t, b)
