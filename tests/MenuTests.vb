@@ -1,0 +1,105 @@
+Imports System.Reflection
+Imports WindowsApplication1
+
+''' <summary>Grid menu and 過去ログ jobs of issues 6 and 9, against stand-in broadcasts.</summary>
+<Collection("Form1")>
+Public Class MenuTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Ui(Function() App.Main.Button1.Text) = "切断" Then Ui(Sub() App.Main.Button1.PerformClick())
+    End Sub
+
+    Private Shared Function Stub(path As String) As String
+        Return New Net.WebClient() With {.Encoding = Text.Encoding.UTF8}.DownloadString("http://nway.stub" & path)
+    End Function
+
+    Private Shared Sub Connect(lv As String)
+        GetType(Form1).GetField("ticket", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(App.Main, "")
+        Ui(Sub()
+               App.Main.TextBox1.Text = lv
+               App.Main.Button1.PerformClick()
+           End Sub)
+        Assert.True(WaitFor(Function() Field("ticket") <> ""), "no thread reply")
+    End Sub
+
+    Private Shared Function RowOf(text As String) As Integer
+        Return Ui(Function() App.Main.DataGridView1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CStr(r.Cells(1).Value) = text).Select(Function(r) r.Index).DefaultIfEmpty(-1).First())
+    End Function
+
+    <Fact>
+    Public Sub StrongScoreCommentIsHiddenWith強()
+        Connect("lv2240")
+        Ui(Sub() App.Main.ComboBox11.Text = "強")
+        Stub("/post?lv=2240&user=561&score=-12000&text=score-strong")
+        Stub("/post?lv=2240&user=562&text=score-none")
+        Assert.True(WaitFor(Function() RowOf("score-none") >= 0))
+        Assert.Equal(-1, RowOf("score-strong"))
+        Ui(Sub() App.Main.ComboBox11.Text = "無")
+    End Sub
+
+    <Fact>
+    Public Sub MainPlayPostsPlayOfTheClickedVideo()
+        Connect("lv2241")
+        Stub("/post?lv=2241&user=563&text=" & Uri.EscapeDataString("見て sm9"))
+        Assert.True(WaitFor(Function() RowOf("見て sm9") >= 0))
+        Ui(Sub()
+               Dim g = App.Main.DataGridView1, i = RowOf("見て sm9")
+               g.ClearSelection()
+               g.Rows(i).Selected = True
+               g.CurrentCell = g.Rows(i).Cells(1)
+               GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(1, i)})
+               App.Main.メインToolStripMenuItem.PerformClick()
+           End Sub)
+        Assert.True(WaitFor(Function() Stub("/chats?thread=1000022410").Contains(">/play sm9<")))
+    End Sub
+
+    Private Shared Function Member(o As Object, name As String) As Object
+        Dim p = o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        If p IsNot Nothing Then Return p.GetValue(o)
+        Return o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o)
+    End Function
+
+    ''' <summary>Watches lv with the log on while two comments arrive, opens 過去ログ and right-clicks and loads its table.</summary>
+    Private Function LoggedAndOpened(lv As String) As Form
+        Ui(Sub() App.Main.logsavecheck.Checked = True)
+        Connect("lv" & lv)
+        Stub("/post?lv=" & lv & "&user=564&text=log-one")
+        Stub("/post?lv=" & lv & "&user=564&text=log-two")
+        Assert.True(WaitFor(Function() RowOf("log-two") >= 0))
+        Ui(Sub() App.Main.Button1.PerformClick())
+        Ui(Sub() App.Main.logsavecheck.Checked = False)
+        Ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(App.Main.Button17, {EventArgs.Empty}))
+        Dim o = DefaultForm("oldlogform")
+        Dim list As DataGridView = Member(o, "DataGridView1")
+        Ui(Sub()
+               Dim i = list.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).StartsWith("lv" & lv & "_")).Index
+               GetType(DataGridView).GetMethod("OnCellMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {New DataGridViewCellMouseEventArgs(0, i, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+               o.GetType().GetMethod("DataGridView1_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {list, EventArgs.Empty})
+           End Sub)
+        Dim worker As ComponentModel.BackgroundWorker = Member(o, "BackgroundWorker1")
+        Assert.True(WaitFor(Function() Ui(Function() Not worker.IsBusy AndAlso CType(Member(o, "tbl2"), DataTable).Rows.Count = 2)))
+        Return o
+    End Function
+
+    <Fact>
+    Public Sub CsvOutputWritesOneLinePerComment()
+        Dim o = LoggedAndOpened("2242")
+        Dim name = Ui(Function() CStr(CType(Member(o, "DataGridView1"), DataGridView).CurrentRow.Cells(0).Value))
+        Ui(Sub() CType(Member(o, "Button3"), Button).PerformClick())
+        Dim lines = IO.File.ReadAllLines("Commentlogcsv\" & name & ".csv")
+        Assert.Equal(2, lines.Length)
+        Assert.Contains("""log-one""", lines(0))
+        Ui(Sub() o.Close())
+    End Sub
+
+    <Fact>
+    Public Sub DeleteDropsTheLogTable()
+        Dim o = LoggedAndOpened("2244")
+        Dim list As DataGridView = Member(o, "DataGridView1")
+        ' 削除 removes the list row only after DROP TABLE succeeded.
+        Ui(Sub() CType(Member(o, "削除ToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+        Assert.False(Ui(Function() list.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value).StartsWith("lv2244_"))))
+        Ui(Sub() o.Close())
+    End Sub
+End Class
