@@ -7,14 +7,21 @@ Public Module Chats
         Return GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
     End Function
 
-    ''' <summary>Hands one chat line of a user to OnReceiveChat with the next comment number; returns that number.</summary>
-    Public Function Chat(user As String, text As String) As Integer
+    ''' <summary>Connects to the stand-in's broadcast lv (a viewer's by default) unless connected to it, has a user post a chat there and waits for its row; returns its number.</summary>
+    Public Function Chat(user As String, text As String, Optional lv As String = "lv2600") As Integer
         Dim f = App.Main
-        If ModuleField("start_time").GetValue(Nothing) Is Nothing Then ModuleField("start_time").SetValue(Nothing, Now.AddMinutes(-5).ToString())
-        Dim no = CInt(Field("ngcount2")) + 1
-        Dim unix = CLng((DateTime.UtcNow - New DateTime(1970, 1, 1)).TotalSeconds)
-        f.OnReceiveChat(String.Format("<chat thread=""1"" no=""{0}"" vpos=""100"" date=""{1}"" user_id=""{2}"" premium=""1"">{3}</chat>", no, unix, user, Security.SecurityElement.Escape(text)))
-        Return no
+        If Ui(Function() f.Button1.Text) = "切断" AndAlso ModuleField("LIVEID").GetValue(Nothing) <> lv Then Ui(Sub() f.Button1.PerformClick())
+        If Ui(Function() f.Button1.Text) <> "切断" Then
+            Ui(Sub()
+                   f.TextBox1.Text = lv
+                   f.Button1.PerformClick()
+               End Sub)
+            Assert.True(WaitFor(Function() CStr(Field("ticket")) <> ""), "no thread reply")
+        End If
+        Dim before = RowsOf(user).Count
+        Call New Net.WebClient().DownloadString("http://nway.stub/post?lv=" & lv.Substring(2) & "&user=" & user & "&text=" & Uri.EscapeDataString(text))
+        WaitFor(Function() RowsOf(user).Count > before, 5)
+        Return CInt(Ui(Function() f.DataGridView1.Rows(f.DataGridView1.RowCount - 1).Cells(0).Value))
     End Function
 
     ''' <summary>Grid rows of a user id (column 6).</summary>
@@ -102,6 +109,7 @@ Public Class GridTests
         Dim f = App.Main
         Ui(Sub() f.CheckBox9.Checked = True)
         Chat("505", "lv2468 見て")
+        Ui(Sub() f.Button1.PerformClick())
         Dim row = RowsOf("505").Last()
         Ui(Sub()
                f.DataGridView1.ClearSelection()

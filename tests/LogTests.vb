@@ -7,12 +7,13 @@ Public Class LogTests
     Private Sub LogBroadcast(lv As String, ParamArray comments() As String)
         Dim f = App.Main
         Ui(Sub() f.logsavecheck.Checked = True)
-        ModuleField("LIVEID").SetValue(Nothing, lv)
-        Ui(Sub() f.livepic(lv, ModuleField("cookies").GetValue(Nothing)))
         For Each c In comments
-            Chat("601", c)
+            Chat("601", c, lv)
         Next
-        Ui(Sub() f.logsavecheck.Checked = False)
+        Ui(Sub()
+               f.logsavecheck.Checked = False
+               f.Button1.PerformClick()
+           End Sub)
     End Sub
 
     Private Function Member(o As Object, name As String) As Object

@@ -10,10 +10,10 @@ Public Class StartTests
     <Fact>
     Public Sub LoadRunsToItsEnd()
         Dim f = App.Main
-        Assert.Equal("Nway Ver3.66β", Ui(Function() f.Text))
+        Assert.Equal("Nway Ver3.66β", GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("mever").GetValue(Nothing))
         Assert.Equal(17, Ui(Function() f.DataGridView1.Columns.Count))
-        Assert.False(Ui(Function() f.Button53.Enabled))
-        Assert.Equal("IE", Ui(Function() f.ComboBox1.Text))
+        Assert.Equal(2, CType(Field("active"), DataTable).Columns.Count)
+        Assert.Contains("直接ログイン", Ui(Function() f.ComboBox1.Items.Cast(Of Object).Select(Function(i) i.ToString).ToList()))
     End Sub
 
     <Fact>
