@@ -88,17 +88,17 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
 
         AxWindowsMediaPlayer1.Ctlcontrols.stop()
     End Sub
 
-    Private Sub TrackBar1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBar1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.Scroll
         Label18.Text = "vol=" & TrackBar1.Value
         AxWindowsMediaPlayer1.settings.volume = TrackBar1.Value
     End Sub
 
-    Private Sub TrackBar1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBar1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar1.ValueChanged
         Label18.Text = "vol=" & TrackBar1.Value
     End Sub
 

@@ -12,19 +12,19 @@ Imports System.Collections.Generic
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub CheckBox23_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox23_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox23.CheckedChanged
         cosanka = CheckBox23.Checked
     End Sub
 
-    Private Sub TextBox12_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox12_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox12.TextChanged
         sankamess = TextBox12.Text
     End Sub
 
-    Private Sub CheckBox24_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox24_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox24.CheckedChanged
         sijyou = CheckBox24.Checked
     End Sub
 
-    Private Sub CheckBox25_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox25_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox25.CheckedChanged
         ' Timer2 runs exactly while keep-alive is checked.
         If CheckBox25.Checked Then
             Timer2.Enabled = True
@@ -41,7 +41,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NumericUpDown4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown4.ValueChanged
         ' Seconds to milliseconds, e.g. 30 becomes 30000.
         keepalivetime = CInt(NumericUpDown4.Value * 1000)
     End Sub
@@ -59,7 +59,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub lestcomentCombo2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lestcomentCombo2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lestcomentCombo2.SelectedIndexChanged
         If lestcomentCombo2.SelectedIndex < 0 Then
             Exit Sub
         End If
@@ -75,30 +75,30 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub lestsoundCombo2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lestsoundCombo2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lestsoundCombo2.SelectedIndexChanged
         If lestsoundCombo2.SelectedIndex < 0 Then
             Exit Sub
         End If
         lestsoundtime2 = lestsoundCombo2.Text
     End Sub
 
-    Private Sub lestcomenttext2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lestcomenttext2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestcomenttext2.TextChanged
         lestcoment2 = lestcomenttext2.Text
     End Sub
 
-    Private Sub lestsoundfilepath2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lestsoundfilepath2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestsoundfilepath2.TextChanged
         soundfile2 = lestsoundfilepath2.Text
     End Sub
 
-    Private Sub lestcomentcheck2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lestcomentcheck2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestcomentcheck2.CheckedChanged
         lestcomflag2 = lestcomentcheck2.Checked
     End Sub
 
-    Private Sub lestsoundCheck2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lestsoundCheck2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestsoundCheck2.CheckedChanged
         lestsoundflag2 = lestsoundCheck2.Checked
     End Sub
 
-    Private Sub lestsoundopen2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lestsoundopen2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lestsoundopen2.Click
         Dim ofd As New OpenFileDialog()
         If wavepath = Nothing Then
             ofd.InitialDirectory = My.Application.Info.DirectoryPath
@@ -121,7 +121,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         ' Nothing is played until a file has been chosen. Player errors are swallowed.
         If wavepath2 = "" Then Exit Sub
         Try
@@ -133,7 +133,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
         AxWindowsMediaPlayer2.Ctlcontrols.stop()
     End Sub
 
@@ -141,12 +141,12 @@ Partial Public Class Form1
     ''' Dragging sets the player volume. ValueChanged only refreshes the label, so setting Value in
     ''' code leaves the volume as it was.
     ''' </summary>
-    Private Sub TrackBar3_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBar3_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar3.Scroll
         Label28.Text = "vol=" & (TrackBar3.Value)
         AxWindowsMediaPlayer2.settings.volume = TrackBar3.Value
     End Sub
 
-    Private Sub TrackBar3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBar3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar3.ValueChanged
         Label28.Text = "vol=" & (TrackBar3.Value)
     End Sub
 
@@ -326,7 +326,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button32_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button32.Click
         ' Any other combo text starts nothing.
         Select Case ComboBox6.Text
             Case "月読アイ"
@@ -515,29 +515,29 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub tamiyasutext_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tamiyasutext_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tamiyasutext.TextChanged
         tamiyasuvoiceroid_path = tamiyasutext.Text
     End Sub
 
-    Private Sub aitex_Textchanged()
+    Private Sub aitex_Textchanged() Handles aitext.TextChanged
         aivoiceroid_path = aitext.Text()
     End Sub
 
-    Private Sub TextBox16_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox16_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox16.TextChanged
         voiceroid_vrxpath = TextBox16.Text
         ' GetDirectoryName gives no trailing separator, e.g. "C:\tools\vrx.exe" gives "C:\tools".
         voiceroid_vrxini_pass = System.IO.Path.GetDirectoryName(voiceroid_vrxpath)
     End Sub
 
-    Private Sub user_voiceroid_check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub user_voiceroid_check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles user_voiceroid_check.CheckedChanged
         use_voiceroid = user_voiceroid_check.Checked
     End Sub
 
-    Private Sub auto_voiceroid_check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub auto_voiceroid_check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles auto_voiceroid_check.CheckedChanged
         voiceroid_auto = auto_voiceroid_check.Checked
     End Sub
 
-    Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox6_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox6.SelectedIndexChanged
         voiceroid_name = ComboBox6.Text
         ' Only the chosen voice's path box stays visible. Button31 relies on this to decide which
         ' path field receives the selected file.
@@ -561,7 +561,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
         Dim ofd As New OpenFileDialog()
         If voiceroid_vrxpath = Nothing Then
             ofd.InitialDirectory = My.Application.Info.DirectoryPath
@@ -580,7 +580,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button31.Click
         Dim ofd As New OpenFileDialog()
         Dim defaultpath As String
         defaultpath = Nothing
@@ -641,7 +641,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub Button41_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button41_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button41.Click
 
         ' The command goes through the shared field uneicome, which is set before the posting
         ' thread starts.
@@ -650,20 +650,20 @@ Partial Public Class Form1
         uneithre.Start()
     End Sub
 
-    Private Sub Button42_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button42_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button42.Click
 
         uneicome = "/stop sub"
         uneithre = New Threading.Thread(AddressOf postmastarcoment)
         uneithre.Start()
     End Sub
-    Private Sub Button43_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button43_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button43.Click
         '再生
         uneicome = "/play"
         uneithre = New Threading.Thread(AddressOf postmastarcoment)
         uneithre.Start()
     End Sub
 
-    Private Sub Button44_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button44_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button44.Click
         ' RadioButton1 sends the text as typed, and RadioButton2 wraps it as "/play <text> sub".
         ' With neither checked nothing is sent, but the box is still cleared.
         If RadioButton1.Checked = True Then
@@ -698,15 +698,15 @@ Partial Public Class Form1
     Private Sub __ankelabel(ByVal ankestring As System.Collections.Generic.List(Of String))
     End Sub
 
-    Private Sub TrackBa4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBa4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar4.ValueChanged
         exvollabel.Text = "vol=" & (TrackBar4.Value)
     End Sub
-    Private Sub TrackBar4_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TrackBar4_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar4.Scroll
         exvollabel.Text = "vol=" & (TrackBar4.Value)
         AxWindowsMediaPlayer3.settings.volume = TrackBar4.Value
     End Sub
 
-    Private Sub Button46_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button46_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button46.Click
         Dim ofd As New OpenFileDialog()
         If wavepath = Nothing Then
             ofd.InitialDirectory = My.Application.Info.DirectoryPath

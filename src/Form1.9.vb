@@ -104,6 +104,51 @@ Partial Public Class Form1
     End Sub
 
 
+    Private Sub Button51_Click(sender As Object, e As EventArgs) Handles Button51.Click
+        tamioperstart = True
+    End Sub
+
+    Private Sub Button52_Click(sender As Object, e As EventArgs) Handles Button52.Click
+        tamioperstart = False
+    End Sub
+
+    Private Sub CheckBox75_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox75.CheckedChanged
+        usetamiope = CheckBox75.Checked
+    End Sub
+
+    Private Sub ComboBox10_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox10.SelectedIndexChanged
+        tamiopevoiceloidindex = ComboBox10.SelectedIndex
+    End Sub
+
+    Private Sub CheckBox91_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox91.CheckedChanged
+        tamioresyouryakuflag = CheckBox91.Checked
+    End Sub
+
+    Private Sub NumericUpDown5_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown5.ValueChanged
+        tamioresyouryakuLength = NumericUpDown5.Value
+    End Sub
+
+    Private Sub TextBox28_TextChanged(sender As Object, e As EventArgs) Handles TextBox28.TextChanged
+        tamioresyouryakustring = TextBox28.Text
+    End Sub
+
+    Private Sub Button50_Click(sender As Object, e As EventArgs) Handles Button50.Click
+        Try
+            Shell(TextBox13.Text, AppWinStyle.NormalFocus)
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub Button49_Click(sender As Object, e As EventArgs) Handles Button49.Click
+        Dim ofd As New OpenFileDialog()
+        ofd.Filter = "民安オペレーター(TamiyasuOperator.exe)|TamiyasuOperator.exe"
+        ofd.RestoreDirectory = True
+        If ofd.ShowDialog() = DialogResult.OK Then
+            TextBox13.Text = ofd.FileName
+        End If
+    End Sub
+
     ''' <summary>
     ''' Maps a voice name to the prefix put before the text. An unknown name gives "", so the text
     ''' goes out with no prefix.

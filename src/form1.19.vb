@@ -190,32 +190,40 @@ Partial Public Class Form1
         AxWindowsMediaPlayer1.Ctlcontrols.play()
     End Sub
 
-    Private Sub lestcomenttext_TextChanged(sender As Object, e As EventArgs)
+    Private Sub lestcomenttext_TextChanged(sender As Object, e As EventArgs) Handles lestcomenttext.TextChanged
         lestcoment = lestcomenttext.Text
     End Sub
 
 
-    Private Sub lestsoundfilepath_TextChanged(sender As Object, e As EventArgs)
+    Private Sub lestsoundfilepath_TextChanged(sender As Object, e As EventArgs) Handles lestsoundfilepath.TextChanged
         soundfile = lestsoundfilepath.Text
     End Sub
 
-    Private Sub lestcomentcheck_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub lestcomentcheck_CheckedChanged(sender As Object, e As EventArgs) Handles lestcomentcheck.CheckedChanged
         lestcomflag = lestcomentcheck.Checked
     End Sub
 
-    Private Sub lestsoundCheck_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub lestsoundCheck_CheckedChanged(sender As Object, e As EventArgs) Handles lestsoundCheck.CheckedChanged
         lestsoundflag = lestsoundCheck.Checked
     End Sub
 
-    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub lestcomentCombo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lestcomentCombo.SelectedIndexChanged
+        lestcomenttime = lestcomentCombo.Text
+    End Sub
+
+    Private Sub lestsoundCombo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lestsoundCombo.SelectedIndexChanged
+        lestsoundtime = lestsoundCombo.Text
+    End Sub
+
+    Private Sub CheckBox3_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox3.CheckedChanged
         encyo = CheckBox3.Checked
     End Sub
 
-    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles TextBox2.TextChanged
         encyosc = TextBox2.Text
     End Sub
 
-    Private Sub TextBox3_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox3_TextChanged(sender As Object, e As EventArgs) Handles TextBox3.TextChanged
         encyomiss = TextBox3.Text
     End Sub
 
@@ -676,39 +684,39 @@ Partial Public Class Form1
         UNEIFUYO(0, idresult)
     End Sub
 
-    Private Sub CheckBox18_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox18_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox18.CheckedChanged
         kengen = CheckBox18.Checked
     End Sub
 
-    Private Sub TextBox9_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox9_TextChanged(sender As Object, e As EventArgs) Handles TextBox9.TextChanged
         uneikengentext = TextBox9.Text
     End Sub
 
-    Private Sub TextBox10_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox10_TextChanged(sender As Object, e As EventArgs) Handles TextBox10.TextChanged
         bspkengentext = TextBox10.Text
     End Sub
 
-    Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         bspkengecolor = ComboBox3.Text
     End Sub
 
-    Private Sub CheckBox19_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox19_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox19.CheckedChanged
         uneikengencmd = CheckBox19.Checked
     End Sub
 
-    Private Sub CheckBox20_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox20_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox20.CheckedChanged
         brocheck = CheckBox20.Checked
     End Sub
 
-    Private Sub CheckBox21_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox21_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox21.CheckedChanged
         bouyomicancel = CheckBox21.Checked
     End Sub
 
-    Private Sub TextBox11_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox11_TextChanged(sender As Object, e As EventArgs) Handles TextBox11.TextChanged
         bouyomicancelstr = TextBox11.Text
     End Sub
 
-    Private Sub Timer2_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
         If tcp.Connected = False Then
             Exit Sub
         End If
@@ -729,7 +737,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox22_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub CheckBox22_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox22.CheckedChanged
         prekote = CheckBox22.Checked
     End Sub
 

@@ -1,0 +1,59 @@
+Imports WindowsApplication1
+
+<Collection("Form1")>
+Public Class SpeechTests
+    ''' <summary>Starts a speech stand-in under its process name and waits for its first line.</summary>
+    Private Function StartStandIn(name As String) As Process
+        Dim p = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name & ".exe")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        p.StandardOutput.ReadLine()
+        Return p
+    End Function
+
+    Private Sub Comment(message As String, command As String, id As String, onlyname As String)
+        GetType(Form1).GetField("tcp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(App.Main, Nothing)
+        CallForm("adddatagrid", 1, message, command, "0:01", onlyname, id, 0, 0, "", "", onlyname, "", "", "ja-jp", "")
+    End Sub
+
+    <Fact>
+    Public Sub CommentReachesBouyomiChanNameFirstAnd184Skipped()
+        Dim f = App.Main
+        Dim p = StartStandIn("BouyomiChan")
+        Try
+            GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("Bouyomiflag").SetValue(Nothing, True)
+            Ui(Sub()
+                   f.CheckBox1.Checked = True
+                   f.CheckBox17.Checked = True
+                   f.CheckBox22.Checked = True
+                   f.bouuomi184.Checked = True
+               End Sub)
+            Comment("読まない", "184", "a1", "")
+            Comment("こんにちは", "", "1234", "太郎")
+            Assert.Equal("太郎さんこんにちは", p.StandardOutput.ReadLine())
+        Finally
+            Ui(Sub() f.CheckBox1.Checked = False)
+            p.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommentReachesTamiyasuOperatorWithVoicePrefixAndShortened()
+        Dim f = App.Main
+        Dim p = StartStandIn("TamiyasuOperator")
+        Try
+            Ui(Sub()
+                   f.CheckBox75.Checked = True
+                   f.ComboBox10.SelectedIndex = 1
+                   f.CheckBox96.Checked = True
+                   f.ComboBox13.Text = "月読アイ"
+                   f.CheckBox91.Checked = True
+                   f.NumericUpDown5.Value = 5
+               End Sub)
+            CallForm("Button51_Click", Nothing, Nothing)
+            Comment("abcdefgh", "", "1234", "")
+            Assert.Equal("1" & vbTab & "a)abc 以下略", p.StandardOutput.ReadLine())
+        Finally
+            CallForm("Button52_Click", Nothing, Nothing)
+            p.Kill()
+        End Try
+    End Sub
+End Class
