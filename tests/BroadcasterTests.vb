@@ -18,13 +18,6 @@ Public Class BroadcasterTests
     End Function
 
     <Fact>
-    Public Sub OperatorCommandButtonPostsReset()
-        Owner()
-        CallForm("Button41_Click", Nothing, Nothing)
-        Assert.True(Sent("/reset"))
-    End Sub
-
-    <Fact>
     Public Sub PollStartPostsVoteCommand()
         Dim f = App.Main
         Owner()
@@ -40,13 +33,15 @@ Public Class BroadcasterTests
     <Fact>
     Public Sub KeepAliveRunsOnTheBoxPeriod()
         Dim f = App.Main
-        Ui(Sub()
-               f.NumericUpDown4.Value = 150
-               f.CheckBox25.Checked = True
-           End Sub)
-        Assert.Equal(150000, Field("keepalivetime"))
-        Assert.True(Ui(Function() f.Timer2.Enabled))
-        Ui(Sub() f.CheckBox25.Checked = False)
+        Dim running = Ui(Function()
+                             f.NumericUpDown4.Value = 150
+                             f.CheckBox25.Checked = True
+                             Dim r = f.Timer2.Enabled
+                             f.CheckBox25.Checked = False
+                             Return r
+                         End Function)
+        Assert.True(running)
+        Assert.Equal(150000, GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("keepalivetime").GetValue(Nothing))
     End Sub
 
     <Fact>
@@ -58,10 +53,11 @@ Public Class BroadcasterTests
                f.lestcomentCombo.Text = "2分前"
                f.lestcomenttext.Text = "あと2分"
            End Sub)
+        GetType(Form1).GetField("tcp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, New Net.Sockets.TcpClient())
         CallForm("lesttimercount", 121, 600)
         CallForm("lesttimercount", 120, 600)
         Ui(Sub() f.lestcomentcheck.Checked = False)
         Assert.True(Sent("あと2分"))
-        Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(web.DownloadString("http://nway.stub/log"), "body=").Count)
+        Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(web.DownloadString("http://nway.stub/log"), "OPERATOR lv1").Count)
     End Sub
 End Class

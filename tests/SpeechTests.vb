@@ -4,9 +4,18 @@ Imports WindowsApplication1
 Public Class SpeechTests
     ''' <summary>Starts a speech stand-in under its process name and waits for its first line.</summary>
     Private Function StartStandIn(name As String) As Process
-        Dim p = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name & ".exe")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        ' Mono names a process after its binary, so the stand-in runs on a copy of mono named like it.
+        Dim host = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name)
+        If Not IO.File.Exists(host) Then Process.Start("cp", Process.GetCurrentProcess().MainModule.FileName & " " & host).WaitForExit()
+        Dim p = Process.Start(New ProcessStartInfo(host, host & ".exe") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
         p.StandardOutput.ReadLine()
         Return p
+    End Function
+
+    ''' <summary>The next line the stand-in prints (Nothing after 15 s).</summary>
+    Private Function Heard(p As Process) As String
+        Dim line = p.StandardOutput.ReadLineAsync()
+        Return If(line.Wait(15000), line.Result, Nothing)
     End Function
 
     Private Sub Comment(message As String, command As String, id As String, onlyname As String)
@@ -28,7 +37,7 @@ Public Class SpeechTests
                End Sub)
             Comment("読まない", "184", "a1", "")
             Comment("こんにちは", "", "1234", "太郎")
-            Assert.Equal("太郎さんこんにちは", p.StandardOutput.ReadLine())
+            Assert.Equal("太郎さんこんにちは", Heard(p))
         Finally
             Ui(Sub() f.CheckBox1.Checked = False)
             p.Kill()
@@ -50,7 +59,7 @@ Public Class SpeechTests
                End Sub)
             CallForm("Button51_Click", Nothing, Nothing)
             Comment("abcdefgh", "", "1234", "")
-            Assert.Equal("1" & vbTab & "a)abc 以下略", p.StandardOutput.ReadLine())
+            Assert.Equal("1" & vbTab & "a)abc 以下略", Heard(p))
         Finally
             CallForm("Button52_Click", Nothing, Nothing)
             p.Kill()

@@ -7,6 +7,7 @@ Imports System.Text
 
 Module Program
     Sub Main()
+        Console.OutputEncoding = New UTF8Encoding(False)
         Dim listener As New TcpListener(IPAddress.Loopback, 50001)
         listener.Start()
         Console.WriteLine("BouyomiChan listening on 50001")

@@ -7,6 +7,7 @@ Imports System.Text
 
 Module Program
     Sub Main()
+        Console.OutputEncoding = New UTF8Encoding(False)
         Dim listener As New TcpListener(IPAddress.Loopback, 10300)
         listener.Start()
         Console.WriteLine("TamiyasuOperator listening on 10300")
