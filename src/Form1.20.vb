@@ -221,7 +221,7 @@ Partial Public Class Form1
         previewyoutube320.playyoutube(DataGridView1.CurrentRow.Cells(1).Value)
     End Sub
 
-    Private Function mypage() As String
+    Friend Function mypage() As String
         Try
 
             Dim result As String = ""

@@ -110,6 +110,11 @@ Partial Public Class Form1
         livepic(LIVEID, cookies)
         getapi(LIVEID, cookies)
         samneget(LIVEID)
+        If CheckBox101.Checked = True And nusi = True And Process.GetProcessesByName("VHMultiWriterExt2").Length > 0 Then
+            Dim nle1 As New NLE
+            nle1.nlestartstop()
+            nlestart = True
+        End If
         nowtime = Now
         thread = New Thread(AddressOf start)
         thread.IsBackground = True
@@ -182,7 +187,17 @@ Partial Public Class Form1
             Case Else
                 bropath = browser.Iepath
         End Select
-        cookies.Add(CookieGetterSharp.CookieGetter.GetCookies(ComboBox1.Text, New Uri("http://www.nicovideo.jp/")))
+        ' The portable browsers' cookie file: potablecookiepath, else the .sav Form10 wrote, else Form10 opens to choose it.
+        If ComboBox1.Text = "FirefoxPotable" Or ComboBox1.Text = "ChromePortable" Then
+            Dim sav As String = My.Application.Info.DirectoryPath & If(ComboBox1.Text = "FirefoxPotable", "\FirefoxPotablepath.sav", "\ChromePortable.sav")
+            If potablecookiepath = "" And File.Exists(sav) Then potablecookiepath = File.ReadAllText(sav, System.Text.Encoding.GetEncoding("shift_jis"))
+            If potablecookiepath = "" Then
+                Form10.Text = ComboBox1.Text & "のcookieファイルの場所"
+                Form10.Show()
+                Exit Sub
+            End If
+        End If
+        cookies.Add(CookieGetterSharp.CookieGetter.GetCookies(ComboBox1.Text, New Uri("http://www.nicovideo.jp/"), potablecookiepath))
     End Sub
 
     Private Sub cookieget2()

@@ -110,6 +110,8 @@ Public Class Form8
     Private Sub Form8_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' prelocation must hold two integer parts joined by "/", as Form8_LocationChanged writes
         ' it; for example "120/80" gives Point(120, 80).
+        ' On a first run it is still empty and the window opens where the save's default puts it.
+        If prelocation = "" Then prelocation = "88/88"
         Dim loc() As String = prelocation.Split("/"c)
         Me.Location = New Point(CInt(loc(0).ToString), CInt(loc(1).ToString))
         ゼロプレイヤーToolStripMenuItem.Visible = False

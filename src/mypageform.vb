@@ -18,6 +18,9 @@ Public Class mypageform
         DataGridView1.Dock = DockStyle.Fill
 
         Me.Text = "放送中の番組一覧、ダブルクリックで接続"
+        ' The my page shows the user's running broadcast; its number goes in the 放送番号 column.
+        Dim lv As String = Form1.mypage()
+        If lv <> "" Then DataGridView1.Rows.Add("", "", lv)
 
         Dim px As Integer
         Dim py As Integer
@@ -55,6 +58,10 @@ Public Class mypageform
                 ' Column index 2 is the broadcast number column, and it is passed back through the
                 ' shared mypagelive field.
                 mypagelive = DataGridView1.Rows.Item(qwe).Cells(2).Value
+                ' Form1 connects to it as its 接続 button does, after 切断 if it is connected.
+                If Form1.Button1.Text = "切断" Then Form1.Button1.PerformClick()
+                Form1.TextBox1.Text = mypagelive
+                Form1.Button1.PerformClick()
                 Me.Close()
             End With
         Catch ex As Exception

@@ -73,4 +73,96 @@ Public Class WindowTests
         Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
         Click(f.Button1)
     End Sub
+
+    <Fact>
+    Public Sub MyPageListsTheRunningBroadcastAndARowConnects()
+        Dim f = App.Main
+        Call New Net.WebClient().DownloadString("http://live.nicovideo.jp/api/getplayerstatus?v=lv21")
+        Click(f.マイページから放送中一覧ToolStripMenuItem)
+        Dim g As DataGridView = Ctl(MyForm("mypageform"), "DataGridView1")
+        Assert.Equal("lv21", Ui(Function() CStr(g.Rows(0).Cells(2).Value)))
+        Ui(Sub()
+               g.CurrentCell = g.Rows(0).Cells(0)
+               g.GetType().GetMethod("OnCellDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(0, 0)})
+           End Sub)
+        Assert.Equal("lv21", Ui(Function() f.TextBox1.Text))
+        Assert.Equal("切断", Ui(Function() f.Button1.Text))
+        Click(f.Button1)
+    End Sub
+
+    <Fact>
+    Public Sub PortableCookieFileIsReadFromForm10sSav()
+        Dim f = App.Main
+        Dim store = IO.Path.Combine(App.ProgramFolder(), "portable-cookies.txt")
+        IO.File.WriteAllText(store, "portable_test=1" & vbLf)
+        Dim f10 = MyForm("Form10")
+        Ui(Sub()
+               f10.Text = "ChromePortableのcookieファイルの場所"
+               f10.Show()
+               Ctl(f10, "TextBox1").Text = store
+           End Sub)
+        Click(Ctl(f10, "Button2"))
+        SetGlobal("potablecookiepath", "")
+        Dim was = Ui(Function() f.ComboBox1.Text)
+        Ui(Sub() f.ComboBox1.Text = "ChromePortable")
+        CallForm("cookieget")
+        Ui(Sub() f.ComboBox1.Text = was)
+        Dim g = GetType(Form1).Assembly.GetType("WindowsApplication1.Module1")
+        Assert.Equal(store, g.GetField("potablecookiepath").GetValue(Nothing))
+        Assert.Equal("1", CType(g.GetField("cookies").GetValue(Nothing), Net.CookieContainer).GetCookies(New Uri("http://www.nicovideo.jp/"))("portable_test").Value)
+    End Sub
+
+    <Fact>
+    Public Sub TweetAfterExtensionFillsTheTemplate()
+        Dim f = App.Main
+        SetGlobal("LIVEID", "lv13")
+        SetGlobal("title", "延長テスト")
+        SetGlobal("twitterhashtag", "#co13")
+        CallForm("cookieget")
+        Dim log = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("bropath").GetValue(Nothing)), "browser.log")
+        Ui(Sub()
+               f.TextBox30.Text = "[title] [url]" & vbCrLf & "[hash]"
+               CType(Field("_extwitter"), [Delegate]).DynamicInvoke()
+           End Sub)
+        Dim intent = "https://twitter.com/intent/tweet?text=延長テスト http://live.nicovideo.jp/watch/lv13" & vbCrLf & "#co13"
+        Assert.True(WaitFor(Function() IO.File.Exists(log) AndAlso Net.WebUtility.UrlDecode(IO.File.ReadAllText(log)).Contains(intent)))
+    End Sub
+
+    <Fact>
+    Public Sub NleStartIsPressedOnConnectingAsBroadcaster()
+        Dim f = App.Main
+        Dim encoder = Process.Start(New ProcessStartInfo(IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2"), IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2.exe")) With {.UseShellExecute = False})
+        Try
+            Assert.True(WaitFor(Function() Process.GetProcessesByName("VHMultiWriterExt2").Length > 0))
+            Ui(Sub()
+                   f.CheckBox101.Checked = True
+                   f.TextBox1.Text = "lv23"
+               End Sub)
+            Click(f.Button1)
+            Assert.True(CBool(Field("nlestart")))
+            Click(f.Button1)
+        Finally
+            Ui(Sub() f.CheckBox101.Checked = False)
+            encoder.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OldPreviewOpensOnAFirstRun()
+        Dim f = App.Main
+        SetGlobal("prelocation", Nothing)
+        SetGlobal("LIVEID", "lv19")
+        Ui(Sub()
+               f.oldpreviewcheck.Checked = True
+               f.StatusBar1.Text = "接続中"
+           End Sub)
+        Click(f.Button11)
+        Dim p = MyForm("Form8")
+        Assert.True(Ui(Function() p.Visible))
+        Assert.EndsWith("lv19", Ui(Function() p.Text))
+        Ui(Sub()
+               p.Close()
+               f.oldpreviewcheck.Checked = False
+           End Sub)
+    End Sub
 End Class
