@@ -552,39 +552,39 @@ Partial Public Class Form1
     ''' Each command handler sends its fixed command text through mastercoment for the current
     ''' LIVEID with the session cookies.
     ''' </summary>
-    Private Sub StopSubToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StopSubToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopSubToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/stop sub", cookies)
     End Sub
 
-    Private Sub SwpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SwpToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwpToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/swap", cookies)
     End Sub
 
-    Private Sub StopToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StopToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/stop", cookies)
     End Sub
 
-    Private Sub PlayToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PlayToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PlayToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/play", cookies)
     End Sub
 
-    Private Sub 上のみToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 上のみToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 上のみToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/commentmode ue", cookies)
     End Sub
 
-    Private Sub 下のみToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 下のみToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 下のみToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/commentmode shita", cookies)
     End Sub
 
-    Private Sub 上下ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 上下ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 上下ToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/commentmode jouge", cookies)
     End Sub
 
-    Private Sub 裏流しToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 裏流しToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 裏流しToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/commentmode background", cookies)
     End Sub
 
-    Private Sub 通常ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 通常ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 通常ToolStripMenuItem.Click
         mastercoment(LIVEID, "", "/commentmode normal", cookies)
     End Sub
 

@@ -25,8 +25,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub CheckBox25_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox25.CheckedChanged
-        ' Timer2 runs exactly while keep-alive is checked.
-        If CheckBox25.Checked Then
+        ' Timer2 runs while keep-alive is checked and connected as the owner (nusi), as adddatagrid restarts it.
+        If CheckBox25.Checked And nusi Then
             Timer2.Enabled = True
         Else
             Timer2.Enabled = False

@@ -227,6 +227,30 @@ Partial Public Class Form1
         encyomiss = TextBox3.Text
     End Sub
 
+    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
+        extend(DateDiff(DateInterval.Second, nowtime, end_time))
+    End Sub
+
+    Private Sub CheckBox104_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox104.CheckedChanged
+        extendafterexe = CheckBox104.Checked
+    End Sub
+
+    Private Sub NumericUpDown6_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown6.ValueChanged
+        extendaftersleeptime = NumericUpDown6.Value
+    End Sub
+
+    Private Sub CheckBox64_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox64.CheckedChanged
+        extendsoundcheck = CheckBox64.Checked
+    End Sub
+
+    Private Sub CheckBox72_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox72.CheckedChanged
+        sixsecondwait = CheckBox72.Checked
+    End Sub
+
+    Private Sub CheckBox65_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox65.CheckedChanged
+        tagcheck = CheckBox65.Checked
+    End Sub
+
     ''' <summary>
     ''' Called from BackgroundWorker4, so every form update goes through Invoke. linez is the number
     ''' of seconds elapsed since start_time, and it is negative before the start.

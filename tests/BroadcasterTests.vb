@@ -30,9 +30,55 @@ Public Class BroadcasterTests
         Assert.True(Sent("/vote start 好き? はい いいえ"))
     End Sub
 
+    ''' <summary>Connects as the owner of stand-in broadcast lv (odd), runs the job and disconnects.</summary>
+    Private Sub Connected(lv As String, job As Action)
+        Dim f = App.Main
+        GetType(Form1).GetField("ticket", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, "")
+        Ui(Sub()
+               f.TextBox1.Text = lv
+               f.Button1.PerformClick()
+           End Sub)
+        Try
+            Assert.True(WaitFor(Function() Field("ticket") <> ""), "no thread reply")
+            web.DownloadString("http://nway.stub/log?clear=1")
+            job()
+        Finally
+            If Ui(Function() f.Button1.Text) = "切断" Then Ui(Sub() f.Button1.PerformClick())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ResetButtonIsRelayedAsOperatorComment()
+        Dim f = App.Main
+        Connected("lv41", Sub()
+                              CallForm("Button41_Click", Nothing, Nothing)
+                              Assert.True(Sent("/reset"))
+                              Assert.True(WaitFor(Function() Ui(Function() f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Any(Function(r) CStr(r.Cells(1).Value) = "/reset"))))
+                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExtensionButtonMovesEndTimePostsSuccessAndPlaysSound()
+        Dim f = App.Main
+        Dim m = GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("end_time")
+        Connected("lv43", Sub()
+                              Dim before As Date = m.GetValue(Nothing)
+                              Ui(Sub()
+                                     f.TextBox2.Text = "延長しました"
+                                     f.CheckBox64.Checked = True
+                                 End Sub)
+                              CallForm("Button5_Click", Nothing, Nothing)
+                              Ui(Sub() f.CheckBox64.Checked = False)
+                              Assert.Equal(before.AddMinutes(30), CDate(m.GetValue(Nothing)))
+                              Assert.True(Sent("延長しました"))
+                              Assert.True(Ui(Function() f.AxWindowsMediaPlayer3.Ctlcontrols.Playing))
+                          End Sub)
+    End Sub
+
     <Fact>
     Public Sub KeepAliveRunsOnTheBoxPeriod()
         Dim f = App.Main
+        Owner()
         Dim running = Ui(Function()
                              f.NumericUpDown4.Value = 150
                              f.CheckBox25.Checked = True

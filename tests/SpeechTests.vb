@@ -18,12 +18,16 @@ Public Class SpeechTests
         Return If(line.Wait(15000), line.Result, Nothing)
     End Function
 
+    Private Shared number As Integer = 900000
+
+    ''' <summary>A new comment row, each with its own number: the grid's table keeps numbers unique and a repeat is dropped before speech.</summary>
     Private Sub Comment(message As String, command As String, id As String, onlyname As String)
+        number += 1
         GetType(Form1).GetField("tcp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(App.Main, Nothing)
-        CallForm("adddatagrid", 1, message, command, "0:01", onlyname, id, 0, 0, "", "", onlyname, "", "", "ja-jp", "")
+        CallForm("adddatagrid", number, message, command, "0:01", onlyname, id, 0, 0, "", "", onlyname, "", "", "ja-jp", "")
     End Sub
 
-    <Fact(Skip:="BouyomiChan stand-in hears nothing yet here: not found why in time")>
+    <Fact>
     Public Sub CommentReachesBouyomiChanNameFirstAnd184Skipped()
         Dim f = App.Main
         Dim p = StartStandIn("BouyomiChan")
