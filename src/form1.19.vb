@@ -636,7 +636,7 @@ Partial Public Class Form1
         Return uneiresult
     End Function
 
-    Private Sub BSP付与ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BSP付与ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BSP付与ToolStripMenuItem.Click
         Dim idresult As String
         Dim DGV1index As Integer
         Dim dgvr As DataGridViewRow
@@ -656,7 +656,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub BSP剥奪ToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BSP剥奪ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BSP剥奪ToolStripMenuItem.Click
         Dim idresult As String
         Dim DGV1index As Integer
         Dim dgvr As DataGridViewRow
@@ -674,7 +674,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub 付与ToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub 付与ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles 付与ToolStripMenuItem1.Click
         Dim idresult As String
         Dim DGV1index As Integer
         Dim dgvr As DataGridViewRow
@@ -691,7 +691,7 @@ Partial Public Class Form1
         UNEIFUYO(1, idresult)
     End Sub
 
-    Private Sub 剥奪ToolStripMenuItem2_Click(sender As Object, e As EventArgs)
+    Private Sub 剥奪ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles 剥奪ToolStripMenuItem2.Click
         Dim idresult As String
         Dim DGV1index As Integer
         Dim dgvr As DataGridViewRow

@@ -75,6 +75,57 @@ Public Class BroadcasterTests
                           End Sub)
     End Sub
 
+    ''' <summary>User u comments on the stand-in broadcast lvN.</summary>
+    Private Sub Say(n As Integer, u As String, text As String)
+        web.DownloadString("http://nway.stub/post?lv=" & n & "&user=" & u & "&text=" & Uri.EscapeDataString(text))
+    End Sub
+
+    <Fact>
+    Public Sub ReturnRulesReplyOnAPartOrOnlyOnTheWholeComment()
+        Dim f = App.Main
+        Ui(Sub()
+               Dim rules As New Form6
+               Dim c = Function(n As String) CType(GetType(Form6).GetProperty(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(rules), Control)
+               rules.Show()
+               For Each r In {({"テスト", "テスト中です", "部分一致"}), ({"ばいばい", "またね", "完全一致"})}
+                   c("TextBox1").Text = r(0) : c("TextBox2").Text = r(1) : c("ComboBox1").Text = r(2)
+                   CType(c("Button1"), Button).PerformClick()
+               Next
+               rules.Close()
+               f.CheckBox8.Checked = True
+           End Sub)
+        Connected("lv47", Sub()
+                              Say(47, "2001", "テストです")
+                              Say(47, "2001", "ばいばいです")
+                              Say(47, "2001", "ばいばい")
+                              Assert.True(Sent("テスト中です"))
+                              Assert.True(Sent("またね"))
+                              Assert.Equal(2, System.Text.RegularExpressions.Regex.Matches(web.DownloadString("http://nway.stub/log"), "OPERATOR lv47 no").Count)
+                          End Sub)
+        Ui(Sub() f.CheckBox8.Checked = False)
+    End Sub
+
+    <Fact>
+    Public Sub UneiCommandRelayedOnlyForUsersGrantedFromTheGridMenu()
+        Dim f = App.Main
+        Ui(Sub()
+               f.CheckBox4.Checked = True
+               f.CheckBox18.Checked = True
+               f.TextBox9.Text = "/unei"
+           End Sub)
+        Connected("lv49", Sub()
+                              Say(49, "3001", "やあ@太郎")
+                              Assert.True(WaitFor(Function() Ui(Function() f.DataGridView1.Rows.Cast(Of DataGridViewRow)().Any(Function(r) CStr(r.Cells(6).Value) = "3001"))))
+                              Ui(Sub() f.DataGridView1.CurrentCell = f.DataGridView1.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(6).Value) = "3001").Cells(1))
+                              CallForm("付与ToolStripMenuItem1_Click", Nothing, Nothing)
+                              Say(49, "3002", "/unei だめ")
+                              Say(49, "3001", "/unei よろしく")
+                              Assert.True(Sent("よろしく"))
+                              Assert.Equal(1, System.Text.RegularExpressions.Regex.Matches(web.DownloadString("http://nway.stub/log"), "OPERATOR lv49 no").Count)
+                          End Sub)
+        Ui(Sub() f.CheckBox18.Checked = False)
+    End Sub
+
     <Fact>
     Public Sub KeepAliveRunsOnTheBoxPeriod()
         Dim f = App.Main
