@@ -161,7 +161,8 @@ Partial Public Class Form1
         tagview.WebBrowser1.ScriptErrorsSuppressed = True
         tagview.Text = "タグ表示"
         tagview.WebBrowser1.Navigate("http://live.nicovideo.jp/livetags/" + LIVEID)
-        tagview.Button2.Visible = False
+        ' 禁止タグ設定 (NGtag, used by the owner's checktag) is offered to the owner only.
+        tagview.Button2.Visible = nusi
         ' One tagview form is reused: it is brought to the front if already shown, otherwise
         ' shown.
         If tagview.Visible = True Then

@@ -548,6 +548,7 @@ hatuu:
             If (nusi = True And InStr(comen, "/vote showresult per  ") And ankestart = True And prepre = 3) Then
                 Ankekekka(comen)
             End If
+            If prepre = 2 Or prepre = 3 Then postmemnber(comen)
 
             ' getpostkey runs again whenever Right2 of the comment number yields "99".
             If Right2(no, 2) = "99" Then

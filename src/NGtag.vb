@@ -11,7 +11,7 @@ Public Class NGtag
     Friend WithEvents ComboBox1 As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 80}
     Friend WithEvents Button1 As New Button With {.Text = "追加"}
     Friend WithEvents Button2 As New Button With {.Text = "削除"}
-    Dim sql As New SQLiteConnection("Data Source=test.db")
+    Dim sql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\test.db")
 
     Public Sub New()
         Text = "禁止タグ設定"

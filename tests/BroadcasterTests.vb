@@ -127,6 +127,17 @@ Public Class BroadcasterTests
     End Sub
 
     <Fact>
+    Public Sub MarketSystemCommentIsRepostedByPostmemnber()
+        Dim f = App.Main
+        Ui(Sub() f.CheckBox24.Checked = True)
+        Connected("lv51", Sub()
+                              web.DownloadString("http://nway.stub/post?lv=51&user=900&premium=3&text=" & Uri.EscapeDataString("/info 1 ""Aさんが商品を貸し出しました"""))
+                              Assert.True(Sent("Aさんが商品を貸し出しました"))
+                          End Sub)
+        Ui(Sub() f.CheckBox24.Checked = False)
+    End Sub
+
+    <Fact>
     Public Sub KeepAliveRunsOnTheBoxPeriod()
         Dim f = App.Main
         Owner()
