@@ -138,10 +138,30 @@ Public Class BroadcasterTests
     End Sub
 
     <Fact>
+    Public Sub AnkaShowsAndAnnouncesTheSetNumbersComment()
+        Dim f = App.Main
+        Connected("lv53", Sub()
+                              Ui(Sub()
+                                     f.TextBox4.Text = "2"
+                                     f.CheckBox5.Checked = True
+                                 End Sub)
+                              CallForm("Button7_Click", Nothing, Nothing)
+                              Say(53, "4001", "はずれ")
+                              Say(53, "4001", "当たり")
+                              Assert.True(Sent("2は「当たり」です"))
+                              Assert.Equal("当たり", Ui(Function() f.Label13.Text))
+                              Assert.Equal("セット", Ui(Function() f.Button7.Text))
+                          End Sub)
+        Ui(Sub() f.CheckBox5.Checked = False)
+    End Sub
+
+    <Fact>
     Public Sub KeepAliveRunsOnTheBoxPeriod()
         Dim f = App.Main
         Owner()
         Dim running = Ui(Function()
+                             GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("nusi").SetValue(Nothing, True)
+                             f.CheckBox25.Checked = False
                              f.NumericUpDown4.Value = 150
                              f.CheckBox25.Checked = True
                              Dim r = f.Timer2.Enabled
