@@ -121,6 +121,7 @@ Partial Public Class Form1
             stream = args.GetResponseStream()
             reader = New StreamReader(stream, e)
             Dim text2 As String = reader.ReadToEnd()
+            reader.Close()
             If text2.Contains("status=error&error=0") Then
             End If
 

@@ -5,26 +5,7 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class AlertTests
-    ''' <summary>A default instance (My.Forms), read on the window's thread.</summary>
-    Friend Shared Function MyForm(name As String) As Form
-        Return Ui(Function()
-                      Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                      Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-                  End Function)
-    End Function
-
-    Friend Shared Function Ctl(f As Object, name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(f)
-    End Function
-
-    ''' <summary>A click as the control raises it (PerformClick does nothing on a hidden tab), on the window's thread.</summary>
-    Friend Shared Sub Click(c As Object)
-        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
-    End Sub
-
-    Friend Shared Sub SetGlobal(name As String, value As Object)
-        GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name).SetValue(Nothing, value)
-    End Sub
+    Inherits Form1Test
 
     <Fact>
     Public Sub SetFollowsTheTargetsNewBroadcast()

@@ -32,7 +32,7 @@ Public Module App
         End Get
     End Property
 
-    ''' <summary>Runs code on the window's thread.</summary>
+    ''' <summary>The program's folder (My.Application.Info.DirectoryPath).</summary>
     Public Function ProgramFolder() As String
         Return Ui(Function()
                       Dim my = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Application", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
@@ -40,6 +40,7 @@ Public Module App
                   End Function)
     End Function
 
+    ''' <summary>Runs code on the window's thread.</summary>
     Public Function Ui(Of T)(f As Func(Of T)) As T
         Return CType(Main.Invoke(f), T)
     End Function
@@ -58,6 +59,52 @@ Public Module App
         Return GetType(Form1).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Main)
     End Function
 
+    ''' <summary>A control call of the site stand-in (http://nway.stub/...), read as UTF-8.</summary>
+    Public Function Stub(path As String) As String
+        Return New Net.WebClient() With {.Encoding = Text.Encoding.UTF8}.DownloadString("http://nway.stub" & path)
+    End Function
+
+    ''' <summary>A click as the control raises it (PerformClick does nothing on a hidden tab), on the window's thread.</summary>
+    Public Sub Click(c As Object)
+        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
+    End Sub
+
+    ''' <summary>A property or field (most are Friend/Private) of a form or object.</summary>
+    Public Function Ctl(o As Object, name As String) As Object
+        Dim p = o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        If p IsNot Nothing Then Return p.GetValue(o)
+        Return o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(o)
+    End Function
+
+    ''' <summary>The program's default instance of a form (My.Forms keeps one per thread: the window's thread).</summary>
+    Public Function MyForm(name As String) As Form
+        Return Ui(Function()
+                      Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                      Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
+                  End Function)
+    End Function
+
+    Public Sub SetGlobal(name As String, value As Object)
+        GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name).SetValue(Nothing, value)
+    End Sub
+
+    ''' <summary>Connects to lv through TextBox1 and 接続 (disconnecting first) and waits for the thread reply.</summary>
+    Public Sub Connect(lv As String)
+        Disconnect()
+        GetType(Form1).GetField("ticket", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Main, "")
+        Ui(Sub()
+               Main.TextBox1.Text = lv
+               Main.Button1.PerformClick()
+           End Sub)
+        Assert.Equal("切断", Ui(Function() Main.Button1.Text))
+        Assert.True(WaitFor(Function() CStr(Field("ticket")) <> ""), "no thread reply")
+    End Sub
+
+    ''' <summary>Presses 切断 if connected, as every test leaves the window.</summary>
+    Public Sub Disconnect()
+        If Ui(Function() Main.Button1.Text) = "切断" Then Ui(Sub() Main.Button1.PerformClick())
+    End Sub
+
     ''' <summary>Waits until a condition holds (polling), up to the given seconds.</summary>
     Public Function WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 15) As Boolean
         Dim until = DateTime.Now.AddSeconds(seconds)
@@ -75,6 +122,14 @@ Public Class AppFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Dim f = GetType(App).GetField("started", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
         If f IsNot Nothing Then CType(f, Form).Invoke(Sub() Application.ExitThread())
+    End Sub
+End Class
+
+''' <summary>Base of the test classes: after each test the window is left disconnected.</summary>
+Public MustInherit Class Form1Test
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Disconnect()
     End Sub
 End Class
 

@@ -3,28 +3,7 @@ Imports WindowsApplication1
 ''' <summary>接続・受信・投稿・放送終了(issue 5)。lvN の arena thread は 1000000000 + N*10 (stubs/site/Site.vb)。</summary>
 <Collection("Form1")>
 Public Class ConnectTests
-    Implements IDisposable
-
-    ''' <summary>Each test leaves the window disconnected (接続), as Load left it.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Ui(Function() App.Main.Button1.Text) = "切断" Then Ui(Sub() App.Main.Button1.PerformClick())
-    End Sub
-
-    Private Shared Function Stub(path As String) As String
-        Return New Net.WebClient() With {.Encoding = Text.Encoding.UTF8}.DownloadString("http://nway.stub" & path)
-    End Function
-
-    ''' <summary>Connects to lv through TextBox1 and 接続, and waits for the thread reply.</summary>
-    Private Shared Sub Connect(lv As String)
-        Dim f = App.Main
-        GetType(Form1).GetField("ticket", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(f, "")
-        Ui(Sub()
-               f.TextBox1.Text = lv
-               f.Button1.PerformClick()
-           End Sub)
-        Assert.Equal("切断", Ui(Function() f.Button1.Text))
-        Assert.True(WaitFor(Function() Field("ticket") <> ""), "no thread reply")
-    End Sub
+    Inherits Form1Test
 
     Private Shared Function RowsWith(text As String) As Integer
         Return Ui(Function() App.Main.DataGridView1.Rows.Cast(Of DataGridViewRow)().Count(Function(r) CStr(r.Cells(1).Value) = text))

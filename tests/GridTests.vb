@@ -10,16 +10,9 @@ Public Module Chats
     ''' <summary>Connects to the stand-in's broadcast lv (a viewer's by default) unless connected to it, has a user post a chat there and waits for its row; returns its number.</summary>
     Public Function Chat(user As String, text As String, Optional lv As String = "lv2600") As Integer
         Dim f = App.Main
-        If Ui(Function() f.Button1.Text) = "切断" AndAlso ModuleField("LIVEID").GetValue(Nothing) <> lv Then Ui(Sub() f.Button1.PerformClick())
-        If Ui(Function() f.Button1.Text) <> "切断" Then
-            Ui(Sub()
-                   f.TextBox1.Text = lv
-                   f.Button1.PerformClick()
-               End Sub)
-            Assert.True(WaitFor(Function() CStr(Field("ticket")) <> ""), "no thread reply")
-        End If
+        If Ui(Function() f.Button1.Text) <> "切断" OrElse ModuleField("LIVEID").GetValue(Nothing) <> lv Then Connect(lv)
         Dim before = RowsOf(user).Count
-        Call New Net.WebClient().DownloadString("http://nway.stub/post?lv=" & lv.Substring(2) & "&user=" & user & "&text=" & Uri.EscapeDataString(text))
+        Stub("/post?lv=" & lv.Substring(2) & "&user=" & user & "&text=" & Uri.EscapeDataString(text))
         WaitFor(Function() RowsOf(user).Count > before, 5)
         Return CInt(Ui(Function() f.DataGridView1.Rows(f.DataGridView1.RowCount - 1).Cells(0).Value))
     End Function
@@ -29,23 +22,13 @@ Public Module Chats
         Return Ui(Function() App.Main.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(6).Value) = id).ToList())
     End Function
 
-    ''' <summary>The program's default instance of a form (My.Forms keeps one per thread: the window's thread).</summary>
-    Public Function DefaultForm(name As String) As Form
-        Return Ui(Function() DefaultFormHere(name))
-    End Function
-
-    Private Function DefaultFormHere(name As String) As Form
-        Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Return forms.GetType().GetProperty(name).GetValue(forms)
-    End Function
-
     ''' <summary>Makes a user's last row current (as a right-click does), clicks a menu item, types into Form2 and presses OK.</summary>
     Public Sub MenuWithInput(id As String, item As ToolStripItem, text As String)
         Dim f = App.Main
         Dim row = RowsOf(id).Last()
         Ui(Sub() f.DataGridView1.CurrentCell = row.Cells(0))
         f.BeginInvoke(Sub() item.PerformClick())
-        Dim dlg = DefaultForm("Form2")
+        Dim dlg = MyForm("Form2")
         Assert.True(WaitFor(Function() Ui(Function() dlg.Visible)))
         Ui(Sub()
                dlg.Controls.OfType(Of TextBox).First().Text = text
@@ -57,13 +40,15 @@ End Module
 
 <Collection("Form1")>
 Public Class GridTests
+    Inherits Form1Test
+
     <Fact>
     Public Sub NameShowsOnEveryRowOfTheIdAndComesBackFromTestDb()
         Dim f = App.Main
         Chat("501", "こんにちは")
         Chat("501", "二回目")
         MenuWithInput("501", f.名前をつけるToolStripMenuItem, "太郎")
-        Assert.All(RowsOf("501"), Sub(r) Assert.Equal("太郎", Ui(Function() CStr(r.Cells(2).Value))))
+        Assert.True(WaitFor(Function() RowsOf("501").All(Function(r) Ui(Function() CStr(r.Cells(2).Value)) = "太郎")))
         Chat("501", "名前は残る")
         Assert.Equal("太郎", Ui(Function() CStr(RowsOf("501").Last().Cells(2).Value)))
     End Sub
@@ -109,7 +94,7 @@ Public Class GridTests
         Dim f = App.Main
         Ui(Sub() f.CheckBox9.Checked = True)
         Chat("505", "lv2468 見て")
-        Ui(Sub() f.Button1.PerformClick())
+        Disconnect()
         Dim row = RowsOf("505").Last()
         Ui(Sub()
                f.DataGridView1.ClearSelection()
@@ -121,9 +106,9 @@ Public Class GridTests
                                 popup = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(p) p.Text = "生放送情報"))
                                 Return popup IsNot Nothing
                             End Function))
-        Ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(popup, {EventArgs.Empty}))
+        Click(popup)
+        Ui(Sub() f.CheckBox9.Checked = False)
         Assert.Equal("lv2468", ModuleField("LIVEID").GetValue(Nothing))
         Assert.Equal("lv2468", Ui(Function() f.TextBox1.Text))
-        If Ui(Function() f.Button1.Text) = "切断" Then Ui(Sub() f.Button1.PerformClick())
     End Sub
 End Class

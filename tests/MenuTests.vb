@@ -4,24 +4,7 @@ Imports WindowsApplication1
 ''' <summary>Grid menu and 過去ログ jobs of issues 6 and 9, against stand-in broadcasts.</summary>
 <Collection("Form1")>
 Public Class MenuTests
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Ui(Function() App.Main.Button1.Text) = "切断" Then Ui(Sub() App.Main.Button1.PerformClick())
-    End Sub
-
-    Private Shared Function Stub(path As String) As String
-        Return New Net.WebClient() With {.Encoding = Text.Encoding.UTF8}.DownloadString("http://nway.stub" & path)
-    End Function
-
-    Private Shared Sub Connect(lv As String)
-        GetType(Form1).GetField("ticket", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(App.Main, "")
-        Ui(Sub()
-               App.Main.TextBox1.Text = lv
-               App.Main.Button1.PerformClick()
-           End Sub)
-        Assert.True(WaitFor(Function() Field("ticket") <> ""), "no thread reply")
-    End Sub
+    Inherits Form1Test
 
     Private Shared Function RowOf(text As String) As Integer
         Return Ui(Function() App.Main.DataGridView1.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CStr(r.Cells(1).Value) = text).Select(Function(r) r.Index).DefaultIfEmpty(-1).First())
@@ -54,12 +37,6 @@ Public Class MenuTests
         Assert.True(WaitFor(Function() Stub("/chats?thread=1000022410").Contains(">/play sm9<")))
     End Sub
 
-    Private Shared Function Member(o As Object, name As String) As Object
-        Dim p = o.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        If p IsNot Nothing Then Return p.GetValue(o)
-        Return o.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o)
-    End Function
-
     ''' <summary>Watches lv with the log on while two comments arrive, opens 過去ログ and right-clicks and loads its table.</summary>
     Private Function LoggedAndOpened(lv As String) As Form
         Ui(Sub() App.Main.logsavecheck.Checked = True)
@@ -67,26 +44,26 @@ Public Class MenuTests
         Stub("/post?lv=" & lv & "&user=564&text=log-one")
         Stub("/post?lv=" & lv & "&user=564&text=log-two")
         Assert.True(WaitFor(Function() RowOf("log-two") >= 0))
-        Ui(Sub() App.Main.Button1.PerformClick())
+        Disconnect()
         Ui(Sub() App.Main.logsavecheck.Checked = False)
-        Ui(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(App.Main.Button17, {EventArgs.Empty}))
-        Dim o = DefaultForm("oldlogform")
-        Dim list As DataGridView = Member(o, "DataGridView1")
+        Click(App.Main.Button17)
+        Dim o = MyForm("oldlogform")
+        Dim list As DataGridView = Ctl(o, "DataGridView1")
         Ui(Sub()
                Dim i = list.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).StartsWith("lv" & lv & "_")).Index
                GetType(DataGridView).GetMethod("OnCellMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(list, {New DataGridViewCellMouseEventArgs(0, i, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
                o.GetType().GetMethod("DataGridView1_DoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(o, {list, EventArgs.Empty})
            End Sub)
-        Dim worker As ComponentModel.BackgroundWorker = Member(o, "BackgroundWorker1")
-        Assert.True(WaitFor(Function() Ui(Function() Not worker.IsBusy AndAlso CType(Member(o, "tbl2"), DataTable).Rows.Count = 2)))
+        Dim worker As ComponentModel.BackgroundWorker = Ctl(o, "BackgroundWorker1")
+        Assert.True(WaitFor(Function() Ui(Function() Not worker.IsBusy AndAlso CType(Ctl(o, "tbl2"), DataTable).Rows.Count = 2)))
         Return o
     End Function
 
     <Fact>
     Public Sub CsvOutputWritesOneLinePerComment()
         Dim o = LoggedAndOpened("2242")
-        Dim name = Ui(Function() CStr(CType(Member(o, "DataGridView1"), DataGridView).CurrentRow.Cells(0).Value))
-        Ui(Sub() CType(Member(o, "Button3"), Button).PerformClick())
+        Dim name = Ui(Function() CStr(CType(Ctl(o, "DataGridView1"), DataGridView).CurrentRow.Cells(0).Value))
+        Ui(Sub() CType(Ctl(o, "Button3"), Button).PerformClick())
         Dim lines = IO.File.ReadAllLines("Commentlogcsv\" & name & ".csv")
         Assert.Equal(2, lines.Length)
         Assert.Contains("""log-one""", lines(0))
@@ -96,9 +73,9 @@ Public Class MenuTests
     <Fact>
     Public Sub DeleteDropsTheLogTable()
         Dim o = LoggedAndOpened("2244")
-        Dim list As DataGridView = Member(o, "DataGridView1")
+        Dim list As DataGridView = Ctl(o, "DataGridView1")
         ' 削除 removes the list row only after DROP TABLE succeeded.
-        Ui(Sub() CType(Member(o, "削除ToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+        Ui(Sub() CType(Ctl(o, "削除ToolStripMenuItem"), ToolStripMenuItem).PerformClick())
         Assert.False(Ui(Function() list.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value).StartsWith("lv2244_"))))
         Ui(Sub() o.Close())
     End Sub

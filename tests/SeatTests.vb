@@ -3,6 +3,8 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class SeatTests
+    Inherits Form1Test
+
     ''' <summary>Sets the rooms of lvN as Form1's connect does (getstadingadd from the seat the site gave: F) and enables the seat buttons as the watch page's level 229 does.</summary>
     Private Sub Connect(n As Integer)
         Dim slot = n Mod 50

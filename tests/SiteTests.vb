@@ -4,6 +4,8 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class SiteTests
+    Inherits Form1Test
+
     <Fact>
     Public Sub LiveinfoReadsTheCommentServerOfABroadcast()
         Dim info = New Liveinfo().getLiveInfo("lv1234", New CookieContainer)

@@ -2,6 +2,8 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class StartTests
+    Inherits Form1Test
+
     <Fact>
     Public Sub ProgramLoadsItsMainForm()
         Assert.Equal("Form1", GetType(Form1).Name)

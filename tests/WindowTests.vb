@@ -1,8 +1,9 @@
 Imports WindowsApplication1
-Imports NwayTests.AlertTests
 
 <Collection("Form1")>
 Public Class WindowTests
+    Inherits Form1Test
+
     <Fact>
     Public Sub TagsListedAddedAndDeleted()
         Dim f = App.Main
@@ -38,11 +39,8 @@ Public Class WindowTests
     <Fact>
     Public Sub PreviewGetsFlashVarsOfTheCommentsVideo()
         Dim f = App.Main
-        Dim tbl As DataTable = Ctl(f, "tbl")
-        Ui(Sub()
-               tbl.Rows.Add("1", "これ見て sm9")
-               f.DataGridView1.CurrentCell = f.DataGridView1.Rows(tbl.Rows.Count - 1).Cells(1)
-           End Sub)
+        Chat("506", "これ見て sm9")
+        Ui(Sub() f.DataGridView1.CurrentCell = RowsOf("506").Last().Cells(1))
         Click(f.ToolStripMenuItem3)
         Dim p = MyForm("preview512")
         Assert.StartsWith("v=sm9&videoId=sm9&thumbTitle=Video sm9", Ui(Function() CStr(Ctl(p, "AxShockwaveFlash1").FlashVars)))
@@ -71,7 +69,6 @@ Public Class WindowTests
         CallForm("commandline", New Object() {New String() {"Nway.exe", "-n", "lv15"}})
         Assert.Equal("lv15", Ui(Function() f.TextBox1.Text))
         Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
-        Click(f.Button1)
     End Sub
 
     <Fact>
