@@ -20,7 +20,7 @@ Public Class AlertTests
         Call New WebClient().DownloadString("http://nway.stub/alert?lv=4")
         Assert.True(WaitFor(Function() Ui(Function() f.TextBox1.Text) = "lv4"))
         Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
-        Click(f.Button1)
+        Disconnect()
         Click(f.Button9)
         Assert.Equal("セット", Ui(Function() f.Button9.Text))
     End Sub

@@ -100,9 +100,17 @@ Public Module App
         Assert.True(WaitFor(Function() CStr(Field("ticket")) <> ""), "no thread reply")
     End Sub
 
-    ''' <summary>Presses 切断 if connected, as every test leaves the window.</summary>
+    ''' <summary>Presses 切断 if connected (once the receiving thread has its socket) and waits for that thread to end, as every test leaves the window.</summary>
     Public Sub Disconnect()
-        If Ui(Function() Main.Button1.Text) = "切断" Then Ui(Sub() Main.Button1.PerformClick())
+        Dim t As Thread = Field("thread")
+        If Ui(Function() Main.Button1.Text) = "切断" Then
+            WaitFor(Function()
+                        Dim c As Net.Sockets.TcpClient = Field("tcp")
+                        Return Not t.IsAlive OrElse (c IsNot Nothing AndAlso c.Connected)
+                    End Function, 5)
+            Ui(Sub() Main.Button1.PerformClick())
+        End If
+        Assert.True(t Is Nothing OrElse WaitFor(Function() Not t.IsAlive), "the receiving thread did not end")
     End Sub
 
     ''' <summary>Waits until a condition holds (polling), up to the given seconds.</summary>

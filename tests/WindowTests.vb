@@ -84,7 +84,6 @@ Public Class WindowTests
            End Sub)
         Assert.Equal("lv21", Ui(Function() f.TextBox1.Text))
         Assert.Equal("切断", Ui(Function() f.Button1.Text))
-        Click(f.Button1)
     End Sub
 
     <Fact>
@@ -131,13 +130,10 @@ Public Class WindowTests
         Dim encoder = Process.Start(New ProcessStartInfo(IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2"), IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2.exe")) With {.UseShellExecute = False})
         Try
             Assert.True(WaitFor(Function() Process.GetProcessesByName("VHMultiWriterExt2").Length > 0))
-            Ui(Sub()
-                   f.CheckBox101.Checked = True
-                   f.TextBox1.Text = "lv23"
-               End Sub)
-            Click(f.Button1)
+            Ui(Sub() f.CheckBox101.Checked = True)
+            Connect("lv23")
             Assert.True(CBool(Field("nlestart")))
-            Click(f.Button1)
+            Disconnect()
         Finally
             Ui(Sub() f.CheckBox101.Checked = False)
             encoder.Kill()
