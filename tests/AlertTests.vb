@@ -71,9 +71,8 @@ Public Class AlertTests
         Dim f = App.Main
         Dim l As New TcpListener(IPAddress.Loopback, 20890)
         l.Start()
-        SetGlobal("start_time", "2026/12/15 0:00:00")
         Ui(Sub() f.CheckBox84.Checked = True)
-        CallForm("OnReceiveChat", "<chat thread=""1"" no=""3"" vpos=""100"" date=""1"" user_id=""77"" premium=""1"">hello20890</chat>")
+        Chat("77", "hello20890", "lv2602")
         Assert.True(WaitFor(Function() l.Pending()))
         Dim text As String
         Using c = l.AcceptTcpClient(), r As New IO.StreamReader(c.GetStream())

@@ -60,6 +60,15 @@ Public Class WindowTests
         Dim cmd = Ui(Function() CStr(Ctl(v, "TextBox3").Text))
         Assert.StartsWith("rtmpdump -vr ""rtmp://127.0.0.1:1935/live"" -C S:""", cmd)
         Assert.EndsWith(""" -m 10 -o - | vlc -", cmd)
+        ' The batch file does not run here: the worker's MsgBox (この放送は再生できません) is closed so that its thread ends.
+        Dim box As Form = Nothing
+        Assert.True(WaitFor(Function()
+                                box = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm"))
+                                Return box IsNot Nothing
+                            End Function))
+        box.Invoke(Sub() box.Close())
+        Dim worker As Threading.Thread = Ctl(v, "vlcp")
+        Assert.True(WaitFor(Function() Not worker.IsAlive))
         Ui(Sub() v.Close())
     End Sub
 
