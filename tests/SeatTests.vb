@@ -18,6 +18,11 @@ Public Class SeatTests
         CallForm("tamihantei", 229)
     End Sub
 
+    ''' <summary>Waits until the stand-in saw the windows ask for the threads of the rooms of lvN.</summary>
+    Private Sub Listening(n As Integer, ParamArray rooms() As Integer)
+        Assert.True(WaitFor(Function() rooms.All(Function(k) Stub("/log").Contains("TCP thread=" & (1000000000L + n * 10L + k) & " "))))
+    End Sub
+
     Private Sub Post(n As Integer, room As Integer, text As String)
         Call New Net.WebClient().DownloadString("http://nway.stub/post?lv=" & n & "&room=" & room & "&user=" & (500 + room) & "&text=" & text)
     End Sub
@@ -42,7 +47,7 @@ Public Class SeatTests
                f.Button74.PerformClick()
                f.Button75.PerformClick()
            End Sub)
-        Threading.Thread.Sleep(1500)
+        Listening(41, 6, 7, 8, 9)
         For k = 6 To 9
             Post(41, k, "room" & k)
         Next
@@ -67,7 +72,7 @@ Public Class SeatTests
                f.Button4.PerformClick()
                f.Button71.PerformClick()
            End Sub)
-        Threading.Thread.Sleep(1500)
+        Listening(43, 1, 2)
         Post(43, 1, "inA")
         Post(43, 2, "inB")
         Dim all = Function() Rows("Nwayallcomment", "Total_DataGridView")
