@@ -91,12 +91,21 @@ Public Class AlertTests
         SetGlobal("LIVEID", "lv11")
         SetGlobal("token", "tok11")
         Ui(Sub() f.CheckBox85.Checked = True)
-        Using c As New TcpClient("127.0.0.1", 20891)
+        ' The box starts the listener on its own thread: connect once it listens.
+        Dim c As TcpClient = Nothing
+        Assert.True(WaitFor(Function()
+                                Try
+                                    c = New TcpClient("127.0.0.1", 20891)
+                                    Return True
+                                Catch ex As SocketException
+                                    Return False
+                                End Try
+                            End Function))
+        Using c
             Dim b = Text.Encoding.UTF8.GetBytes("<chat cmd=""red"" name=""bot"">from20891</chat>")
             c.GetStream().Write(b, 0, b.Length)
         End Using
-        Dim web As New WebClient With {.Encoding = Text.Encoding.UTF8}
-        Assert.True(WaitFor(Function() web.DownloadString("http://nway.stub/chats?thread=1000000110").Contains("from20891")))
+        Assert.True(WaitFor(Function() Stub("/chats?thread=1000000110").Contains("from20891")))
         Ui(Sub() f.CheckBox85.Checked = False)
         SetGlobal("nusi", False)
     End Sub
