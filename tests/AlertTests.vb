@@ -5,26 +5,7 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class AlertTests
-    ''' <summary>A default instance (My.Forms), read on the window's thread.</summary>
-    Friend Shared Function MyForm(name As String) As Form
-        Return Ui(Function()
-                      Dim forms = GetType(Form1).Assembly.GetType("WindowsApplication1.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                      Return CType(forms.GetType().GetProperty(name).GetValue(forms), Form)
-                  End Function)
-    End Function
-
-    Friend Shared Function Ctl(f As Object, name As String) As Object
-        Return f.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(f)
-    End Function
-
-    ''' <summary>A click as the control raises it (PerformClick does nothing on a hidden tab), on the window's thread.</summary>
-    Friend Shared Sub Click(c As Object)
-        Ui(Sub() c.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {EventArgs.Empty}))
-    End Sub
-
-    Friend Shared Sub SetGlobal(name As String, value As Object)
-        GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField(name).SetValue(Nothing, value)
-    End Sub
+    Inherits Form1Test
 
     <Fact>
     Public Sub SetFollowsTheTargetsNewBroadcast()
@@ -39,7 +20,7 @@ Public Class AlertTests
         Call New WebClient().DownloadString("http://nway.stub/alert?lv=4")
         Assert.True(WaitFor(Function() Ui(Function() f.TextBox1.Text) = "lv4"))
         Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
-        Click(f.Button1)
+        Disconnect()
         Click(f.Button9)
         Assert.Equal("セット", Ui(Function() f.Button9.Text))
     End Sub
@@ -90,9 +71,8 @@ Public Class AlertTests
         Dim f = App.Main
         Dim l As New TcpListener(IPAddress.Loopback, 20890)
         l.Start()
-        SetGlobal("start_time", "2026/12/15 0:00:00")
         Ui(Sub() f.CheckBox84.Checked = True)
-        CallForm("OnReceiveChat", "<chat thread=""1"" no=""3"" vpos=""100"" date=""1"" user_id=""77"" premium=""1"">hello20890</chat>")
+        Chat("77", "hello20890", "lv2602")
         Assert.True(WaitFor(Function() l.Pending()))
         Dim text As String
         Using c = l.AcceptTcpClient(), r As New IO.StreamReader(c.GetStream())
@@ -111,12 +91,21 @@ Public Class AlertTests
         SetGlobal("LIVEID", "lv11")
         SetGlobal("token", "tok11")
         Ui(Sub() f.CheckBox85.Checked = True)
-        Using c As New TcpClient("127.0.0.1", 20891)
+        ' The box starts the listener on its own thread: connect once it listens.
+        Dim c As TcpClient = Nothing
+        Assert.True(WaitFor(Function()
+                                Try
+                                    c = New TcpClient("127.0.0.1", 20891)
+                                    Return True
+                                Catch ex As SocketException
+                                    Return False
+                                End Try
+                            End Function))
+        Using c
             Dim b = Text.Encoding.UTF8.GetBytes("<chat cmd=""red"" name=""bot"">from20891</chat>")
             c.GetStream().Write(b, 0, b.Length)
         End Using
-        Dim web As New WebClient With {.Encoding = Text.Encoding.UTF8}
-        Assert.True(WaitFor(Function() web.DownloadString("http://nway.stub/chats?thread=1000000110").Contains("from20891")))
+        Assert.True(WaitFor(Function() Stub("/chats?thread=1000000110").Contains("from20891")))
         Ui(Sub() f.CheckBox85.Checked = False)
         SetGlobal("nusi", False)
     End Sub

@@ -3,6 +3,8 @@ Imports WindowsApplication1
 
 <Collection("Form1")>
 Public Class SeatTests
+    Inherits Form1Test
+
     ''' <summary>Sets the rooms of lvN as Form1's connect does (getstadingadd from the seat the site gave: F) and enables the seat buttons as the watch page's level 229 does.</summary>
     Private Sub Connect(n As Integer)
         Dim slot = n Mod 50
@@ -14,6 +16,11 @@ Public Class SeatTests
         m.GetMethod("getstadingadd").Invoke(Nothing, {"立ち見F列", m.GetField("MessageServerAddress").GetValue(Nothing), 2805 + slot + 6, "", "co1"})
         GetType(Form1).GetField("provider_type", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(App.Main, "community")
         CallForm("tamihantei", 229)
+    End Sub
+
+    ''' <summary>Waits until the stand-in saw the windows ask for the threads of the rooms of lvN.</summary>
+    Private Sub Listening(n As Integer, ParamArray rooms() As Integer)
+        Assert.True(WaitFor(Function() rooms.All(Function(k) Stub("/log").Contains("TCP thread=" & (1000000000L + n * 10L + k) & " "))))
     End Sub
 
     Private Sub Post(n As Integer, room As Integer, text As String)
@@ -40,7 +47,7 @@ Public Class SeatTests
                f.Button74.PerformClick()
                f.Button75.PerformClick()
            End Sub)
-        Threading.Thread.Sleep(1500)
+        Listening(41, 6, 7, 8, 9)
         For k = 6 To 9
             Post(41, k, "room" & k)
         Next
@@ -65,7 +72,7 @@ Public Class SeatTests
                f.Button4.PerformClick()
                f.Button71.PerformClick()
            End Sub)
-        Threading.Thread.Sleep(1500)
+        Listening(43, 1, 2)
         Post(43, 1, "inA")
         Post(43, 2, "inB")
         Dim all = Function() Rows("Nwayallcomment", "Total_DataGridView")

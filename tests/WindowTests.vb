@@ -1,8 +1,9 @@
 Imports WindowsApplication1
-Imports NwayTests.AlertTests
 
 <Collection("Form1")>
 Public Class WindowTests
+    Inherits Form1Test
+
     <Fact>
     Public Sub TagsListedAddedAndDeleted()
         Dim f = App.Main
@@ -38,11 +39,8 @@ Public Class WindowTests
     <Fact>
     Public Sub PreviewGetsFlashVarsOfTheCommentsVideo()
         Dim f = App.Main
-        Dim tbl As DataTable = Ctl(f, "tbl")
-        Ui(Sub()
-               tbl.Rows.Add("1", "これ見て sm9")
-               f.DataGridView1.CurrentCell = f.DataGridView1.Rows(tbl.Rows.Count - 1).Cells(1)
-           End Sub)
+        Chat("506", "これ見て sm9")
+        Ui(Sub() f.DataGridView1.CurrentCell = RowsOf("506").Last().Cells(1))
         Click(f.ToolStripMenuItem3)
         Dim p = MyForm("preview512")
         Assert.StartsWith("v=sm9&videoId=sm9&thumbTitle=Video sm9", Ui(Function() CStr(Ctl(p, "AxShockwaveFlash1").FlashVars)))
@@ -62,6 +60,15 @@ Public Class WindowTests
         Dim cmd = Ui(Function() CStr(Ctl(v, "TextBox3").Text))
         Assert.StartsWith("rtmpdump -vr ""rtmp://127.0.0.1:1935/live"" -C S:""", cmd)
         Assert.EndsWith(""" -m 10 -o - | vlc -", cmd)
+        ' The batch file does not run here: the worker's MsgBox (この放送は再生できません) is closed so that its thread ends.
+        Dim box As Form = Nothing
+        Assert.True(WaitFor(Function()
+                                box = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm"))
+                                Return box IsNot Nothing
+                            End Function))
+        box.Invoke(Sub() box.Close())
+        Dim worker As Threading.Thread = Ctl(v, "vlcp")
+        Assert.True(WaitFor(Function() Not worker.IsAlive))
         Ui(Sub() v.Close())
     End Sub
 
@@ -71,7 +78,6 @@ Public Class WindowTests
         CallForm("commandline", New Object() {New String() {"Nway.exe", "-n", "lv15"}})
         Assert.Equal("lv15", Ui(Function() f.TextBox1.Text))
         Assert.True(WaitFor(Function() Ui(Function() f.Button1.Text) = "切断"))
-        Click(f.Button1)
     End Sub
 
     <Fact>
@@ -87,7 +93,6 @@ Public Class WindowTests
            End Sub)
         Assert.Equal("lv21", Ui(Function() f.TextBox1.Text))
         Assert.Equal("切断", Ui(Function() f.Button1.Text))
-        Click(f.Button1)
     End Sub
 
     <Fact>
@@ -134,13 +139,10 @@ Public Class WindowTests
         Dim encoder = Process.Start(New ProcessStartInfo(IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2"), IO.Path.GetFullPath("../../../../stubs/nle/bin/Debug/net48/VHMultiWriterExt2.exe")) With {.UseShellExecute = False})
         Try
             Assert.True(WaitFor(Function() Process.GetProcessesByName("VHMultiWriterExt2").Length > 0))
-            Ui(Sub()
-                   f.CheckBox101.Checked = True
-                   f.TextBox1.Text = "lv23"
-               End Sub)
-            Click(f.Button1)
+            Ui(Sub() f.CheckBox101.Checked = True)
+            Connect("lv23")
             Assert.True(CBool(Field("nlestart")))
-            Click(f.Button1)
+            Disconnect()
         Finally
             Ui(Sub() f.CheckBox101.Checked = False)
             encoder.Kill()
