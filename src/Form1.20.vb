@@ -743,10 +743,19 @@ Partial Public Class Form1
         For j As Integer = 0 To 4
             stList.Add(stArray(j))
         Next
-
+        Invoke(New anketolabel(AddressOf __ankelabel), stList)
     End Sub
 
+    ''' <summary>
+    ''' アンケート結果(各回答の割合、1000分率)をポップアップで出す。
+    ''' </summary>
     Private Sub __ankelabel(ByVal ankestring As System.Collections.Generic.List(Of String))
+        AlertWindow1.Title = "アンケート結果"
+        AlertWindow1.Message = ""
+        For j As Integer = 0 To ankestring.Count - 1
+            AlertWindow1.Message &= (j + 1) & ": " & Val(ankestring(j)) / 10 & "%  "
+        Next
+        AlertWindow1.Show()
     End Sub
 
     Private Sub TrackBa4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar4.ValueChanged

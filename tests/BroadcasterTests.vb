@@ -58,6 +58,22 @@ Public Class BroadcasterTests
     End Sub
 
     <Fact>
+    Public Sub PollResultIsShownWhenShowresultArrives()
+        Dim f = App.Main
+        Connected("lv45", Sub()
+                              Ui(Sub()
+                                     f.que.Text = "好き?"
+                                     f.ans1.Text = "はい"
+                                     f.ans2.Text = "いいえ"
+                                 End Sub)
+                              CallForm("anstart_Click", Nothing, Nothing)
+                              Assert.True(WaitFor(Function() CBool(Field("ankestart"))))
+                              web.DownloadString("http://nway.stub/post?lv=45&user=1000&premium=3&text=" & Uri.EscapeDataString("/vote showresult per  615 385 0 0 0"))
+                              Assert.True(WaitFor(Function() Ui(Function() Application.OpenForms.Cast(Of Form).Any(Function(p) p.Text = "アンケート結果"))))
+                          End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExtensionButtonMovesEndTimePostsSuccessAndPlaysSound()
         Dim f = App.Main
         Dim m = GetType(Form1).Assembly.GetType("WindowsApplication1.Module1").GetField("end_time")
