@@ -181,7 +181,7 @@ Partial Public Class Form1
             CheckBox79.Checked = se.tamiorekote
             CheckBox78.Checked = se.tamiorekotepre
             CheckBox77.Checked = se.tamiore184
-            CheckBox82.Checked = se.tamiore184
+            CheckBox82.Checked = se.tamioreatama
 
             TextBox26.Text = se.tamioreatamastring
             CheckBox83.Checked = se.tamiorekyouiku

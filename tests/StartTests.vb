@@ -22,11 +22,20 @@ Public Class StartTests
     Public Sub SettingsSurviveSaveAndLoad()
         Dim f = App.Main
         Dim path = IO.Path.Combine(App.ProgramFolder(), "config.sav")
-        Ui(Sub() f.TextBox29.Text = "after-extension.sh")
+        Ui(Sub()
+               f.TextBox29.Text = "after-extension.sh"
+               f.CheckBox82.Checked = True
+               f.CheckBox77.Checked = False
+           End Sub)
         CallForm("configsave")
         Assert.True(IO.File.Exists(path))
-        Ui(Sub() f.TextBox29.Text = "")
+        Ui(Sub()
+               f.TextBox29.Text = ""
+               f.CheckBox82.Checked = False
+           End Sub)
         CallForm("configload")
         Assert.Equal("after-extension.sh", Ui(Function() f.TextBox29.Text))
+        Assert.True(Ui(Function() f.CheckBox82.Checked))
+        Ui(Sub() f.CheckBox82.Checked = False)
     End Sub
 End Class
