@@ -516,7 +516,9 @@ Partial Public Class Form1
                     Threading.Thread.Sleep(500)
                     Button1_Click(Nothing, Nothing)
                 Else
-                    If TextBox1.Text = "" Then
+                    ' TextBox1 was cleared above, so LIVEID tells whether this window has watched a broadcast yet.
+                    If LIVEID = "" Then
+                        TextBox1.Text = "lv" & LV_ID
                         Button1_Click(Nothing, Nothing)
                     Else
                         Shell(My.Application.Info.DirectoryPath & "\Nway.exe -n lv" & LV_ID, AppWinStyle.NormalFocus)
