@@ -27,14 +27,14 @@ Public Module Chats
         Dim f = App.Main
         Dim row = RowsOf(id).Last()
         Ui(Sub() f.DataGridView1.CurrentCell = row.Cells(0))
-        f.BeginInvoke(Sub() item.PerformClick())
+        Dim clicked = f.BeginInvoke(Sub() item.PerformClick())
         Dim dlg = MyForm("Form2")
         Assert.True(WaitFor(Function() Ui(Function() dlg.Visible)))
         Ui(Sub()
                dlg.Controls.OfType(Of TextBox).First().Text = text
                dlg.AcceptButton.PerformClick()
            End Sub)
-        Assert.True(WaitFor(Function() Not Ui(Function() dlg.Visible)))
+        Assert.True(WaitFor(Function() clicked.IsCompleted), "the menu item's handler did not return")
     End Sub
 End Module
 
