@@ -150,9 +150,9 @@ Partial Public Class Form1
 
             Case Keys.Z Or Keys.Alt
                 TextBox1.Text = ""
-                ' arthread must already be assigned, or IsAlive throws. A new thread is started
-                ' only when the old one has finished and Button9 reads "解除".
-                If arthread.IsAlive = False And Button9.Text = "解除" Then
+                ' A new thread is started only when Button9 reads "解除" (arthread is set) and the
+                ' old one has finished.
+                If Button9.Text = "解除" AndAlso arthread.IsAlive = False Then
 
                     arthread = New System.Threading.Thread(AddressOf saba)
 
@@ -325,7 +325,7 @@ Partial Public Class Form1
         webb.Activate()
     End Sub
 
-    Private Sub TextBox7_TextChanged(sender As Object, e As EventArgs)
+    Private Sub TextBox7_TextChanged(sender As Object, e As EventArgs) Handles TextBox7.TextChanged
 
         ' More than 60 characters turns red unless nusi is set.
         If TextBox7.Text.Length > 60 And nusi = False Then
@@ -649,7 +649,7 @@ Partial Public Class Form1
         atname = CheckBox4.Checked
     End Sub
 
-    Private Sub DataGridView1_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub DataGridView1_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.ColumnHeaderMouseClick
         ' Clearing the current cell before the header click sorts keeps the selection from jumping
         ' to the old cell's new position.
         DataGridView1.CurrentCell = Nothing

@@ -12,7 +12,7 @@ Partial Public Class Form1
 
     Private comentsql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\comedata.db")
 
-    Private firstcomentlist As List(Of String)
+    Private firstcomentlist As New List(Of String)
 
     Private columswiht As Boolean
     Private datagridviewsort2 As New datagridviewsort(AddressOf datagridviewsortrun)
@@ -106,7 +106,7 @@ Partial Public Class Form1
         columswiht = True
     End Sub
 
-    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         ' DoWork runs off the UI thread. Invoke runs the delegate on the UI thread, where grid
         ' styles can be changed.
         Me.Invoke(datagridviewsort2)
@@ -135,7 +135,7 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub DataGridView1_Sorted(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DataGridView1_Sorted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Sorted
         ' RunWorkerAsync throws while the worker is busy, so a sort that arrives during a recolour
         ' pass is skipped.
         If BackgroundWorker1.IsBusy Then
@@ -469,7 +469,7 @@ Partial Public Class Form1
             ' The request asks for comments as of eight hours after the broadcast end.
             Dim kako As Date = DateAdd(DateInterval.Hour, 8, end_time)
             Dim force As Integer = 0
-            Dim saab As Integer = kako.ToFileTimeUtc / 10000000 - 1164450600000 / 100
+            Dim saab As Integer = kako.ToFileTimeUtc / 10000000 - 11644473600
             Dim data As String = String.Format("<thread thread=""{0}"" res_from=""{1}"" version=""20061206"" when=""{2}"" waybackkey=""{3}"" user_id=""{4}"" /> ", ThreadId, "-1000", saab, waybackkey, userid)
             Dim tcp As System.Net.Sockets.TcpClient = New System.Net.Sockets.TcpClient(MessageServerAddress, CInt(Integer.Parse(MessageServerPort)))
             Dim syamer As New Liveinfo

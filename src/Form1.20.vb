@@ -27,6 +27,7 @@ Partial Public Class Form1
     Private Sub CheckBox25_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox25.CheckedChanged
         ' Timer2 runs while keep-alive is checked and connected as the owner (nusi), as adddatagrid restarts it.
         If CheckBox25.Checked And nusi Then
+            Timer2.Interval = keepalivetime
             Timer2.Enabled = True
         Else
             Timer2.Enabled = False
@@ -34,7 +35,7 @@ Partial Public Class Form1
         keepalivec = CheckBox25.Checked
     End Sub
 
-    Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
         ' Accepts only the digits 1 to 9 and Backspace, so 0 cannot be typed.
         If ((e.KeyChar < "1"c Or e.KeyChar > "9"c) And e.KeyChar <> ControlChars.Back) Then
             e.Handled = True
@@ -675,7 +676,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button40.Click
         Dim cd As New ColorDialog()
 
         'はじめの選択色を設定

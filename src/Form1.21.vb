@@ -15,7 +15,7 @@ Partial Public Class Form1
     ''' than the five listed names. The listed cases are empty, so they fall through and let the
     ''' menu open.
     ''' </summary>
-    Private Sub brocombocontext_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub brocombocontext_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles brocombocontext.Opening
         If Button1.Text = "切断" Then
             e.Cancel = True
             Exit Sub
@@ -183,7 +183,7 @@ Partial Public Class Form1
         LinkLabel2_LinkClicked_1(Nothing, Nothing)
     End Sub
 
-    Private Sub ContextMenuStrip7_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip7_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip7.Opening
         常にpermToolStripMenuItem.Visible = nusi
         If perm Then
             常にpermToolStripMenuItem.Checked = True

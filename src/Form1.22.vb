@@ -107,7 +107,10 @@ Partial Public Class Form1
         ngcount2 = 0
         keepalivetime = CInt(NumericUpDown4.Value * 1000)
         getkakocome = NumericUpDown1.Value
+        livestatus = ""
         livepic(LIVEID, cookies)
+        If livestatus <> "ok" Then Exit Sub
+        If CheckBox76.Checked Then Button51_Click(Nothing, Nothing)
         getapi(LIVEID, cookies)
         samneget(LIVEID)
         If CheckBox101.Checked = True And nusi = True And Process.GetProcessesByName("VHMultiWriterExt2").Length > 0 Then
@@ -122,6 +125,40 @@ Partial Public Class Form1
         Timer1.Interval = 1000
         Timer1.Enabled = True
         Button1.Text = "切断"
+    End Sub
+
+    ''' <summary>
+    ''' コメント欄のメニュー: メニューを開いた行のコメントと発言者で、出す項目を決める。
+    ''' </summary>
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
+        If DataGridView1.SelectedRows.Count = 0 Then Exit Sub
+        Dim row As DataGridViewRow = DataGridView1.SelectedRows(DataGridView1.SelectedRows.Count - 1)
+        Dim message As String = CStr(row.Cells(1).Value)
+        dougahanbetu(message)
+        動画を再生するToolStripMenuItem.Visible = sm <> ""
+        とりあえずマイリストToolStripMenuItem.Visible = sm <> ""
+        URLを開くToolStripMenuItem.Visible = message.Contains("http://") Or message.Contains("https://")
+        運営コマンドToolStripMenuItem.Visible = nusi
+        NGユーザーと追加ToolStripMenuItem.Visible = nusi
+        NwayローカルNGに追加.Visible = CStr(row.Cells(6).Value) <> ""
+    End Sub
+
+    ''' <summary>
+    ''' 更新: 今選んでいるブラウザのクッキーを読み直す。
+    ''' </summary>
+    Private Sub Button58_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button58.Click
+        cookies = New CookieContainer
+        cookieget()
+    End Sub
+
+    ''' <summary>
+    ''' 下のお知らせリンク: Tagのアドレスを選んだブラウザで開く。
+    ''' </summary>
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        If cookies.Count = 0 Then
+            cookieget()
+        End If
+        Shell(bropath & " " & CStr(LinkLabel1.Tag), AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
@@ -291,7 +328,7 @@ Partial Public Class Form1
         Try
             Dim wc As New WebClient
             Dim s As String = wc.DownloadString("http://live.nicovideo.jp/api/getwaituser?v=" & LIVEID)
-            Return Regex.Match(s, "[0-9]+").Value
+            Return XDocument.Parse(s).Root.Element("count").Value
         Catch
             Return "0"
         End Try

@@ -327,7 +327,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub Button13_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button13_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
 
         getapi(LIVEID, cookies)
         ' The alert sound plays only when a wave path is set. Player errors are ignored.

@@ -296,9 +296,7 @@ Public Class command
         Dim str() As String = {"ue", "shita"}
 
         For Each d As String In str
-            Form1.TextBox6.Text = Form1.TextBox6.Text.Replace(d & " ", "")
-            Form1.TextBox6.Text = Form1.TextBox6.Text.Replace(d, "")
-            Form1.TextBox6.Text = Form1.TextBox6.Text.Replace(" " & d, "")
+            Form1.TextBox6.Text = System.Text.RegularExpressions.Regex.Replace(Form1.TextBox6.Text, "(^| )" & d & "(?= |$)", "")
         Next
     End Sub
 

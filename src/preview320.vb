@@ -52,7 +52,7 @@ Public Class preview320
             Dim Ele As Xml.XmlNode
             xmlDOM.LoadXml(Content)
             Ele = xmlDOM.Item("nicovideo_thumb_response")
-            If Ele.Attributes.Item("status").Value = "ok" Then
+            If Ele.Attributes("status").Value = "ok" Then
                 Dim titlee = Ele.Item("thumb").Item("title").InnerText
                 Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding("UTF-8")
                 ' Title and description are stored URL-encoded as UTF-8, but the caption gets the

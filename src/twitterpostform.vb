@@ -14,7 +14,7 @@ Public Class twitterpostform
     End Sub
 
     Private Sub twitterpostform_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        TextBox1.Text = Form1.TextBox7.Text & " #" & twitterhashtag & " http://live.nicovideo.jp/watch/" & LIVEID
+        TextBox1.Text = Form1.TextBox7.Text & " " & twitterhashtag & " http://live.nicovideo.jp/watch/" & LIVEID
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click

@@ -21,20 +21,41 @@ Public Class MenuTests
         Ui(Sub() App.Main.ComboBox11.Text = "無")
     End Sub
 
+    ''' <summary>Right-clicks the row of a text as the user does and opens the grid's menu; returns the items it offers.</summary>
+    Private Shared Function MenuOn(text As String) As List(Of ToolStripItem)
+        Return Ui(Function()
+                      Dim f = App.Main, g = f.DataGridView1
+                      GetType(DataGridView).GetMethod("OnCellMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellMouseEventArgs(1, RowOf(text), 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+                      f.ContextMenuStrip1.Show(g, Drawing.Point.Empty)
+                      Dim offered = f.ContextMenuStrip1.Items.Cast(Of ToolStripItem)().Where(Function(x) x.Visible).ToList()
+                      f.ContextMenuStrip1.Close()
+                      Return offered
+                  End Function)
+    End Function
+
     <Fact>
-    Public Sub MainPlayPostsPlayOfTheClickedVideo()
+    Public Sub GridMenuOffersItemsByRowAndPlaysTheRightClickedVideo()
+        Dim f = App.Main
         Connect("lv2241")
         Stub("/post?lv=2241&user=563&text=" & Uri.EscapeDataString("見て sm9"))
-        Assert.True(WaitFor(Function() RowOf("見て sm9") >= 0))
-        Ui(Sub()
-               Dim g = App.Main.DataGridView1, i = RowOf("見て sm9")
-               g.ClearSelection()
-               g.Rows(i).Selected = True
-               g.CurrentCell = g.Rows(i).Cells(1)
-               GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(1, i)})
-               App.Main.メインToolStripMenuItem.PerformClick()
-           End Sub)
+        Stub("/post?lv=2241&user=563&text=" & Uri.EscapeDataString("http://example.com/"))
+        Assert.True(WaitFor(Function() RowOf("http://example.com/") >= 0))
+        Dim video = MenuOn("見て sm9")
+        Assert.All({f.動画を再生するToolStripMenuItem, f.とりあえずマイリストToolStripMenuItem, f.運営コマンドToolStripMenuItem, f.NGユーザーと追加ToolStripMenuItem, f.NwayローカルNGに追加}, Sub(i) Assert.Contains(i, video))
+        Assert.DoesNotContain(f.URLを開くToolStripMenuItem, video)
+        Dim url = MenuOn("http://example.com/")
+        Assert.Contains(f.URLを開くToolStripMenuItem, url)
+        Assert.DoesNotContain(f.動画を再生するToolStripMenuItem, url)
+        MenuOn("見て sm9")
+        Click(f.メインToolStripMenuItem)
         Assert.True(WaitFor(Function() Stub("/chats?thread=1000022410").Contains(">/play sm9<")))
+        Connect("lv2246")
+        Stub("/post?lv=2246&user=563&text=viewer-menu")
+        Assert.True(WaitFor(Function() RowOf("viewer-menu") >= 0))
+        Dim viewer = MenuOn("viewer-menu")
+        Assert.DoesNotContain(f.運営コマンドToolStripMenuItem, viewer)
+        Assert.DoesNotContain(f.NGユーザーと追加ToolStripMenuItem, viewer)
+        Assert.Contains(f.NwayローカルNGに追加, viewer)
     End Sub
 
     ''' <summary>Watches lv with the log on while two comments arrive, opens 過去ログ and right-clicks and loads its table.</summary>

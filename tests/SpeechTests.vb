@@ -69,4 +69,25 @@ Public Class SpeechTests
             p.Kill()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TamiyasuOperatorReadsFromConnectWhenStartOnConnectIsChecked()
+        Dim f = App.Main
+        Dim p = StartStandIn("TamiyasuOperator")
+        Try
+            CallForm("Button52_Click", Nothing, Nothing)
+            Ui(Sub()
+                   f.CheckBox75.Checked = True
+                   f.CheckBox76.Checked = True
+               End Sub)
+            Connect("lv2252")
+            Stub("/post?lv=2252&user=583&text=tami")
+            Assert.Contains("tam", Heard(p))
+        Finally
+            Disconnect()
+            Ui(Sub() f.CheckBox76.Checked = False)
+            CallForm("Button52_Click", Nothing, Nothing)
+            p.Kill()
+        End Try
+    End Sub
 End Class
