@@ -45,10 +45,14 @@ Public Class MainWindowTests
         Dim f = App.Main
         Connect("lv2251")
         Stub("/log?clear=1")
-        Ui(Sub() f.CheckBox25.Checked = True)
+        Ui(Sub()
+               f.CheckBox25.Checked = False
+               f.CheckBox25.Checked = True
+           End Sub)
+        Assert.True(Ui(Function() f.Timer2.Enabled))
         Threading.Thread.Sleep(1500)
         Ui(Sub() f.CheckBox25.Checked = False)
-        Assert.DoesNotContain("/api/broadcast/lv2251 body=is184=1&mail=&body=%2fkeepalive", Stub("/log"))
+        Assert.DoesNotContain("OPERATOR lv2251 keepalive", Stub("/log"))
     End Sub
 
     <Fact>
