@@ -347,8 +347,11 @@ Public Class NwayStandingH
         If ismsg = "" Then Exit Sub
         If ismsg = "/delete/" Then
 
-            Sqlclass.cmd.CommandText = String.Format("DELETE FROM kote WHERE id = '{0}'", Replace(id, "'", "''"))
+            Sqlclass.cmd.CommandText = "DELETE FROM kote WHERE id = @id"
+            Sqlclass.cmd.Parameters.Clear()
+            Sqlclass.cmd.Parameters.AddWithValue("@id", id)
             Sqlclass.cmd.ExecuteNonQuery()
+            Sqlclass.cmd.Parameters.Clear()
             deleteuser(id)
         Else
 
