@@ -35,7 +35,7 @@ Partial Public Class Form1
         keepalivec = CheckBox25.Checked
     End Sub
 
-    Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox13.KeyPress
+    Private Sub TextBox13_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         ' Accepts only the digits 1 to 9 and Backspace, so 0 cannot be typed.
         If ((e.KeyChar < "1"c Or e.KeyChar > "9"c) And e.KeyChar <> ControlChars.Back) Then
             e.Handled = True
