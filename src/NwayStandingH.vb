@@ -293,79 +293,11 @@ Public Class NwayStandingH
     End Sub
 
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
-        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows   '選択した行のindexを取得
-            datagridindex = r.Index
-        Next
-        Dim cmin As Integer
-        cmin = datagridindex
-        If cmin < 0 Then Exit Sub       '行がなき場合に処理終了
-        Dim comment As String = DataGridView1.Rows(cmin).Cells(1).Value.ToString   '選択した行のコメントを取得
-        If IsNumeric(tbl.Rows(datagridindex).Item(6)) = True Then
-            IDから名前を取得.Visible = True
-            ユーザーページを開くToolStripMenuItem.Visible = True
-        Else
-            IDから名前を取得.Visible = False
-            ユーザーページを開くToolStripMenuItem.Visible = False
-        End If
-        NGユーザーに追加ToolStripMenuItem.Visible = nusi
-
-        If InStr(1, comment, "http://") >= 1 Then
-            URLを開くToolStripMenuItem.Visible = True
-        Else
-            URLを開くToolStripMenuItem.Visible = False
-        End If
-
+        StandingMenu.Opening(DataGridView1, tbl, datagridindex, IDから名前を取得, ユーザーページを開くToolStripMenuItem, NGユーザーに追加ToolStripMenuItem, URLを開くToolStripMenuItem)
     End Sub
 
     Private Sub 名前をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
-        Form2.Text = "名前をつける"
-        Dim i As Integer
-        Dim x As String
-        Dim name As String
-        Dim id As String
-        i = datagridindex
-        Dim ismsg As String
-        i = Me.DataGridView1.CurrentRow.Index
-
-        id = DataGridView1.Rows(i).Cells(6).Value.ToString
-        name = DataGridView1.Rows(i).Cells(2).Value.ToString
-        x = DataGridView1.Rows(i).Cells(1).Value.ToString
-        If name <> "" Then
-            Form2.TextBox1.Text = name
-        End If
-        If InStr(1, x, "＠") > 0 Then
-            Form2.TextBox1.Text = Mid$(x, InStr(1, x, "＠") + 1, Len(x))
-        End If
-        If InStr(1, x, "@") > 0 Then
-            Form2.TextBox1.Text = Mid$(x, InStr(1, x, "@") + 1, Len(x))
-        End If
-        Form2.TextBox1.TabIndex = 0 '初始設定(連続名前入れ用)
-        Form2.TextBox1.Focus()
-        Form2.ShowDialog()
-        ismsg = Form2.TextBox1.Text
-        Form2.TextBox1.Text = ""
-        If ismsg = "" Then Exit Sub
-        If ismsg = "/delete/" Then
-
-            Sqlclass.cmd.CommandText = "DELETE FROM kote WHERE id = @id"
-            Sqlclass.cmd.Parameters.Clear()
-            Sqlclass.cmd.Parameters.AddWithValue("@id", id)
-            Sqlclass.cmd.ExecuteNonQuery()
-            Sqlclass.cmd.Parameters.Clear()
-            deleteuser(id)
-        Else
-
-
-            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
-            Dim s As String
-
-
-            Dim iro As Color
-            iro = DataGridView1.Rows(i).DefaultCellStyle.BackColor
-            s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
-            giveaname(id, ismsg)
-            Call Sqlclass.KOTEINSERT(id, ismsg, s)
-        End If
+        StandingMenu.GiveName(DataGridView1, Sqlclass, AddressOf deleteuser, AddressOf giveaname)
     End Sub
     Private Sub deleteuser(ByVal id As String)
         Dim a As Integer
@@ -388,41 +320,7 @@ Public Class NwayStandingH
         End With
     End Sub
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
-        Dim i As Integer
-        With DataGridView1
-            i = datagridindex
-
-            Dim id As String = DataGridView1.Rows(i).Cells(6).Value.ToString
-            Dim name As String = DataGridView1.Rows(i).Cells(2).Value.ToString
-
-
-            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
-
-            i = Me.DataGridView1.CurrentRow.Index
-            Dim sccd As New ColorDialog
-            Dim bk As Color
-            sccd.Reset()
-            bk = DataGridView1.Rows(i).DefaultCellStyle.BackColor
-            sccd.Color = bk
-            sccd.FullOpen = True
-            If sccd.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                Dim iro As Color
-                iro = sccd.Color
-                DataGridView1.Rows(i).DefaultCellStyle.BackColor = iro
-                Dim s As String
-                s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
-                '色をデータベースに書き込む 
-                Sqlclass.colorinsert(id, name, s)
-                givenameid = id
-                givecolor2 = iro
-                givecolorrgb = s
-                DataGridView1.CurrentCell = Nothing
-                Call givecolor(id, iro, s)
-            Else
-                DataGridView1.Rows(i).DefaultCellStyle.BackColor = bk
-            End If
-        End With
-        DataGridView1.CurrentCell = Nothing
+        StandingMenu.GiveColor(DataGridView1, datagridindex, Sqlclass, AddressOf givecolor)
     End Sub
     Private Sub givecolor(ByVal id As String, ByVal color As Color, ByVal colorrgb As String)
         Dim idstr As String
@@ -471,27 +369,7 @@ Public Class NwayStandingH
     End Sub
 
     Private Sub IDから名前を取得_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDから名前を取得.Click
-        Dim name As String
-        Dim i As Integer
-        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows
-            i = r.Index
-        Next
-        i = Me.DataGridView1.CurrentRow.Index
-        With DataGridView1
-            name = getuser(.Rows(i).Cells(6).Value.ToString)
-            If name = "" Then Exit Sub
-            .Rows(i).Cells(2).Value = name
-            If DataGridView1.Rows(i).DefaultCellStyle.BackColor = Nothing Then DataGridView1.Rows(i).DefaultCellStyle.BackColor = System.Drawing.Color.White
-
-            Dim iro As Color
-            Dim s As String
-            iro = .Rows(i).DefaultCellStyle.BackColor
-            s = iro.R.ToString + "," + iro.G.ToString + "," + iro.B.ToString
-            givenameid = .Rows(i).Cells(6).Value.ToString
-            givenamename = name
-            giveaname(givenameid, name)
-            Call Sqlclass.KOTEINSERT(.Rows(i).Cells(6).Value, name, s)
-        End With
+        StandingMenu.NameFromId(DataGridView1, Sqlclass, AddressOf getuser, AddressOf giveaname)
     End Sub
     Private Function getuser(ByVal userid As String) As String
         Dim url As String = "http://ext.nicovideo.jp/thumb_user/" + userid + "/friend" ' リクエストを送る先のURL
@@ -616,59 +494,7 @@ Public Class NwayStandingH
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
-        If NowcastUser.Visible = True Then
-            NowcastUser.Close()
-        End If
-        Dim i As Integer
-        For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows
-            i = r.Index
-        Next
-        i = Me.DataGridView1.CurrentRow.Index
-        Dim userid As String = DataGridView1.Rows(i).Cells(6).Value.ToString
-        Dim tb As New DataTable
-        Dim col As DataColumn
-        col = New DataColumn
-        col.DataType = System.Type.GetType("System.Int32")
-        col.ColumnName = "No"
-        col.AutoIncrement = False
-        col.Caption = "No"
-        col.ReadOnly = True
-        col.Unique = False
-        tb.Columns.Add(col)
-        tb.Columns.Add("Message")
-
-
-        For a As Integer = 0 To tbl.Rows.Count - 1
-            If tbl.Rows(a)(6).ToString = userid Then
-                tb.Rows.Add(tbl.Rows(a)(0), tbl.Rows(a)(1))
-            End If
-        Next
-        Dim changeurl As String
-        Dim req As HttpWebRequest
-        changeurl = "http://www.nicovideo.jp/user/" & userid & "/friend"
-        req = CType(HttpWebRequest.Create(changeurl), HttpWebRequest)
-        req.CookieContainer = Module1.cookies
-        Try
-            Dim s As String
-            Using res As HttpWebResponse = CType(req.GetResponse(), HttpWebResponse)
-                Using sr As New IO.StreamReader(res.GetResponseStream())
-                    s = sr.ReadToEnd()
-                End Using
-            End Using
-
-            Dim imgurl As String
-            imgurl = Mid$(s, InStr(1, s, "http://usericon.nimg.jp/usericon/"), Len(s))
-            imgurl = Mid$(imgurl, 1, InStr(1, imgurl, """") - 1)
-            NowcastUser.PictureBox1.Load(imgurl)
-        Catch
-        End Try
-        NowcastUser.Label3.Text = userid
-        NowcastUser.Label4.Text = Sqlclass.coteselect(userid)
-        NowcastUser.Label6.Text = tb.Rows.Count
-        NowcastUser.Label7.Text = "立ち見H"
-        NowcastUser.DataGridView1.AutoGenerateColumns = True
-        NowcastUser.DataGridView1.DataSource = tb
-        NowcastUser.Show()
+        StandingMenu.UserComments(DataGridView1, tbl, Sqlclass, "立ち見H")
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click

@@ -82,4 +82,45 @@ Public Class SeatTests
         Assert.True(WaitFor(Function() Ui(Function() CType(Application.OpenForms("Nwayallcomment").Controls.Find("Total_DataGridView", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow).Any(Function(r) r.DefaultCellStyle.ForeColor = Drawing.Color.Green))), "room B rows are coloured")
         CallForm("disconnectsyori")
     End Sub
+
+    ''' <summary>Room D's row menu (the seat rooms D to I share it): items fit the right-clicked row, 名前をつける names every row of the user, /delete/ gives the id back.</summary>
+    <Fact>
+    Public Sub SeatRowMenuFitsTheRowAndNamesTheUser()
+        Dim f = App.Main
+        Connect(42)
+        Ui(Sub()
+               f.Button4.PerformClick()
+               f.Button15.PerformClick()
+           End Sub)
+        Listening(42, 4)
+        Post(42, 4, "one")
+        Post(42, 4, Uri.EscapeDataString("http://two"))
+        Dim d = MyForm("NwayStandingD")
+        Dim grid As DataGridView = Ctl(d, "DataGridView1")
+        Assert.True(WaitFor(Function() Ui(Function() grid.RowCount) = 2))
+        Dim fits = {"IDから名前を取得", "URLを開くToolStripMenuItem", "NGユーザーに追加ToolStripMenuItem"}
+        Dim offered = Function(row As Integer) Ui(Function()
+                                                      GetType(DataGridView).GetMethod("OnCellMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellMouseEventArgs(1, row, 0, 0, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))})
+                                                      Dim menu As ContextMenuStrip = Ctl(d, "ContextMenuStrip1")
+                                                      menu.Show(grid, Drawing.Point.Empty)
+                                                      Dim shown = String.Join(",", menu.Items.Cast(Of ToolStripItem)().Where(Function(x) x.Visible AndAlso fits.Contains(x.Name)).Select(Function(x) x.Name))
+                                                      menu.Close()
+                                                      Return shown
+                                                  End Function)
+        Assert.Equal("IDから名前を取得", offered(0))
+        Assert.Equal("IDから名前を取得,URLを開くToolStripMenuItem", offered(1))
+        For Each name In {"太郎", "/delete/"}
+            Dim clicked = d.BeginInvoke(Sub() CType(Ctl(d, "名前をつけるToolStripMenuItem"), ToolStripItem).PerformClick())
+            Dim dlg = MyForm("Form2")
+            Assert.True(WaitFor(Function() Ui(Function() dlg.Visible)))
+            Ui(Sub()
+                   dlg.Controls.OfType(Of TextBox).First().Text = name
+                   dlg.AcceptButton.PerformClick()
+               End Sub)
+            Assert.True(WaitFor(Function() clicked.IsCompleted))
+            Dim expected = If(name = "太郎", name, "504")
+            Assert.True(WaitFor(Function() Ui(Function() grid.Rows.Cast(Of DataGridViewRow).All(Function(r) CStr(r.Cells(2).Value) = expected))), name)
+        Next
+        CallForm("disconnectsyori")
+    End Sub
 End Class
