@@ -37,6 +37,7 @@ Partial Public Class Form1
     Dim nlestart As Boolean
     Public comeh As New come(AddressOf adddatagrid)
     Private forboumsg As String
+    Private ReadOnly forboulock As New Object
     ''' <summary>
     ''' Nothing is read unless a BouyomiChan process is running. Messages starting with
     ''' bouyomicancelstr are always dropped, and past comments (kako) are never read.
@@ -45,27 +46,29 @@ Partial Public Class Form1
         If Process.GetProcessesByName("BouyomiChan").Length = 0 Then
             Exit Sub
         End If
-        Dim vo As New System.Threading.Thread(AddressOf Me.bouyomi2)
+        Dim vo As New System.Threading.Thread(New ThreadStart(Sub()
+                                                                  SyncLock forboulock
+                                                                      forboumsg = msg
+                                                                      bouyomi2()
+                                                                  End SyncLock
+                                                              End Sub))
         If bouyomicancel = True And InStr(1, msg, bouyomicancelstr) = 1 Then Exit Sub
         If CheckBox1.Checked = True And kako = False Then
             If prepre = 3 And CheckBox14.Checked = True Then Exit Sub
-            If prepre = 3 And (InStr(1, msg, "/", 1) = 1 Or InStr(1, msg, "<", 1)) And CheckBox12.Checked = True Then Exit Sub
-            If prepre = 2 And (InStr(1, msg, "/", 1) = 1 Or InStr(1, msg, "<", 1)) And CheckBox12.Checked = True Then Exit Sub
+            If prepre = 3 And (InStr(1, msg, "/", 1) = 1 Or InStr(1, msg, "<", 1) = 1) And CheckBox12.Checked = True Then Exit Sub
+            If prepre = 2 And (InStr(1, msg, "/", 1) = 1 Or InStr(1, msg, "<", 1) = 1) And CheckBox12.Checked = True Then Exit Sub
             If InStr(1, msg, "/press", 1) = 1 Or InStr(1, msg, "/disc", 1) = 1 Then
                 If CheckBox12.Checked = True Then Exit Sub
-                ' The text is handed to the thread through forboumsg, not as an argument. A second
-                ' call before bouyomi2 runs overwrites it.
-                forboumsg = msg
+                ' Each thread sets forboumsg and calls bouyomi2 while holding forboulock, so
+                ' concurrent calls do not share the text.
                 vo.Start()
             Else
                 If prepre = 3 And Not CheckBox14.Checked = True Then
-                    forboumsg = msg
                     vo.Start()
                 Else
                     ' And binds tighter than Or, so this is (prepre <> 3 And Not /press) Or (Not
                     ' /disc And CheckBox12).
                     If prepre <> 3 And Not InStr(1, msg, "/press", 1) = 1 Or Not InStr(1, msg, "/disc", 1) = 1 And CheckBox12.Checked = True Then
-                        forboumsg = msg
                         vo.Start()
                     Else
                     End If
@@ -117,9 +120,15 @@ Partial Public Class Form1
                     ' turns that space into the NUL that terminates each message.
                     sendBytes(sendBytes.Length - 1) = 0
                     stream.Write(sendBytes, 0, sendBytes.Length)
-                    ' Exactly BUFFER_SIZE2 bytes. Only what this single Read returns is parsed.
+                    ' Exactly BUFFER_SIZE2 bytes. Reading continues while more data is waiting or
+                    ' the last message is not yet terminated by a NUL.
                     Dim readBytes As Byte() = New Byte(BUFFER_SIZE2 - 1) {}
                     Dim size As Integer = stream.Read(readBytes, 0, readBytes.Length)
+                    Do While size > 0 AndAlso size < readBytes.Length AndAlso (stream.DataAvailable OrElse readBytes(size - 1) <> 0)
+                        Dim n As Integer = stream.Read(readBytes, size, readBytes.Length - size)
+                        If n = 0 Then Exit Do
+                        size += n
+                    Loop
                     ' The whole buffer is decoded, not just size bytes, so the zero padding splits
                     ' into empty entries that fail the prefix test.
                     Dim receiveData As String = utf8.GetString(readBytes)
@@ -191,7 +200,7 @@ Partial Public Class Form1
             sendBytes(sendBytes.Length - 1) = 0
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim buff As New List(Of Byte)()
-            Dim mestr As String
+            Dim mestr As String = ""
             Dim readBytes As Byte()
             Dim size As Integer
             Do
@@ -199,6 +208,7 @@ Partial Public Class Form1
                 readBytes = New Byte(10240) {} '10240バイト（10KB）ずつ受信
                 '受信
                 size = ns.Read(readBytes, 0, readBytes.Length)
+                mestr = ""
 
                 ' Bytes collect in buff until a NUL arrives, so a message split across two reads
                 ' is joined before parsing. Decoding only whole messages also keeps a multi-byte
@@ -328,6 +338,7 @@ Partial Public Class Form1
             Dim se As SocketException = TryCast(ex.InnerException, SocketException)
             If TypeOf ex Is IOException AndAlso se IsNot Nothing AndAlso (se.SocketErrorCode = SocketError.TimedOut Or se.SocketErrorCode = SocketError.WouldBlock) Then
                 restart = True
+                tcp.Close()
                 ' Retry by recursion with restart set: the thread reply is ignored and only the
                 ' newest comment is re-requested. Only the innermost call reaches the disconnect
                 ' handling below, because each caller exits right after.
@@ -420,12 +431,12 @@ Partial Public Class Form1
         ' Nothing. The BC42105 suppression covers this path.
         If src = Nothing Then
         Else
-            src = src.Replace("&amp;", "&")
             src = src.Replace("&lt;", "<")
             src = src.Replace("&gt;", ">")
             src = src.Replace("&quot;", """")
             src = src.Replace("&#39;", "'")
             src = src.Replace("&#039;", "'")
+            src = src.Replace("&amp;", "&")
             Return src
         End If
     End Function
