@@ -121,11 +121,13 @@ Partial Public Class Form1
             stream = args.GetResponseStream()
             reader = New StreamReader(stream, e)
             Dim text2 As String = reader.ReadToEnd()
+            reader.Close()
             args.Close()
             If text2.Contains("status=error&error=0") Then
             End If
 
         Catch
+            MessageBox.Show("運営コメントを送信できませんでした")
         End Try
     End Sub
     Public Sub livepic(ByVal lv As String, ByVal cookies As CookieContainer)
@@ -395,6 +397,8 @@ err_Renamed:
         resStream = response.GetResponseStream()
         reader = New StreamReader(resStream, e)
         usertext = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         Try
             ' "item_id" is searched within a 30-character window. If it is absent, InStr gives 0,
             ' Mid throws, and the Catch takes over.
@@ -441,6 +445,8 @@ err_Renamed:
         stream2 = response.GetResponseStream()
         reader = New StreamReader(stream2, e)
         text2 = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         ' Success is assumed when "ok" appears anywhere in the response, with a case-sensitive
         ' comparison.
         If InStr(1, text2, "ok", vbBinaryCompare) >= 1 Then
@@ -473,6 +479,8 @@ err_Renamed:
         resStream = response.GetResponseStream()
         reader = New StreamReader(resStream, e)
         usertext = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
 
         ' Any parse failure here falls back to gettoken2, which reads the same page again and
         ' posts through addmylist2.
@@ -551,6 +559,8 @@ err_Renamed:
         stream2 = response.GetResponseStream()
         reader = New StreamReader(stream2, e)
         text2 = reader.ReadToEnd()
+        reader.Close()
+        response.Close()
         If InStr(1, text2, "ok", vbBinaryCompare) >= 1 Then
             MessageBox.Show("マイリストに登録しました", "")
         Else
@@ -561,7 +571,7 @@ err_Renamed:
     End Sub
 
     Public Sub postmastarcoment()
-        ' mastercoment swallows its own errors, so these fields are cleared whether or not the
+        ' mastercoment handles its own errors, so these fields are cleared whether or not the
         ' post succeeded.
         mastercoment(LIVEID, uneicmd, uneicome, cookies)
         uneicmd = ""
