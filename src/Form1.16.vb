@@ -9,6 +9,8 @@ Imports System.Data.SQLite
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
+    Private configloadretrying As Boolean
+
 
     Private Sub configload()
         ' Opened outside the Try, so a missing config.sav throws to the caller instead of taking
@@ -411,7 +413,8 @@ Partial Public Class Form1
             GC.Collect(2)
         Catch ex As Exception
             Console.WriteLine(ex.Message)
-            fs.Close()
+            If fs IsNot Nothing Then fs.Close()
+            If configloadretrying Then Exit Sub
             Try
                 ' Any failure above lands here, whether from the XML, a prelocations text without
                 ' "/", or a value outside a control's range. config.sav is deleted first because
@@ -424,8 +427,11 @@ Partial Public Class Form1
                 System.IO.File.Copy(My.Application.Info.DirectoryPath & "\config.bak", My.Application.Info.DirectoryPath & "\config.sav")
                 ' Reloads from the restored copy. If that copy parses, configbackup runs again on
                 ' it.
+                configloadretrying = True
                 configload()
+                configloadretrying = False
             Catch ex2 As Exception
+                configloadretrying = False
             End Try
 
         End Try
