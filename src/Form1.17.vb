@@ -256,15 +256,13 @@ Partial Public Class Form1
         Panel1.Location = New System.Drawing.Point(x, y)
 
         If DataGridView1.SortOrder <> SortOrder.Descending Then
-            ' When no row is displayed, this exit also skips the visual-styles width adjustment
-            ' below.
-            If DataGridView1.FirstDisplayedScrollingRowIndex < 0 Then
-                Exit Sub
-            End If
-            ' The grid auto-scrolls to the newest row unless it is sorted descending or CheckBox10
-            ' is checked.
-            If DataGridView1.RowCount > 0 And CheckBox10.Checked <> True Then
-                DataGridView1.FirstDisplayedScrollingRowIndex = DataGridView1.RowCount - 1
+            ' When no row is displayed, the auto-scroll below is skipped.
+            If DataGridView1.FirstDisplayedScrollingRowIndex >= 0 Then
+                ' The grid auto-scrolls to the newest row unless it is sorted descending or CheckBox10
+                ' is checked.
+                If DataGridView1.RowCount > 0 And CheckBox10.Checked <> True Then
+                    DataGridView1.FirstDisplayedScrollingRowIndex = DataGridView1.RowCount - 1
+                End If
             End If
         End If
 
@@ -456,9 +454,9 @@ Partial Public Class Form1
             Do
 
                 Dim genelator = New System.Random()
-                ' Random.Next excludes its upper bound, so indexes run from 1 to Count - 2 and
+                ' Random.Next excludes its upper bound, so indexes run from 1 to Count - 1 and
                 ' index 0 is never drawn. The loop repeats until a link starts with the watch URL.
-                Dim day As Integer = genelator.Next(1, List.Count - 1)
+                Dim day As Integer = genelator.Next(1, List.Count)
                 moviurl = List.Item(day).InnerText
                 If InStr(1, moviurl, "http://www.nicovideo.jp/watch") = 1 Then
                     Exit Do
@@ -482,7 +480,10 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-
+            Try
+                Invoke(real, -2, "")
+            Catch ex2 As Exception
+            End Try
         End Try
 
     End Sub
@@ -532,7 +533,7 @@ Partial Public Class Form1
 
                 Dim genelator = New System.Random()
                 ' The index range and retry loop work the same way as in newmoiveget2.
-                Dim day As Integer = genelator.Next(1, List.Count - 1)
+                Dim day As Integer = genelator.Next(1, List.Count)
                 moviurl = List.Item(day).InnerText
                 If InStr(1, moviurl, "http://www.nicovideo.jp/watch") = 1 Then
                     Exit Do
@@ -545,6 +546,7 @@ Partial Public Class Form1
             st = wc.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & moviurl)
             sr = New StreamReader(st, System.Text.Encoding.GetEncoding("UTF-8"))
             body1 = sr.ReadToEnd()
+            sr.Close()
 
             objXmlDoc.LoadXml(body1)
 
@@ -567,6 +569,8 @@ Partial Public Class Form1
 
             sr = New StreamReader(st, System.Text.Encoding.GetEncoding("UTF-8"))
             body3 = sr.ReadToEnd()
+            sr.Close()
+            wc.Dispose()
 
             count = "0"
             objXmlDoc.LoadXml(body3)
@@ -583,7 +587,10 @@ Partial Public Class Form1
             End If
 
         Catch ex As Exception
-
+            Try
+                Invoke(real, -2, "")
+            Catch ex2 As Exception
+            End Try
         End Try
 
     End Sub
