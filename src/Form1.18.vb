@@ -116,21 +116,34 @@ Partial Public Class Form1
             If DataGridView1.Rows.Count = 0 Then
                 Exit Sub
             End If
-            ' Only codes 3 and 6 are orange here, and all other rows are reset to black. A bad
-            ' colour string in any row ends the loop, so later rows keep their old colours.
+            ' Codes are coloured as when rows are added, and all other rows are reset to black. A
+            ' bad colour string leaves only that row's background as it was.
             For i As Integer = 0 To DataGridView1.Rows.Count - 1
-                If DataGridView1.Rows.Item(i).Cells(9).Value = 3 Or DataGridView1.Rows.Item(i).Cells(9).Value = 6 Then
+                If DataGridView1.Rows.Item(i).Cells(9).Value = 3 Or DataGridView1.Rows.Item(i).Cells(9).Value = 2 Then
                     DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
+                ElseIf DataGridView1.Rows.Item(i).Cells(9).Value = 7 Or DataGridView1.Rows.Item(i).Cells(9).Value = 6 Then
+                    If koushikiflag Then
+                        DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
+                    Else
+                        DataGridView1.Item(1, i).Style.ForeColor = Color.Blue
+                    End If
                 Else
                     DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
                 End If
+                If DataGridView1.Rows.Item(i).Cells(9).Value = 99 Then
+                    DataGridView1.Item(1, i).Style.ForeColor = Color.Red
+                End If
                 Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
-                Dim color1 As String = Mid(temp, 1, InStr(1, temp, ",") - 1)
-                Dim color2 As String = Mid(temp, InStr(1, temp, ",") + 1, Len(temp))
-                Dim color3 As String = color2
-                color2 = Mid(color2, 1, InStr(1, color2, ",") - 1)
-                color3 = Replace(color3, color2 + ",", "")
-                DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
+                If InStr(1, temp, ",") = 0 Then temp = Replace(temp, ".", ",")
+                Try
+                    Dim color1 As String = Mid(temp, 1, InStr(1, temp, ",") - 1)
+                    Dim color2 As String = Mid(temp, InStr(1, temp, ",") + 1, Len(temp))
+                    Dim color3 As String = color2
+                    color2 = Mid(color2, 1, InStr(1, color2, ",") - 1)
+                    color3 = Replace(color3, color2 + ",", "")
+                    DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
+                Catch
+                End Try
             Next
         Catch ex As Exception
         End Try
@@ -199,7 +212,7 @@ Partial Public Class Form1
                 Call getapi(LIVEID, cookies)
             End If
 
-            If saab Mod 1800 <> 0 Then
+            If saab Mod 1800 = 0 Then
                 Call livepic(LIVEID, cookies)
                 If nusi Then
                     Call getapi(LIVEID, cookies)
@@ -337,7 +350,7 @@ Partial Public Class Form1
         If Not logsaveflag Then Exit Sub
         ' This runs only while logsaveflag is set.
         Dim manevesql As New SQLiteConnection("Data Source=" & My.Application.Info.DirectoryPath & "\comedata.db")
-        Dim ssql As SQLiteCommand = comentsql.CreateCommand()
+        Dim ssql As SQLiteCommand = manevesql.CreateCommand()
         manevesql.Open()
         Dim tuple As SQLiteTransaction = manevesql.BeginTransaction()
         Try
@@ -481,16 +494,21 @@ Partial Public Class Form1
                 ' terminator. Messages on this connection are NUL-delimited.
                 sendBytes((sendBytes.Length - 1)) = 0
                 Dim bdn As String = ""
-                Dim listByte(2048) As Byte
+                Dim listByte(BUFFER_SIZE2 - 1) As Byte
                 Dim rcvBytes As Integer
                 Dim token As String
                 Dim tokens() As String
                 ns.Write(sendBytes, 0, sendBytes.Length)
                 If Not thread.IsAlive Then
                 End If
-                ' There is one Read of at most 2049 bytes. Only the chats that arrive in this
-                ' single read are handled.
+                ' Reading continues while more data is waiting or the last message is not yet
+                ' terminated by a NUL, up to BUFFER_SIZE2 bytes.
                 rcvBytes = ns.Read(listByte, 0, listByte.Length)
+                Do While rcvBytes > 0 AndAlso rcvBytes < listByte.Length AndAlso (ns.DataAvailable OrElse listByte(rcvBytes - 1) <> 0)
+                    Dim n As Integer = ns.Read(listByte, rcvBytes, listByte.Length - rcvBytes)
+                    If n = 0 Then Exit Do
+                    rcvBytes += n
+                Loop
                 If (rcvBytes = 0) Then
                 End If
                 ' The whole buffer is decoded, so the unused tail becomes NUL characters. The
@@ -514,10 +532,14 @@ Partial Public Class Form1
                 Application.DoEvents()
                 Application.DoEvents()
                 tcp.Close()
-            Catch
+            Catch ex As Exception
+                Console.WriteLine(ex.Message)
+            Finally
+                tcp.Close()
             End Try
 
         Catch ex As Exception
+            Console.WriteLine(ex.Message)
         End Try
     End Sub
     Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
