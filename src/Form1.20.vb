@@ -409,7 +409,7 @@ Partial Public Class Form1
                 conftext = tomoeconfig.Text()
                 conftext = conftext.Replace("*PATH*", voiceroid_vrxpath)
                 Dim sw As New System.IO.StreamWriter _
-        (voiceroid_vrxini_pass + "vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
+        (voiceroid_vrxini_pass + "\vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 sw.Write(conftext)
                 sw.Close()
@@ -448,7 +448,7 @@ Partial Public Class Form1
                 conftext = conftext.Replace("*PATH*", voiceroid_vrxpath)
 
                 Dim sw As New System.IO.StreamWriter _
-        (voiceroid_vrxini_pass + "vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
+        (voiceroid_vrxini_pass + "\vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 sw.Write(conftext)
                 sw.Close()
@@ -558,7 +558,7 @@ Partial Public Class Form1
                 conftext = conftext.Replace("*STOP*", CStr(st))
 
                 Dim sw As New System.IO.StreamWriter _
-        (voiceroid_vrxini_pass + "vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
+        (voiceroid_vrxini_pass + "\vrx.ini", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 sw.Write(conftext)
                 sw.Close()
             End Try
