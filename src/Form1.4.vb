@@ -145,13 +145,14 @@ Partial Public Class Form1
                 If MessageBox.Show("新しいVerが公開されていますVerUpしますか？", Me.Text, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                     StatusBar1.Text = "新しいVerが公開されています。新Verはver" & task & "です"
                     Try
-                        Dim wc As New System.Net.WebClient()
-                        wc.DownloadFile("http://app-updates.example/NwayUpdate.exe", My.Application.Info.DirectoryPath & "\NwayUpdate.exe")
-                        'アンマネージリソースの解放処理はDisposeを呼んで 
-                        wc.Dispose()
+                        Using wc As New System.Net.WebClient()
+                            wc.DownloadFile("http://app-updates.example/NwayUpdate.exe", My.Application.Info.DirectoryPath & "\NwayUpdate.exe")
+                            'アンマネージリソースの解放処理はDisposeを呼んで 
+                        End Using
                     Catch ex As System.Net.WebException
                         Dim webEx = ex
                         Dim errRes As HttpWebResponse = CType(webEx.Response, HttpWebResponse)
+                        If errRes Is Nothing Then Exit Sub
 
                         ' HTTPステータスコードのチェック例
                         Dim errStatusCode As String = errRes.StatusCode
@@ -190,7 +191,7 @@ Partial Public Class Form1
                     Dim seisei As String = ""
                     seisei = Mid(origoho, InStr(1, origoho, "<h3>番組説明 </h3>", CompareMethod.Binary), Len(origoho))
                     seisei = Mid(seisei, 1, InStr(1, seisei, "</li>") - 1)
-                    seisei = "<html>" & seisei & "</html>"
+                    seisei = "<!-- saved from url=(0014)about:internet -->" & vbCrLf & "<html>" & seisei & "</html>"
 
                     Dim stwriter As System.IO.StreamWriter = New StreamWriter(My.Application.Info.DirectoryPath & "\syousai.html", False, System.Text.Encoding.GetEncoding("utf-8"))
                     stwriter.Write(seisei)
@@ -220,6 +221,7 @@ Partial Public Class Form1
                     seisei = seisei.Replace("<div id=""jsFollowingAdMain"" class=""text_area"">", "")
                     seisei = Mid(seisei, 1, InStr(1, seisei, "jsFollowingAdSide", CompareMethod.Binary) - 1)
                     seisei = seisei.Replace("<div id=""", "")
+                    seisei = "<!-- saved from url=(0014)about:internet -->" & vbCrLf & seisei
 
                     Dim stwriter As System.IO.StreamWriter = New StreamWriter(My.Application.Info.DirectoryPath & "\syousai.html", False, System.Text.Encoding.GetEncoding("utf-8"))
                     stwriter.Write(seisei)
@@ -237,6 +239,7 @@ Partial Public Class Form1
     Private Sub Uaccheck()
         Try
             Dim s As Socket = New Socket(AddressFamily.InterNetwork, SocketType.Raw, ProtocolType.IP)
+            s.Close()
             CheckBox73.Visible = True
             uac = True
         Catch
@@ -252,6 +255,7 @@ Partial Public Class Form1
         regkey.SetValue("kotedbpath", My.Application.Info.DirectoryPath + "\test.db")
         regkey.SetValue("castnotextbox", TextBox1.Handle)
         regkey.SetValue("connectbutton", Button1.Handle)
+        regkey.Close()
     End Sub
     Private Sub testver()
         Me.Text = "Nway テストVer"
