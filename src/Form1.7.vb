@@ -200,7 +200,7 @@ Partial Public Class Form1
         Dim yamato As Integer = CInt(title.Length / 10)
         title = title.Replace(vbCrLf, "")
         For H = 1 To yamato - 1
-            title.Insert(H * 10, vbCrLf)
+            title = title.Insert(H * 10 + (H - 1) * 2, vbCrLf)
         Next
         AlertWindow1.Message = "                 　　     " & title & vbCrLf & title2
         ' The image is whatever getyoutube loaded into PictureBox2 just before invoking this.
@@ -227,10 +227,10 @@ Partial Public Class Form1
                 Dim cook As String = cookies.GetCookieHeader((New Uri("http://www.nicovideo.jp")))
 
 
-                If Not cook.Contains("nicosid=") Then
+                If Not cook.Contains("nicosid=") OrElse Not cook.Contains("user_session") Then
                 Else
-                    ' When nicosid= is present, the header is cut to start at user_session.
-                    ' user_session must then be present, since a start of 0 makes Mid throw here.
+                    ' When nicosid= and user_session are both present, the header is cut to start
+                    ' at user_session.
                     cook = Mid(cook, InStr(1, cook, "user_session"), Len(cook))
                 End If
 
@@ -569,11 +569,13 @@ ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Han
             Dim st As String
             Dim wc As New System.Net.WebClient
 
-            Dim strm As System.IO.Stream = wc.OpenRead("http://flapi.nicovideo.jp/api/getflv/" & uneicome)
+            Using strm As System.IO.Stream = wc.OpenRead("http://flapi.nicovideo.jp/api/getflv/" & uneicome)
 
-            Dim sr As New System.IO.StreamReader(strm, System.Text.Encoding.GetEncoding("UTF-8"))
+                Using sr As New System.IO.StreamReader(strm, System.Text.Encoding.GetEncoding("UTF-8"))
 
-            st = sr.ReadToEnd()
+                    st = sr.ReadToEnd()
+                End Using
+            End Using
             wc.Dispose()
             ' Only a response that starts with "error" counts as false. Network or read failures
             ' return True.

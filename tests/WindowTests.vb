@@ -154,7 +154,13 @@ Public Class WindowTests
         Dim f = App.Main
         SetGlobal("prelocation", Nothing)
         SetGlobal("LIVEID", "lv19")
+        ' Not logged in: Chrome's cookies for the site hold nicosid but no user_session.
+        Dim jar As Net.CookieContainer = Chats.ModuleField("cookies").GetValue(Nothing)
+        Dim loggedOut As New Net.CookieContainer()
+        loggedOut.Add(New Uri("http://www.nicovideo.jp"), New Net.Cookie("nicosid", "1"))
+        SetGlobal("cookies", loggedOut)
         Ui(Sub()
+               f.ComboBox1.Text = "Chrome"
                f.oldpreviewcheck.Checked = True
                f.StatusBar1.Text = "接続中"
            End Sub)
@@ -165,6 +171,8 @@ Public Class WindowTests
         Ui(Sub()
                p.Close()
                f.oldpreviewcheck.Checked = False
+               f.ComboBox1.Text = "IE"
            End Sub)
+        SetGlobal("cookies", jar)
     End Sub
 End Class
