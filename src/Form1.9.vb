@@ -252,8 +252,8 @@ Partial Public Class Form1
             If tamioperstart And kako = False Then
                 ' The empty branches are deliberate: they suppress speech for the matching cases.
                 If prepre = 3 And Me.CheckBox80.Checked Then
-                ElseIf prepre = 3 And (InStr(1, msg, "/", CompareMethod.Text) = 1 Or InStr(1, msg, "<", CompareMethod.Text)) And CheckBox81.Checked Then
-                ElseIf prepre = 2 And (InStr(1, msg, "/", CompareMethod.Text) = 1 Or InStr(1, msg, "<", CompareMethod.Text)) And CheckBox81.Checked Then
+                ElseIf prepre = 3 And (InStr(1, msg, "/", CompareMethod.Text) = 1 Or InStr(1, msg, "<", CompareMethod.Text) = 1) And CheckBox81.Checked Then
+                ElseIf prepre = 2 And (InStr(1, msg, "/", CompareMethod.Text) = 1 Or InStr(1, msg, "<", CompareMethod.Text) = 1) And CheckBox81.Checked Then
                 ElseIf InStr(1, msg, "/press", CompareMethod.Text) = 1 Or InStr(1, msg, "/disc", CompareMethod.Text) = 1 Then
                     ' /press and /disc comments are read only while CheckBox81 is unchecked.
                     If CheckBox81.Checked = False Then
