@@ -122,7 +122,7 @@ Public Class Form8
         Me.Icon = My.Forms.Form1.Icon
         Me.Height = 411
         Panel1.Visible = False
-        常に手前ToolStripMenuItem.Checked = False
+        常に手前ToolStripMenuItem.Checked = pretopmost
         CheckBox3.Checked = ippan184
 
         If pretopmost Then
@@ -134,7 +134,7 @@ Public Class Form8
 
             AxShockwaveFlash1.Location = New Point(0, 0)
             If コメント欄ToolStripMenuItem.Checked = True Then
-                Me.Height = 471 + Panel1.Height
+                Me.Height = 471
             Else
                 Me.Height = 471
             End If
@@ -222,7 +222,7 @@ Public Class Form8
         Else
             TextBox4.MaxLength = 60
             Panel1.Visible = True
-            Me.Height += Panel1.Height + 10
+            Me.Height += Panel1.Height
             コメント欄ToolStripMenuItem.Checked = True
         End If
        
@@ -235,7 +235,7 @@ Public Class Form8
     Private Sub 運営コメント欄ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 運営コメント欄ToolStripMenuItem.Click
         If 運営コメント欄ToolStripMenuItem.Checked = True Then
             運営コメント欄ToolStripMenuItem.Checked = False
-            AxShockwaveFlash1.Location = New Point(0, -63)
+            AxShockwaveFlash1.Location = New Point(-5, -63)
 
             If コメント欄ToolStripMenuItem.Checked = True Then
                 Me.Height = 411 + Panel1.Height
