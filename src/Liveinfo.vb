@@ -259,7 +259,8 @@ Public Class Liveinfo
                 userid = xmlnode("user")("user_id").InnerText
                 userdomein = xmlnode("user")("userDomain").InnerText
                 Exit Do
-
+            Else
+                Exit Do
             End If
 
         Loop
