@@ -24,7 +24,7 @@ Public Class MainClass
     ' オブジェクト読込処理
     Public Function LoadFromBinaryFile(ByVal path As String) As Object
 
-        Dim strm As New FileStream(path, FileMode.Open, FileAccess.Read)
+        Using strm As New FileStream(path, FileMode.Open, FileAccess.Read)
 
         With New BinaryFormatter
 
@@ -34,13 +34,14 @@ Public Class MainClass
             Return obj
 
         End With
+        End Using
 
     End Function
 
     ' オブジェクト保存処理
     Public Sub SaveToBinaryFile(ByVal obj As Object, ByVal path As String)
 
-        Dim strm As New FileStream(path, FileMode.Create, FileAccess.Write)
+        Using strm As New FileStream(path, FileMode.Create, FileAccess.Write)
 
         With New BinaryFormatter
 
@@ -48,6 +49,7 @@ Public Class MainClass
             strm.Close()
 
         End With
+        End Using
 
     End Sub
 
