@@ -147,7 +147,7 @@ Public Class VLCsetting
                     streamid = streamid.Substring(5, Len(streamid) - 5)
                     Console.WriteLine(streamid)
                     Module1.streamid = streamid
-                        Dim vlccommand As String = String.Format(rtmppath + ippanvlccommand, BatchArgument(vlcurl), BatchArgument(vlcticket), BatchArgument(Module1.streamid), vlcpath)
+                        Dim vlccommand As String = String.Format("""" & rtmppath & """" + ippanvlccommand, BatchArgument(vlcurl), BatchArgument(vlcticket), BatchArgument(Module1.streamid), """" & vlcpath & """")
 
                         Console.WriteLine(vlccommand)
 
@@ -206,6 +206,7 @@ Public Class VLCsetting
                                 vlcticket = Mid(vlcticket, 1, InStr(1, vlcticket, "</stream>", CompareMethod.Binary) - 1)
 
                                 vlcticket = vlcticket.Replace(use1, "auth=")
+                                vlcticket = vlcticket.Replace(use2, "uid=")
 
                                 ' Commas become path separators, so "a,b" becomes "a/b".
                                 playback = playback.Replace(",", "/")
@@ -267,7 +268,7 @@ Public Class VLCsetting
                         End If
 
 
-                        Dim OFFICIAL_VLC_COMMAND As String = String.Format(rtmppath + officialvlccommand, """" & BatchArgument(vlcurl), BatchArgument(vlcticket) & """", "http://live.nicovideo.jp/watch/" & BatchArgument(LIVEID), vlcpath)
+                        Dim OFFICIAL_VLC_COMMAND As String = String.Format("""" & rtmppath & """" + officialvlccommand, """" & BatchArgument(vlcurl), BatchArgument(vlcticket) & """", "http://live.nicovideo.jp/watch/" & BatchArgument(LIVEID), """" & vlcpath & """")
                         Console.WriteLine(OFFICIAL_VLC_COMMAND)
 
 
@@ -335,7 +336,10 @@ Public Class VLCsetting
 
         proid = Nothing
         For Each p In ps
-            Console.WriteLine("ファイル・パス名：" & p.MainModule.FileName)
+            Try
+                Console.WriteLine("ファイル・パス名：" & p.MainModule.FileName)
+            Catch
+            End Try
 
             Try
                 If list.Contains(p.Id) = False Then
@@ -362,7 +366,10 @@ Public Class VLCsetting
         proid = Nothing
         For Each p In ps
 
-            Console.WriteLine("ファイル・パス名：" & p.MainModule.FileName)
+            Try
+                Console.WriteLine("ファイル・パス名：" & p.MainModule.FileName)
+            Catch
+            End Try
 
             Try
                 If list.Contains(p.Id) = False Then

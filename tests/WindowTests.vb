@@ -58,8 +58,8 @@ Public Class WindowTests
         Click(Ctl(v, "Button1"))
         Assert.True(WaitFor(Function() Ui(Function() CStr(Ctl(v, "TextBox3").Text)) <> ""))
         Dim cmd = Ui(Function() CStr(Ctl(v, "TextBox3").Text))
-        Assert.StartsWith("rtmpdump -vr ""rtmp://127.0.0.1:1935/live"" -C S:""", cmd)
-        Assert.EndsWith(""" -m 10 -o - | vlc -", cmd)
+        Assert.StartsWith("""rtmpdump"" -vr ""rtmp://127.0.0.1:1935/live"" -C S:""", cmd)
+        Assert.EndsWith(""" -m 10 -o - | ""vlc"" -", cmd)
         ' The batch file does not run here: the worker's MsgBox (この放送は再生できません) is closed so that its thread ends.
         Dim box As Form = Nothing
         Assert.True(WaitFor(Function()
