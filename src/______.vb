@@ -66,6 +66,7 @@ Public Class コテハン管理
             End While
             reader.Close()
         Catch
+            reader.Close()
             sql.Close()
         End Try
         sql.Close()
@@ -141,7 +142,7 @@ Public Class コテハン管理
 
     Private Sub 削除ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 削除ToolStripMenuItem.Click
         'コテ削除
-        Dim selnum As Integer
+        Dim selnum As Integer = -1
         With Me.DataGridView1
             Dim DGR As DataGridViewRow
             For Each DGR In Me.DataGridView1.SelectedRows
@@ -187,27 +188,32 @@ Public Class コテハン管理
         sql.Close()
     End Sub
     Private Sub KOTEINSERT(ByVal id As String, ByVal kote As String, ByVal color As String)
-        sql.Open()
-        ' INSERT OR REPLACE replaces any row that clashes on a unique key, so the row colour is
-        ' passed in again to keep it.
-        cmd.CommandText = "INSERT OR REPLACE INTO kote (id,kote,color) VALUES (@id,@kote,@color)"
-        cmd.Parameters.Clear()
-        cmd.Parameters.AddWithValue("@id", id)
-        cmd.Parameters.AddWithValue("@kote", kote)
-        cmd.Parameters.AddWithValue("@color", color)
-        cmd.ExecuteNonQuery()
-
-        sql.Close()
+        Try
+            sql.Open()
+            ' INSERT OR REPLACE replaces any row that clashes on a unique key, so the row colour is
+            ' passed in again to keep it.
+            cmd.CommandText = "INSERT OR REPLACE INTO kote (id,kote,color) VALUES (@id,@kote,@color)"
+            cmd.Parameters.Clear()
+            cmd.Parameters.AddWithValue("@id", id)
+            cmd.Parameters.AddWithValue("@kote", kote)
+            cmd.Parameters.AddWithValue("@color", color)
+            cmd.ExecuteNonQuery()
+        Finally
+            sql.Close()
+        End Try
     End Sub
     Private Sub colorinsert(ByVal id As String, ByVal kote As String, ByVal color As String)
-        sql.Open()
-        cmd.CommandText = "INSERT OR REPLACE INTO kote (id,kote,color) VALUES (@id,@kote,@color)"
-        cmd.Parameters.Clear()
-        cmd.Parameters.AddWithValue("@id", id)
-        cmd.Parameters.AddWithValue("@kote", kote)
-        cmd.Parameters.AddWithValue("@color", color)
-        cmd.ExecuteNonQuery()
-        sql.Close()
+        Try
+            sql.Open()
+            cmd.CommandText = "INSERT OR REPLACE INTO kote (id,kote,color) VALUES (@id,@kote,@color)"
+            cmd.Parameters.Clear()
+            cmd.Parameters.AddWithValue("@id", id)
+            cmd.Parameters.AddWithValue("@kote", kote)
+            cmd.Parameters.AddWithValue("@color", color)
+            cmd.ExecuteNonQuery()
+        Finally
+            sql.Close()
+        End Try
     End Sub
     Private Function colorselect(ByVal kote As String) As String
         Dim reader As SQLiteDataReader
