@@ -75,6 +75,7 @@ Public Class alertcomform
 
     Private Sub KOTEINSERT(ByVal div As String, ByVal id As String, ByVal name As String, ByVal owner As String)
         sql.Open()
+        Try
         cmd.CommandText = "INSERT OR REPLACE INTO list (div,id,name,owner) VALUES (@div,@id,@name,@owner)"
         cmd.Parameters.Clear()
         ' Each Nothing is stored as an empty string, so listview can read every column back as
@@ -85,7 +86,9 @@ Public Class alertcomform
         cmd.Parameters.AddWithValue("@owner", If(owner, ""))
         cmd.ExecuteNonQuery()
         cmd.Parameters.Clear()
-        sql.Close()
+        Finally
+            sql.Close()
+        End Try
     End Sub
 
 
@@ -186,10 +189,9 @@ Public Class alertcomform
         ' The return value is not used. The page name and owner arrive through conm and comas. The
         ' fetch runs before the duplicate check.
         coinfo(TextBox1.Text)
-        ' Checks only the rows the grid currently shows, which are the rows of dv under its
-        ' current filter.
-        For i = 0 To DataGridView1.Rows.Count - 1
-            If TextBox1.Text = CStr(DataGridView1.Rows(i).Cells(1).Value) Then
+        ' Checks every row of dt, including rows hidden by the current filter of dv.
+        For i = 0 To dt.Rows.Count - 1
+            If TextBox1.Text = CStr(dt.Rows(i)(1)) Then
                 MsgBox("すでに登録されています" & vbNewLine & "コミュ名に変更などがあれば削除後再登録をしてください")
                 Exit Sub
 
@@ -209,8 +211,8 @@ Public Class alertcomform
         End If
         TextBox1.Text = mh.Groups(1).Value
         chinfo(TextBox1.Text)
-        For i = 0 To DataGridView1.Rows.Count - 1
-            If TextBox1.Text = CStr(DataGridView1.Rows(i).Cells(1).Value) Then
+        For i = 0 To dt.Rows.Count - 1
+            If TextBox1.Text = CStr(dt.Rows(i)(1)) Then
                 MsgBox("すでに登録されています" & vbNewLine & "コミュ名に変更などがあれば削除後再登録をしてください")
                 Exit Sub
 
@@ -265,8 +267,8 @@ Public Class alertcomform
 
         Dim name As String = getuser(data)
 
-        For i = 0 To DataGridView1.Rows.Count - 1
-            If TextBox1.Text = CStr(DataGridView1.Rows(i).Cells(1).Value) Then
+        For i = 0 To dt.Rows.Count - 1
+            If TextBox1.Text = CStr(dt.Rows(i)(1)) Then
                 MsgBox("すでに登録されています" & vbNewLine & "ＩＤ名に変更などがあれば削除後再登録をしてください")
                 Exit Sub
 
@@ -417,7 +419,7 @@ Public Class alertcomform
     End Sub
 
     Private Sub 削除ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 削除ToolStripMenuItem.Click
-        Dim rowid As Integer
+        Dim rowid As Integer = -1
         With DataGridView1
 
             For Each row1 As DataGridViewRow In DataGridView1.SelectedRows
@@ -479,12 +481,24 @@ Public Class alertcomform
         DataGridView1_CellDoubleClick(Nothing, Nothing)
     End Sub
 
+    Private Function LikeEscape(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each ch As Char In s
+            If ch = "["c OrElse ch = "]"c OrElse ch = "*"c OrElse ch = "%"c Then
+                sb.Append("[").Append(ch).Append("]")
+            Else
+                sb.Append(ch)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
+
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         If CheckBox1.Checked = True Then
             ' Single quotes are doubled for the filter literal. For example, it's becomes 'it''s'.
-            ' % or * in the keyword act as wildcards. The filter is rebuilt only when the box is
+            ' %, *, [ and ] in the keyword are matched as plain characters. The filter is rebuilt only when the box is
             ' toggled, not when the keyword changes.
-            dv.RowFilter = String.Format(ComboBox2.Text + " LIKE '%{0}%'", TextBox2.Text.Replace("'", "''"))
+            dv.RowFilter = String.Format(ComboBox2.Text + " LIKE '%{0}%'", LikeEscape(TextBox2.Text).Replace("'", "''"))
         Else
             dv.RowFilter = ""
         End If
@@ -548,7 +562,7 @@ Public Class alertcomform
         End If
         With DataGridView1
 
-            Dim rowid As Integer
+            Dim rowid As Integer = -1
             For Each row1 As DataGridViewRow In DataGridView1.SelectedRows
                 rowid = row1.Index
             Next
@@ -577,7 +591,7 @@ Public Class alertcomform
         End If
         With DataGridView1
 
-            Dim rowid As Integer
+            Dim rowid As Integer = -1
             For Each row1 As DataGridViewRow In DataGridView1.SelectedRows
                 rowid = row1.Index
             Next
