@@ -30,7 +30,7 @@ Public Class coadd
     End Sub
     Private Sub deldone()
         Dim c As String
-        For i As Integer = 0 To Me.WebBrowser1.Document.All.Count - 1
+        For i As Integer = 0 To Me.WebBrowser1.Document.GetElementsByTagName("input").Count - 1
             c = Me.WebBrowser1.Document.GetElementsByTagName("input")(i).GetAttribute("value").ToString
 
             ' The button is found by its visible label, and only the first match is clicked.
@@ -44,7 +44,7 @@ Public Class coadd
     End Sub
     Private Sub adddone()
         Dim c As String
-        For i As Integer = 0 To Me.WebBrowser1.Document.All.Count - 1
+        For i As Integer = 0 To Me.WebBrowser1.Document.GetElementsByTagName("input").Count - 1
             c = Me.WebBrowser1.Document.GetElementsByTagName("input")(i).GetAttribute("value").ToString
 
             ' The join page is confirmed by the button labelled with this text.
