@@ -23,17 +23,18 @@ Public Class comentseverdb
             ' The value is bound as a parameter, not joined into the SQL text.
             com.Parameters.AddWithValue("@lv", lv)
             ' データベースからデータを読み込む処理
-            Dim reader As SQLiteDataReader = com.ExecuteReader
+            Using reader As SQLiteDataReader = com.ExecuteReader
 
-            If Not reader.IsDBNull(0) Then
-                Do While reader.Read()
+                If reader.HasRows Then
+                    Do While reader.Read()
 
-                    Dim lva As String = reader.GetString(0)
+                        Dim lva As String = reader.GetString(0)
 
-                    con.Close()
-                    Return lva
-                Loop
-            End If
+                        con.Close()
+                        Return lva
+                    Loop
+                End If
+            End Using
 
             con.Close()
             Return ""
@@ -41,6 +42,9 @@ Public Class comentseverdb
         Catch ex As System.Exception
 
             Return ""
+        Finally
+            com.Dispose()
+            con.Dispose()
         End Try
 
     End Function
