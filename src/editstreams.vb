@@ -7,6 +7,7 @@ Public Class editstreams
 
         ' Exact URL match only; a query string or trailing slash keeps the form hidden.
         If e.Url.ToString = "http://live.nicovideo.jp/editstream/" + LIVEID Then
+            Me.Opacity = 1
             Me.Visible = True
         End If
 
@@ -16,6 +17,6 @@ Public Class editstreams
     ''' Hidden until the edit page finishes loading.
     ''' </summary>
     Private Sub editstream_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Visible = False
+        Me.Opacity = 0
     End Sub
 End Class
