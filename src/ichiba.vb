@@ -99,9 +99,10 @@ Public Class ichiba
 
             If u.Contains("http://www.amazon.co.jp/dp/") Then
                 ' The id runs from after "dp/" to the next "/". For example, ".../dp/ABC123/x"
-                ' gives "ABC123". Without a following "/", the length is -1 and Mid throws.
+                ' gives "ABC123". Without a following "/", the rest of the link is the id.
                 Dim start As String = Mid(u, InStr(1, u, "dp/", CompareMethod.Binary) + 3, Len(u))
-                start = Mid(start, 1, InStr(1, start, "/", CompareMethod.Binary) - 1)
+                Dim slashpos As Integer = InStr(1, start, "/", CompareMethod.Binary)
+                If slashpos > 0 Then start = Mid(start, 1, slashpos - 1)
                 Console.WriteLine(start)
                 Dim url As String = String.Format("http://www.amazon.co.jp/gp/product/{0}/ref=as_li_ss_tl?ie=UTF8&camp=247&creative=7399&creativeASIN={1}&linkCode=as2", start, start)
                 res = res.Replace(u, url)
@@ -112,7 +113,7 @@ Public Class ichiba
         Next
         ' Prepends the header markup from TextBox1, which is the wrapper div and the stylesheet
         ' link.
-        res = TextBox1.Text & res
+        res = "<!-- saved from url=(0014)about:internet -->" & vbCrLf & TextBox1.Text & res
         Dim sw As New System.IO.StreamWriter( _
             My.Application.Info.DirectoryPath & "\ichiba.html", _
             False, _
@@ -128,7 +129,7 @@ Public Class ichiba
     End Sub
 
     Private Sub WebBrowser1_DocumentCompleted( sender As System.Object,  e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        WebBrowser1.Document.Encoding = "shift_jis"
+        WebBrowser1.Document.Encoding = "utf-8"
         ' Removes the temporary file once the page is loaded. File.Delete does not throw if an
         ' earlier event already removed it.
         System.IO.File.Delete(My.Application.Info.DirectoryPath & "\ichiba.html")
