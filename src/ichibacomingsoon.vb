@@ -25,9 +25,9 @@ Public Class ichibacomingsoon
         Dim endbutton As String = """display:none;"">"
         Dim buttontext As String
         buttontext = Mid(accesstext, InStr(1, accesstext, startbutton, CompareMethod.Binary), Len(accesstext))
-        ' The length is the marker's start plus its 16 characters, so the cut ends one character
-        ' past the closing ">". For example, a start of 40 takes 56 characters.
-        buttontext = Mid(buttontext, 1, InStr(1, buttontext, endbutton, CompareMethod.Binary) + Len(endbutton))
+        ' The length is the marker's start plus its 16 characters less one, so the cut ends at
+        ' the closing ">". For example, a start of 40 takes 55 characters.
+        buttontext = Mid(buttontext, 1, InStr(1, buttontext, endbutton, CompareMethod.Binary) + Len(endbutton) - 1)
         accesstext = accesstext.Replace(buttontext, "")
 
         ' Every title= gains TARGET="_blank", so link clicks raise NewWindow and go to the
@@ -35,7 +35,7 @@ Public Class ichibacomingsoon
         accesstext = accesstext.Replace("title=", "TARGET=""_blank"" title=")
 
         Dim sw As New System.IO.StreamWriter(My.Application.Info.DirectoryPath & "\ichiba3.html", False, System.Text.Encoding.GetEncoding("UTF-8"))
-        sw.Write(accesstext)
+        sw.Write("<!-- saved from url=(0014)about:internet -->" & vbCrLf & accesstext)
         sw.Close()
 
         Me.WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\ichiba3.html")
@@ -81,7 +81,7 @@ Public Class ichibacomingsoon
     End Function
 
     Private Sub WebBrowser1_DocumentCompleted( sender as System.Object,  e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        WebBrowser1.Document.Encoding = "shift_jis"
+        WebBrowser1.Document.Encoding = "utf-8"
         System.IO.File.Delete(My.Application.Info.DirectoryPath & "\ichiba3.html")
 
 
