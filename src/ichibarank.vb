@@ -32,6 +32,7 @@ Public Class ichibarank
             Dim bodya As String = body
             While bodya.Contains("<!-- item -->")
                 Dim itemlistfull As String = Mid(bodya, InStr(1, bodya, "<!-- item -->", CompareMethod.Binary), Len(bodya))
+                If Not itemlistfull.Contains("<!-- / item -->") Then Exit While
                 ' The cut ends at the "<" of the closing marker, and the next line restores the
                 ' rest. The block is then removed from bodya, so each pass shrinks it, provided
                 ' every item has a closing marker.
@@ -64,7 +65,7 @@ Public Class ichibarank
                 My.Application.Info.DirectoryPath & "\ichiba2.html", _
                 False, _
                 System.Text.Encoding.GetEncoding("UTF-8"))
-            sw.Write(accesstext)
+            sw.Write("<!-- saved from url=(0014)about:internet -->" & vbCrLf & accesstext)
             sw.Close()
             Me.WebBrowser1.Navigate(My.Application.Info.DirectoryPath & "\ichiba2.html")
 
@@ -75,7 +76,7 @@ Public Class ichibarank
 
 
     Private Sub WebBrowser1_DocumentCompleted( sender As System.Object,  e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
-        WebBrowser1.Document.Encoding = "shift_jis"
+        WebBrowser1.Document.Encoding = "utf-8"
         ' Deleted once the page is loaded; a repeat event finds no file, which File.Delete
         ' tolerates.
         System.IO.File.Delete(My.Application.Info.DirectoryPath & "\ichiba2.html")
