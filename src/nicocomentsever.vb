@@ -426,7 +426,13 @@ Public Class nicocomentsever
             esever2.standingIThreadId = (ethreadid + 9)
 
 
-            ' No wrap is applied on this path. Rows past slot 49 read the second copy of the list.
+            ' Stepping back past slot 0 wraps by 50, the length of one copy. Rows past slot 49 read
+            ' the second copy of the list.
+            If em < 0 Then
+                em = em + 50
+            Else
+
+            End If
             eserverinfoarray = eserverinfolist.Item(em).ToString.Split(":")
             esever2.arenaMessageServerAddress = eserverinfoarray(0).ToString()
             esever2.arenaMessageServerPort = eserverinfoarray(1).ToString()
@@ -542,10 +548,13 @@ Public Class nicocomentsever
 
             End Select
 
-            ' msg105 numbers its ports from 2845 rather than 2805, so the same last digit maps
-            ' into that range. Example: last digit 3 gives 2848 instead of 2808.
+            ' msg104 and msg105 number their ports from 2835 and 2845 rather than 2805, so the same
+            ' last digit maps into those ranges. Example: last digit 3 gives 2848 on msg105 instead
+            ' of 2808.
             If MessageServerAddress = "msg105.live.nicovideo.jp" Then
                 porte90 = porte + 2845
+            ElseIf MessageServerAddress = "msg104.live.nicovideo.jp" Then
+                porte90 = porte + 2835
             Else
 
             End If
@@ -1602,6 +1611,8 @@ Public Class nicocomentsever
                 em = em - 11
 
             Case Else
+                ethread = ThreadId
+                em = em
 
         End Select
 
@@ -1662,7 +1673,7 @@ Public Class nicocomentsever
         esever2.standingGMessageServerPort = eserverinfoarray(1).ToString()
 
         If (em + 8) > 65 Then
-            em = (-8)
+            em = em - 66
         Else
 
         End If

@@ -37,6 +37,18 @@ Public Class SeatTests
     End Function
 
     <Fact>
+    Public Sub RoomsBeforeTheFirstServerWrapToTheLast()
+        ' 立ち見F列 on msg101:2807, the third slot: the arena is six slots back, at the end of the list.
+        SetGlobal("ThreadId", "1000000456")
+        SetGlobal("MessageServerAddress", "msg101.live.nicovideo.jp")
+        SetGlobal("MessageServerPort", 2807)
+        Chats.ModuleField("ThreadId").DeclaringType.GetMethod("getstadingadd").Invoke(Nothing, {"立ち見F列", "msg101.live.nicovideo.jp", 2807, "", "co1"})
+        Assert.Equal("msg105.live.nicovideo.jp:2851", Chats.ModuleField("Arena_Messagesever").GetValue(Nothing) & ":" & Chats.ModuleField("Arena_Messageport").GetValue(Nothing))
+        Assert.Equal("msg101.live.nicovideo.jp:2805", Chats.ModuleField("StadingD_Messagesever").GetValue(Nothing) & ":" & Chats.ModuleField("StadingD_Messageport").GetValue(Nothing))
+        Assert.Equal("1000000450", CStr(Chats.ModuleField("Arena_thread").GetValue(Nothing)))
+    End Sub
+
+    <Fact>
     Public Sub SeatWindowsListTheirOwnRoom()
         Dim f = App.Main
         Connect(41)
