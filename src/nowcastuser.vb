@@ -9,6 +9,7 @@ Public Class NowcastUser
     Dim userid As String
     Public tr As New Thread(AddressOf Startrecivechat)
     Dim hantei As String
+    Dim chatclient As TcpClient
 
     Private Sub NowcastUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         DataGridView1.Columns(0).Width = 60
@@ -18,6 +19,12 @@ Public Class NowcastUser
         userid = Label3.Text
         Call saikousei()
 
+    End Sub
+
+    Private Sub NowcastUser_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If chatclient IsNot Nothing Then
+            chatclient.Close()
+        End If
     End Sub
    
     Private Sub saikousei()
@@ -64,6 +71,7 @@ Public Class NowcastUser
         ' than the five handled below leave the address empty, and the connection fails into the
         ' catch.
         hantei = Label7.Text
+        tr.IsBackground = True
         tr.Start()
     End Sub
     Private Sub Startrecivechat()
@@ -129,6 +137,7 @@ Public Class NowcastUser
             End If
             Dim enc As Encoding = System.Text.Encoding.UTF8
             Using client As New TcpClient(MessageAddress, Messageport)
+                chatclient = client
                 Using stream As NetworkStream = client.GetStream
 
 
@@ -145,6 +154,7 @@ Public Class NowcastUser
                     stream.Write(sendBytes, 0, sendBytes.Length)
 
                     Dim rcv As String
+                    Dim param As String = ""
                     Do
                         Dim buf As Byte() = New Byte(4095) {}
                         Dim read As Integer = stream.Read(buf, 0, buf.Length)
@@ -155,7 +165,6 @@ Public Class NowcastUser
                         ' The whole 4096-byte buffer is decoded, but it is new on each pass, so
                         ' unread bytes stay zero and the NUL split below drops them.
                         rcv = enc.GetString(buf)
-                        Dim param As String = ""
                         rcv = param & rcv
                         param = ""
 
@@ -181,6 +190,7 @@ Public Class NowcastUser
             End Using
             Exit Try
         Catch ex As SocketException
+            MessageBox.Show(ex.Message)
         Catch ex As Exception
             Console.WriteLine(ex.Message)
         End Try
