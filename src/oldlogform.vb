@@ -17,6 +17,11 @@ Public Class oldlogform
         If Form1.CheckBox7.Checked = True Then Form1.TopMost = True
     End Sub
 
+    Private Sub oldlogform_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        comentsql.Close()
+        sql.Close()
+    End Sub
+
     Private Sub oldlogform_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = Form1.Icon
         Me.Location = New System.Drawing.Point(Form1.Location.X, Form1.Location.Y)
@@ -87,6 +92,7 @@ Public Class oldlogform
         If DataGridView2.Visible = False Then
             ' Button1 switches between the log list and the loaded log, and clears the loaded rows
             ' first.
+            DataGridView2.Visible = True
             DataGridView1.SendToBack()
         Else
             DataGridView2.Visible = False
@@ -186,7 +192,8 @@ Public Class oldlogform
         Return color
     End Function
     Private Sub DataGridView2_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView2.RowsAdded
-        Dim index As Integer = e.RowIndex
+        For index As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
+        If DataGridView2.Rows(index).IsNewRow Then Continue For
         ' Cells(8) is the preindex column, which holds the log's kote value. Values 3 and 6 turn
         ' the message text orange-red and every other value leaves it black. CInt fails on a value
         ' that is not a number.
@@ -212,6 +219,7 @@ Public Class oldlogform
         ' RGB packs the parts in OLE order and FromOle reads that order back, so the colour comes
         ' out as written.
         DataGridView2.Rows(index).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(vp, g, r))
+        Next
 
     End Sub
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
@@ -265,6 +273,8 @@ Public Class oldlogform
             End While
             reader.Close()
         Catch ex As Exception
+        Finally
+            If reader IsNot Nothing Then reader.Close()
         End Try
         ' The rebind also runs after an error, so rows added before the error still show.
         Me.Invoke(Me.addt5)
@@ -273,6 +283,15 @@ Public Class oldlogform
     Dim addt5 As New addtble(AddressOf addt)
     Private Sub addt()
         DataGridView2.DataSource = tbl2
+        DataGridView2.Columns(7).Visible = False
+        DataGridView2.Columns(8).Visible = False
+        DataGridView2.Columns(9).Visible = False
+        For i As Integer = 0 To 6
+            DataGridView2.Columns(i).Width = Form1.DataGridView1.Columns(i).Width
+        Next
+        For Each c As DataGridViewColumn In DataGridView2.Columns
+            c.SortMode = DataGridViewColumnSortMode.NotSortable
+        Next
     End Sub
 
     Private Sub oldlogform_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
@@ -282,6 +301,10 @@ Public Class oldlogform
         DataGridView1.Height = StatusBar1.Location.Y - DataGridView1.Location.Y
     End Sub
     Private Sub 削除ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 削除ToolStripMenuItem.Click
+        If BackgroundWorker1.IsBusy = True Then
+            MsgBox("過去ログ読み込み中")
+            Exit Sub
+        End If
         Dim index As Integer
         For Each r As DataGridViewRow In DataGridView1.SelectedRows
             index = r.Index
@@ -340,8 +363,7 @@ Public Class oldlogform
         End If
         Directory.CreateDirectory("Commentlogxml")
 
-        ' XML export takes the current list row. CSV export uses the last right-clicked index
-        ' instead.
+        ' XML export takes the current list row, as CSV export does.
         datagridindex = DataGridView1.CurrentRow.Index
         Dim filename As String
         Dim tablename As String = DataGridView1.Rows(datagridindex).Cells(0).Value
@@ -363,6 +385,7 @@ Public Class oldlogform
             Me.ActivateMdiChild(Me)
             Exit Sub
         End If
+        datagridindex = DataGridView1.CurrentRow.Index
         Dim Tablename As String = DataGridView1.Rows(datagridindex).Cells(0).Value
         Dim filename As String = "Commentlogcsv\" & FilenameEscape(Tablename) & ".csv"
         Dim sw = New StreamWriter(filename)
@@ -374,7 +397,7 @@ Public Class oldlogform
                 End If
                 ' Every field is wrapped in double quotes and joined by commas, all ten columns
                 ' are written, and no header line is written.
-                line = line & """" & r(i).ToString & """"
+                line = line & """" & r(i).ToString.Replace("""", """""") & """"
             Next
             sw.WriteLine(line)
         Next
@@ -415,6 +438,10 @@ Public Class oldlogform
     End Sub
 
     Private Sub このユーザーの枠内発言ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内発言ToolStripMenuItem.Click
+        If BackgroundWorker1.IsBusy = True Then
+            MsgBox("過去ログ読み込み中")
+            Exit Sub
+        End If
         Dim id As String = DataGridView2.Rows(datagridindex).Cells(5).Value
         Dim [friend] As String
         Dim usericomini As String

@@ -63,8 +63,8 @@ Public Class MenuTests
         Ui(Sub() App.Main.logsavecheck.Checked = True)
         Connect("lv" & lv)
         Stub("/post?lv=" & lv & "&user=564&text=log-one")
-        Stub("/post?lv=" & lv & "&user=564&text=log-two")
-        Assert.True(WaitFor(Function() RowOf("log-two") >= 0))
+        Stub("/post?lv=" & lv & "&user=564&text=log-%22two%22")
+        Assert.True(WaitFor(Function() RowOf("log-""two""") >= 0))
         Disconnect()
         Ui(Sub() App.Main.logsavecheck.Checked = False)
         Click(App.Main.Button17)
@@ -88,6 +88,8 @@ Public Class MenuTests
         Dim lines = IO.File.ReadAllLines("Commentlogcsv\" & name & ".csv")
         Assert.Equal(2, lines.Length)
         Assert.Contains("""log-one""", lines(0))
+        ' A quote inside a field is doubled.
+        Assert.Contains("""log-""""two""""""", lines(1))
         Ui(Sub() o.Close())
     End Sub
 
