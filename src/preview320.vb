@@ -41,11 +41,15 @@ Public Class preview320
     End Sub
     Private Function gettitle(ByVal sm As String) As String
         Try
-            Dim WC As New Net.WebClient()
-            Dim Stream As IO.Stream = WC.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & sm)
-            Dim Reader As New IO.StreamReader(Stream, System.Text.Encoding.GetEncoding("UTF-8"))
-            Dim Content As String = Reader.ReadToEnd
-            WC.Dispose()
+            Dim Content As String
+            Using WC As New Net.WebClient()
+                Using Stream As IO.Stream = WC.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & sm)
+                    Using Reader As New IO.StreamReader(Stream, System.Text.Encoding.GetEncoding("UTF-8"))
+                        Content = Reader.ReadToEnd
+                    End Using
+                End Using
+                WC.Dispose()
+            End Using
             Dim xmlDOM As New System.Xml.XmlDocument
             ' Without a resolver, no external DTDs or entities are fetched while parsing.
             xmlDOM.XmlResolver = Nothing
