@@ -134,13 +134,15 @@ Public Class preview512
         Try
             Dim xmlDoc As String
 
-            Dim wc As New System.Net.WebClient()
-            Dim st2 As System.IO.Stream
+            Using wc As New System.Net.WebClient()
+                Dim st2 As System.IO.Stream
 
-            st2 = wc.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & sm)
-            Dim sr As New System.IO.StreamReader(st2, System.Text.Encoding.GetEncoding("UTF-8"))
-            xmlDoc = sr.ReadToEnd()
-            wc.Dispose()
+                st2 = wc.OpenRead("http://ext.nicovideo.jp/api/getthumbinfo/" & sm)
+                Using sr As New System.IO.StreamReader(st2, System.Text.Encoding.GetEncoding("UTF-8"))
+                    xmlDoc = sr.ReadToEnd()
+                End Using
+                wc.Dispose()
+            End Using
 
             Dim xmldoc2 As New Xml.XmlDocument
 
