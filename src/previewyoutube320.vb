@@ -65,10 +65,10 @@ Public Class previewyoutube320
                 Dim startword As String = "         "
                 Dim endword As String = "       - YouTube   "
 
-                ' Mid is 1-based, so starting at 9 (the startword length) drops 8 characters, and
+                ' Mid is 1-based, so starting at 10 (one past the startword length) drops 9 characters, and
                 ' the end cut drops 19. Only the lengths matter, and a shorter title makes Mid
                 ' throw.
-                title = Mid(title, startword.Length, Len(title))
+                title = Mid(title, startword.Length + 1, Len(title))
                 title = Mid(title, 1, Len(title) - endword.Length)
 
 
