@@ -40,12 +40,16 @@ Public Class previewyoutube512
             Else
                 url = url2
             End If
-            Dim client As New System.Net.WebClient()
-            Dim st As System.IO.Stream = client.OpenRead(url)
-            Dim sr As New System.IO.StreamReader(st, System.Text.Encoding.GetEncoding("UTF-8"))
-            Dim str As String = sr.ReadToEnd()
-            sr.Close()
-            st.Close()
+            Dim str As String = ""
+            Using client As New System.Net.WebClient()
+                Using st As System.IO.Stream = client.OpenRead(url)
+                    Using sr As New System.IO.StreamReader(st, System.Text.Encoding.GetEncoding("UTF-8"))
+                        str = sr.ReadToEnd()
+                        sr.Close()
+                        st.Close()
+                    End Using
+                End Using
+            End Using
             Dim m As System.Text.RegularExpressions.Match = _
                 System.Text.RegularExpressions.Regex.Match(str, _
                                                            "<title>([^<]+)<\/title>")
