@@ -146,10 +146,10 @@ Public Class tagview
                     End If
                 Next
 
-                ' After this loop cnt equals taglist.Count. For example, 3 tags fill labels 1 to 3
-                ' and the next loop clears 4 to 14. With no tags cnt stays 0 and all 14 are
-                ' cleared.
-                For cnt = 0 To taglist.Count - 1
+                ' After this loop cnt equals taglist.Count, at most 14. For example, 3 tags fill
+                ' labels 1 to 3 and the next loop clears 4 to 14. With no tags cnt stays 0 and all
+                ' 14 are cleared.
+                For cnt = 0 To Math.Min(taglist.Count, 14) - 1
                     Label(cnt + 1).Text = unsanitizing(taglist(cnt).ToString)
                 Next
                 For i As Integer = cnt + 1 To 14
