@@ -13,7 +13,7 @@ Public Class tcpout
             'UTF-8エンコーディングオブジェクトを作成する
             Dim enc As System.Text.Encoding = System.Text.Encoding.UTF8
             'TcpClientを作成し、サーバーと接続する
-            Dim tcp As New System.Net.Sockets.TcpClient("localhost", 20890)
+            Using tcp As New System.Net.Sockets.TcpClient("localhost", 20890)
 
             'NetworkStreamを取得する
             Dim ns As System.Net.Sockets.NetworkStream = tcp.GetStream()
@@ -32,6 +32,7 @@ Public Class tcpout
             ns.Write(sendBytes, 0, sendBytes.Length)
             '閉じる
             tcp.Close()
+            End Using
 
             Console.ReadLine()
         Catch ex As Exception
