@@ -51,8 +51,7 @@ Public Class ttcpin
                     resSize = ns.Read(resBytes, 0, resBytes.Length)
                     'Readが0を返した時はクライアントが切断したと判断
                     If resSize = 0 Then
-                        Console.ReadLine()
-                        Return
+                        Exit Do
                     End If
                     '受信したデータを蓄積する
                     ms.Write(resBytes, 0, resSize)
@@ -62,6 +61,8 @@ Public Class ttcpin
                 '受信したデータを文字列に変換
                 Dim receiveData As String = enc.GetString(ms.ToArray())
                 ms.Close()
+                ns.Close()
+                client.Close()
                 ' Messages received while nusi is False are discarded, not queued.
                 If nusi Then
                     onrecepasce(receiveData)
@@ -78,9 +79,9 @@ Public Class ttcpin
     Private Sub onrecepasce(ByVal receiveData As String)
         Try
 
-            ' Only the first chat element is kept. Without "</chat>" the text is cut to 7
+            ' Only the first chat element is kept. Without "</chat>" the text is cut to 6
             ' characters, fails to parse and is dropped silently.
-            receiveData = Mid(receiveData, 1, InStr(1, receiveData, "</chat>") + Len("</chat>"))
+            receiveData = Mid(receiveData, 1, InStr(1, receiveData, "</chat>") + Len("</chat>") - 1)
         Dim xDoc As New System.Xml.XmlDocument()
             ' DTD and entity references in the received text are not fetched.
             xDoc.XmlResolver = Nothing
@@ -159,6 +160,7 @@ Public Class ttcpin
             Dim sr As New System.IO.StreamReader(Rstream, enc)
             'HTMLを取得
             Dim [resStr] As [String] = sr.ReadToEnd()
+            sr.Close()
             res.Close()
 
         Catch
