@@ -20,6 +20,7 @@ Partial Public Class Form1
     Dim atnamerewrite As Boolean
     Dim nameget As Boolean
     Dim forvoicemsg As String
+    Private ReadOnly forvoicelock As New Object
     Dim nggadd As Boolean
     Dim ungcheck As Boolean
     Dim bspkengecolor As String

@@ -662,9 +662,14 @@ hatuu:
         reader.Close()
     End Function
     Private Sub ai(ByVal msg As String, ByVal prepre As String)
-        ' The message goes to ai2 through the shared forvoicemsg field, and the thread is
-        ' started only in the branches that speak.
-        Dim aaa33 As New Threading.Thread(AddressOf ai2)
+        ' Each thread sets forvoicemsg and calls ai2 while holding forvoicelock, so concurrent
+        ' calls do not share the text. The thread is started only in the branches that speak.
+        Dim aaa33 As New Threading.Thread(Sub()
+                                              SyncLock forvoicelock
+                                                  forvoicemsg = msg
+                                                  ai2()
+                                              End SyncLock
+                                          End Sub)
         If CheckBox47.Checked = True And InStr(1, msg, TextBox22.Text) = 1 Then
             Exit Sub
         End If
@@ -674,10 +679,10 @@ hatuu:
             If prepre = 3 And CheckBox67.Checked = True Then
                 Exit Sub
             End If
-            If prepre = 3 And (((InStr(1, msg, "/", CompareMethod.Text)) = 1) Or (InStr(1, msg, "<", CompareMethod.Text))) And CheckBox46.Checked = True Then
+            If prepre = 3 And (((InStr(1, msg, "/", CompareMethod.Text)) = 1) Or (InStr(1, msg, "<", CompareMethod.Text) = 1)) And CheckBox46.Checked = True Then
                 Exit Sub
             End If
-            If prepre = 2 And (((InStr(1, msg, "/", CompareMethod.Text)) = 1) Or (InStr(1, msg, "<", CompareMethod.Text))) And CheckBox46.Checked = True Then
+            If prepre = 2 And (((InStr(1, msg, "/", CompareMethod.Text)) = 1) Or (InStr(1, msg, "<", CompareMethod.Text) = 1)) And CheckBox46.Checked = True Then
                 Exit Sub
             End If
 
@@ -685,7 +690,6 @@ hatuu:
             If InStr(1, msg, "/press", CompareMethod.Text) = 1 Or InStr(1, msg, "/disc", CompareMethod.Text) = 1 Then
                 If CheckBox46.Checked = False Then
 
-                    forvoicemsg = msg
                     aaa33.Start()
                 End If
             Else
@@ -693,10 +697,8 @@ hatuu:
                 If prepre = 3 And CheckBox67.Checked = False Then
 
 
-                    forvoicemsg = msg
                     aaa33.Start()
                 ElseIf prepre <> 3 And InStr(1, msg, "/press", CompareMethod.Text) <> 1 Or InStr(1, msg, "/disc", CompareMethod.Text) <> 1 And CheckBox46.Checked = True Then
-                    forvoicemsg = msg
                     aaa33.Start()
                 End If
             End If
