@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-''' <summary>接続・受信・投稿・放送終了(issue 5)。lvN の arena thread は 1000000000 + N*10 (stubs/site/Site.vb)。</summary>
+''' <summary>接続・受信・投稿・放送終了。lvN の arena thread は 1000000000 + N*10 (stubs/site/Site.vb)。</summary>
 <Collection("Form1")>
 Public Class ConnectTests
     Inherits Form1Test

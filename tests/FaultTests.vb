@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports WindowsApplication1
 
-''' <summary>Faults of issue 16, each through the window as the program reaches it.</summary>
+''' <summary>Faults in single jobs, each through the window as the program reaches it.</summary>
 <Collection("Form1")>
 Public Class FaultTests
     Inherits Form1Test

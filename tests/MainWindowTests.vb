@@ -1,6 +1,6 @@
 Imports WindowsApplication1
 
-''' <summary>Main window parts that issue 15 wired: post box, first-comment colour, keep-alive period, 更新, notice link.</summary>
+''' <summary>Main window parts: post box, first-comment colour, keep-alive period, 更新, notice link.</summary>
 <Collection("Form1")>
 Public Class MainWindowTests
     Inherits Form1Test

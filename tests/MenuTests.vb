@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports WindowsApplication1
 
-''' <summary>Grid menu and 過去ログ jobs of issues 6 and 9, against stand-in broadcasts.</summary>
+''' <summary>Grid menu and 過去ログ jobs, against stand-in broadcasts.</summary>
 <Collection("Form1")>
 Public Class MenuTests
     Inherits Form1Test
