@@ -46,12 +46,12 @@ Partial Public Class Form1
         If Process.GetProcessesByName("BouyomiChan").Length = 0 Then
             Exit Sub
         End If
-        Dim vo As New System.Threading.Thread(New ThreadStart(Sub()
-                                                                  SyncLock forboulock
-                                                                      forboumsg = msg
-                                                                      bouyomi2()
-                                                                  End SyncLock
-                                                              End Sub))
+        Dim vo As New System.Threading.Thread(Sub()
+                                                  SyncLock forboulock
+                                                      forboumsg = msg
+                                                      bouyomi2()
+                                                  End SyncLock
+                                              End Sub)
         If bouyomicancel = True And InStr(1, msg, bouyomicancelstr) = 1 Then Exit Sub
         If CheckBox1.Checked = True And kako = False Then
             If prepre = 3 And CheckBox14.Checked = True Then Exit Sub
