@@ -11,7 +11,6 @@ Partial Public Class Form1
 
     Private configloadretrying As Boolean
 
-
     Private Sub configload()
         ' Opened outside the Try, so a missing config.sav throws to the caller instead of taking
         ' the backup path below.

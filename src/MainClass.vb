@@ -26,14 +26,14 @@ Public Class MainClass
 
         Using strm As New FileStream(path, FileMode.Open, FileAccess.Read)
 
-        With New BinaryFormatter
+            With New BinaryFormatter
 
-            Dim obj As Object = .Deserialize(strm)
-            strm.Close()
+                Dim obj As Object = .Deserialize(strm)
+                strm.Close()
 
-            Return obj
+                Return obj
 
-        End With
+            End With
         End Using
 
     End Function
@@ -43,12 +43,12 @@ Public Class MainClass
 
         Using strm As New FileStream(path, FileMode.Create, FileAccess.Write)
 
-        With New BinaryFormatter
+            With New BinaryFormatter
 
-            .Serialize(strm, obj)
-            strm.Close()
+                .Serialize(strm, obj)
+                strm.Close()
 
-        End With
+            End With
         End Using
 
     End Sub

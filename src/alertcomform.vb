@@ -76,16 +76,16 @@ Public Class alertcomform
     Private Sub KOTEINSERT(ByVal div As String, ByVal id As String, ByVal name As String, ByVal owner As String)
         sql.Open()
         Try
-        cmd.CommandText = "INSERT OR REPLACE INTO list (div,id,name,owner) VALUES (@div,@id,@name,@owner)"
-        cmd.Parameters.Clear()
-        ' Each Nothing is stored as an empty string, so listview can read every column back as
-        ' text.
-        cmd.Parameters.AddWithValue("@div", If(div, ""))
-        cmd.Parameters.AddWithValue("@id", If(id, ""))
-        cmd.Parameters.AddWithValue("@name", If(name, ""))
-        cmd.Parameters.AddWithValue("@owner", If(owner, ""))
-        cmd.ExecuteNonQuery()
-        cmd.Parameters.Clear()
+            cmd.CommandText = "INSERT OR REPLACE INTO list (div,id,name,owner) VALUES (@div,@id,@name,@owner)"
+            cmd.Parameters.Clear()
+            ' Each Nothing is stored as an empty string, so listview can read every column back as
+            ' text.
+            cmd.Parameters.AddWithValue("@div", If(div, ""))
+            cmd.Parameters.AddWithValue("@id", If(id, ""))
+            cmd.Parameters.AddWithValue("@name", If(name, ""))
+            cmd.Parameters.AddWithValue("@owner", If(owner, ""))
+            cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
         Finally
             sql.Close()
         End Try

@@ -193,32 +193,32 @@ Public Class oldlogform
     End Function
     Private Sub DataGridView2_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles DataGridView2.RowsAdded
         For index As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
-        If DataGridView2.Rows(index).IsNewRow Then Continue For
-        ' Cells(8) is the preindex column, which holds the log's kote value. Values 3 and 6 turn
-        ' the message text orange-red and every other value leaves it black. CInt fails on a value
-        ' that is not a number.
-        If CInt(DataGridView2.Rows(index).Cells(8).Value) = 3 Or CInt(DataGridView2.Rows(index).Cells(8).Value) = 6 Then
-            DataGridView2.Item(1, index).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
-        Else
-            DataGridView2.Item(1, index).Style.ForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
-        End If
-        Dim renbow As String = DataGridView2.Rows(index).Cells(9).Value
+            If DataGridView2.Rows(index).IsNewRow Then Continue For
+            ' Cells(8) is the preindex column, which holds the log's kote value. Values 3 and 6 turn
+            ' the message text orange-red and every other value leaves it black. CInt fails on a value
+            ' that is not a number.
+            If CInt(DataGridView2.Rows(index).Cells(8).Value) = 3 Or CInt(DataGridView2.Rows(index).Cells(8).Value) = 6 Then
+                DataGridView2.Item(1, index).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
+            Else
+                DataGridView2.Item(1, index).Style.ForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
+            End If
+            Dim renbow As String = DataGridView2.Rows(index).Cells(9).Value
 
 
-        Dim vp As String
-        Dim r As String
-        Dim g As String
-        ' The colour string must be "r,g,b" with two commas. For example "255,200,10" gives
-        ' vp="255", g="200" and r="10", so the colour is RGB(255,200,10). The "255,255,255"
-        ' default set in DoWork keeps users with no colour in that form.
-        vp = Mid(renbow, 1, InStr(1, renbow, ",") - 1)
-        g = Mid(renbow, InStr(1, renbow, ",") + 1, Len(renbow))
-        r = g
-        g = Mid(g, 1, InStr(1, g, ",") - 1)
-        r = Replace(r, g + ",", "")
-        ' RGB packs the parts in OLE order and FromOle reads that order back, so the colour comes
-        ' out as written.
-        DataGridView2.Rows(index).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(vp, g, r))
+            Dim vp As String
+            Dim r As String
+            Dim g As String
+            ' The colour string must be "r,g,b" with two commas. For example "255,200,10" gives
+            ' vp="255", g="200" and r="10", so the colour is RGB(255,200,10). The "255,255,255"
+            ' default set in DoWork keeps users with no colour in that form.
+            vp = Mid(renbow, 1, InStr(1, renbow, ",") - 1)
+            g = Mid(renbow, InStr(1, renbow, ",") + 1, Len(renbow))
+            r = g
+            g = Mid(g, 1, InStr(1, g, ",") - 1)
+            r = Replace(r, g + ",", "")
+            ' RGB packs the parts in OLE order and FromOle reads that order back, so the colour comes
+            ' out as written.
+            DataGridView2.Rows(index).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(vp, g, r))
         Next
 
     End Sub
