@@ -108,6 +108,19 @@ Partial Public Class Form1
         ' Rows are added on the UI thread through the comeh delegate.
         Invoke(comeh, no, message, command, velocityS, seikei, id, premium, pre, vpost)
     End Sub
+    ''' <summary>
+    ''' Reads into buffer, after the first Read, while more data is waiting or the last message is
+    ''' not yet terminated by a NUL, until the buffer is full. Returns the number of bytes read.
+    ''' </summary>
+    Private Function readmessages(ByVal stream As NetworkStream, ByVal buffer As Byte()) As Integer
+        Dim size As Integer = stream.Read(buffer, 0, buffer.Length)
+        Do While size > 0 AndAlso size < buffer.Length AndAlso (stream.DataAvailable OrElse buffer(size - 1) <> 0)
+            Dim n As Integer = stream.Read(buffer, size, buffer.Length - size)
+            If n = 0 Then Exit Do
+            size += n
+        Loop
+        Return size
+    End Function
     Private Sub startReceiveChat2(ByVal liveInfo As Liveinfo)
         Try
             Dim utf8 As Encoding = Encoding.UTF8
@@ -120,15 +133,9 @@ Partial Public Class Form1
                     ' turns that space into the NUL that terminates each message.
                     sendBytes(sendBytes.Length - 1) = 0
                     stream.Write(sendBytes, 0, sendBytes.Length)
-                    ' Exactly BUFFER_SIZE2 bytes. Reading continues while more data is waiting or
-                    ' the last message is not yet terminated by a NUL.
+                    ' Exactly BUFFER_SIZE2 bytes.
                     Dim readBytes As Byte() = New Byte(BUFFER_SIZE2 - 1) {}
-                    Dim size As Integer = stream.Read(readBytes, 0, readBytes.Length)
-                    Do While size > 0 AndAlso size < readBytes.Length AndAlso (stream.DataAvailable OrElse readBytes(size - 1) <> 0)
-                        Dim n As Integer = stream.Read(readBytes, size, readBytes.Length - size)
-                        If n = 0 Then Exit Do
-                        size += n
-                    Loop
+                    Dim size As Integer = readmessages(stream, readBytes)
                     ' The whole buffer is decoded, not just size bytes, so the zero padding splits
                     ' into empty entries that fail the prefix test.
                     Dim receiveData As String = utf8.GetString(readBytes)

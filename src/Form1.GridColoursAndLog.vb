@@ -501,14 +501,8 @@ Partial Public Class Form1
                 ns.Write(sendBytes, 0, sendBytes.Length)
                 If Not thread.IsAlive Then
                 End If
-                ' Reading continues while more data is waiting or the last message is not yet
-                ' terminated by a NUL, up to BUFFER_SIZE2 bytes.
-                rcvBytes = ns.Read(listByte, 0, listByte.Length)
-                Do While rcvBytes > 0 AndAlso rcvBytes < listByte.Length AndAlso (ns.DataAvailable OrElse listByte(rcvBytes - 1) <> 0)
-                    Dim n As Integer = ns.Read(listByte, rcvBytes, listByte.Length - rcvBytes)
-                    If n = 0 Then Exit Do
-                    rcvBytes += n
-                Loop
+                ' Up to BUFFER_SIZE2 bytes, read until the last message is complete.
+                rcvBytes = readmessages(ns, listByte)
                 If (rcvBytes = 0) Then
                 End If
                 ' The whole buffer is decoded, so the unused tail becomes NUL characters. The
