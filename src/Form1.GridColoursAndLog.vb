@@ -19,13 +19,60 @@ Partial Public Class Form1
     Private logsaveflag As Boolean
 
 
+    ''' <summary>
+    ''' Colours row i of the grid by its poster-type code (Cells(9)) and its stored background
+    ''' (Cells(10)), for rows as they are added and again after a sort.
+    ''' </summary>
+    Private Sub rowcolours(ByVal i As Integer)
+        ' Poster-type codes in Cells(9) set the text colour. Later checks win: code 99 is
+        ' checked last and always ends red.
+        If DataGridView1.Rows.Item(i).Cells(9).Value = 3 Or DataGridView1.Rows.Item(i).Cells(9).Value = 2 Then
+            DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
+        End If
+        If DataGridView1.Rows.Item(i).Cells(9).Value = 7 Or DataGridView1.Rows.Item(i).Cells(9).Value = 6 Then
+            If koushikiflag Then
+                DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
+            Else
+                DataGridView1.Item(1, i).Style.ForeColor = Color.Blue
+            End If
+        End If
+        If DataGridView1.Rows.Item(i).Cells(9).Value = 99 Then
+            DataGridView1.Item(1, i).Style.ForeColor = Color.Red
+        End If
+        Try
+            Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
+            ' Cells(10) holds the background as "r,g,b". For example, "255,128,0" gives "255",
+            ' then "128", and the rest after "128," gives "0". A value with no comma makes Mid
+            ' get a length of -1 and throw, which falls through to the dotted form below.
+            Dim color1 As String = Mid(temp, 1, InStr(1, temp, ",") - 1)
+            Dim color2 As String = Mid(temp, InStr(1, temp, ",") + 1, Len(temp))
+            Dim color3 As String = color2
+            color2 = Mid(color2, 1, InStr(1, color2, ",") - 1)
+            color3 = Replace(color3, color2 + ",", "")
+            DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
+        Catch
+            Try
+                Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
+                ' This is the second form, "r.g.b", tried only after the comma form threw. If
+                ' it also fails, the row keeps its default background.
+                Dim color1 As String = Mid(temp, 1, InStr(1, temp, ".") - 1)
+                Dim color2 As String = Mid(temp, InStr(1, temp, ".") + 1, Len(temp))
+                Dim color3 As String = color2
+                color2 = Mid(color2, 1, InStr(1, color2, ".") - 1)
+                color3 = Replace(color3, color2 + ".", "")
+                DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
+            Catch
+            End Try
+        End Try
+    End Sub
+
     Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
         Try
             Dim i As Integer = e.RowIndex
 
             If CheckBox87.Checked Then
                 Console.WriteLine(DataGridView1.Rows.Item(i).Cells(14).Value)
-                ' Language colouring runs first, so the poster-type checks below override it. An
+                ' Language colouring runs first, so rowcolours' poster-type colours override it. An
                 ' empty language code resets the text to black. A null language cell throws here,
                 ' and the outer Catch then skips all the remaining styling for this row.
                 If DataGridView1.Rows.Item(i).Cells(14).Value.ToString <> "jp" AndAlso DataGridView1.Rows.Item(i).Cells(14).Value.ToString <> "ja-jp" Then
@@ -36,47 +83,8 @@ Partial Public Class Form1
                     End If
                 End If
             End If
-            ' Poster-type codes in Cells(9) set the text colour. Later checks win: code 99 is
-            ' checked last and always ends red.
-            If DataGridView1.Rows.Item(i).Cells(9).Value = 3 Or DataGridView1.Rows.Item(i).Cells(9).Value = 2 Then
-                DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
-            End If
+            rowcolours(i)
             Dim iken As String = DataGridView1.Rows.Item(i).Cells(6).Value
-            If DataGridView1.Rows.Item(i).Cells(9).Value = 7 Or DataGridView1.Rows.Item(i).Cells(9).Value = 6 Then
-                If koushikiflag Then
-                    DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
-                Else
-                    DataGridView1.Item(1, i).Style.ForeColor = Color.Blue
-                End If
-            End If
-            If DataGridView1.Rows.Item(i).Cells(9).Value = 99 Then
-                DataGridView1.Item(1, i).Style.ForeColor = Color.Red
-            End If
-            Try
-                Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
-                ' Cells(10) holds the background as "r,g,b". For example, "255,128,0" gives "255",
-                ' then "128", and the rest after "128," gives "0". A value with no comma makes Mid
-                ' get a length of -1 and throw, which falls through to the dotted form below.
-                Dim color1 As String = Mid(temp, 1, InStr(1, temp, ",") - 1)
-                Dim color2 As String = Mid(temp, InStr(1, temp, ",") + 1, Len(temp))
-                Dim color3 As String = color2
-                color2 = Mid(color2, 1, InStr(1, color2, ",") - 1)
-                color3 = Replace(color3, color2 + ",", "")
-                DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
-            Catch
-                Try
-                    Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
-                    ' This is the second form, "r.g.b", tried only after the comma form threw. If
-                    ' it also fails, the row keeps its default background.
-                    Dim color1 As String = Mid(temp, 1, InStr(1, temp, ".") - 1)
-                    Dim color2 As String = Mid(temp, InStr(1, temp, ".") + 1, Len(temp))
-                    Dim color3 As String = color2
-                    color2 = Mid(color2, 1, InStr(1, color2, ".") - 1)
-                    color3 = Replace(color3, color2 + ".", "")
-                    DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
-                Catch
-                End Try
-            End Try
             ' Each id in Cells(6) is added to firstcomentlist once, so only the first row added
             ' for that id while CheckBox63 is checked gets the marker colour in column 0.
             If Not (firstcomentlist.Contains(iken)) And CheckBox63.Checked Then
@@ -116,34 +124,10 @@ Partial Public Class Form1
             If DataGridView1.Rows.Count = 0 Then
                 Exit Sub
             End If
-            ' Codes are coloured as when rows are added, and all other rows are reset to black. A
-            ' bad colour string leaves only that row's background as it was.
+            ' Every row is reset to black, then coloured as when it was added.
             For i As Integer = 0 To DataGridView1.Rows.Count - 1
-                If DataGridView1.Rows.Item(i).Cells(9).Value = 3 Or DataGridView1.Rows.Item(i).Cells(9).Value = 2 Then
-                    DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
-                ElseIf DataGridView1.Rows.Item(i).Cells(9).Value = 7 Or DataGridView1.Rows.Item(i).Cells(9).Value = 6 Then
-                    If koushikiflag Then
-                        DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(255, 66, 0))
-                    Else
-                        DataGridView1.Item(1, i).Style.ForeColor = Color.Blue
-                    End If
-                Else
-                    DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
-                End If
-                If DataGridView1.Rows.Item(i).Cells(9).Value = 99 Then
-                    DataGridView1.Item(1, i).Style.ForeColor = Color.Red
-                End If
-                Dim temp As String = DataGridView1.Rows.Item(i).Cells(10).Value
-                If InStr(1, temp, ",") = 0 Then temp = Replace(temp, ".", ",")
-                Try
-                    Dim color1 As String = Mid(temp, 1, InStr(1, temp, ",") - 1)
-                    Dim color2 As String = Mid(temp, InStr(1, temp, ",") + 1, Len(temp))
-                    Dim color3 As String = color2
-                    color2 = Mid(color2, 1, InStr(1, color2, ",") - 1)
-                    color3 = Replace(color3, color2 + ",", "")
-                    DataGridView1.Rows.Item(i).DefaultCellStyle.BackColor = ColorTranslator.FromOle(RGB(color1, color2, color3))
-                Catch
-                End Try
+                DataGridView1.Item(1, i).Style.ForeColor = ColorTranslator.FromOle(RGB(0, 0, 0))
+                rowcolours(i)
             Next
         Catch ex As Exception
         End Try
