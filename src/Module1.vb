@@ -244,6 +244,14 @@ Module Module1
     Public Function LenB(ByVal stTarget As String) As Integer
         Return System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(stTarget)
     End Function
+    ''' <summary>
+    ''' Decodes the first count bytes. A reader keeps one decoder for its connection, so a
+    ''' character cut between two reads comes out whole at the second read.
+    ''' </summary>
+    Public Function decodeutf8(ByVal dec As Decoder, ByVal bytes As Byte(), ByVal count As Integer) As String
+        Dim chars(dec.GetCharCount(bytes, 0, count) - 1) As Char
+        Return New String(chars, 0, dec.GetChars(bytes, 0, count, chars, 0))
+    End Function
     Public Function unixtogmt(ByVal unixtime As Integer) As Date
         Try
             ' The date built here has unspecified kind, which ToLocalTime treats as UTC. So

@@ -127,13 +127,14 @@ Public Class NwayStandingA
                     SeedByte(SeedByte.Length - 1) = 0
                     ns.Write(SeedByte, 0, SeedByte.Length)
                     Dim prerecord As String = ""
+                    Dim dec As Decoder = enc.GetDecoder()
                     Do
                         Dim checkByteString(4095) As Byte
                         Dim checkReadSize As Int32 = ns.Read(checkByteString, 0, checkByteString.Length)
                         If checkReadSize = 0 Then
                             Exit Do
                         End If
-                        Dim checkString As String = enc.GetString(checkByteString)
+                        Dim checkString As String = decodeutf8(dec, checkByteString, checkReadSize)
                         checkString = prerecord & checkString
                         prerecord = ""
                         Dim checks As String() = checkString.Split(New [String]() {ChrW(0)}, StringSplitOptions.RemoveEmptyEntries)

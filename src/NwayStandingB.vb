@@ -139,13 +139,14 @@ Public Class NwayStandingB
 
                     Dim sp() As String
                     Dim rest As String = ""
+                    Dim dec As Decoder = u8.GetDecoder()
                     Do
                         Dim rcvData(4095) As Byte
                         Dim bytes As Integer = stream.Read(rcvData, 0, rcvData.Length)
                         If bytes = 0 Then
                             Exit Do
                         End If
-                        Dim rcvMsg As String = u8.GetString(rcvData)
+                        Dim rcvMsg As String = decodeutf8(dec, rcvData, bytes)
                         rcvMsg = rest & rcvMsg
                         rest = ""
 

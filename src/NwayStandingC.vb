@@ -168,6 +168,7 @@ Public Class NwayStandingC
                     Dim serverData As String
                     Dim RowData2 As String
                     Dim splitReceiveData As String()
+                    Dim dec As Decoder = encode.GetDecoder()
                     Do
 
                         ' A fresh zeroed buffer is used on each read.
@@ -176,9 +177,8 @@ Public Class NwayStandingC
                         If (resSize = 0) Then
                             Exit Do
                         End If
-                        ' All 4096 bytes are decoded, not just resSize. The unused bytes are zero,
-                        ' become NUL chars, and are dropped by the split below.
-                        serverData = encode.GetString(resBytes)
+                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        serverData = decodeutf8(dec, resBytes, resSize)
                         serverData = RowData2 + serverData
                         RowData2 = ""
                         splitReceiveData = serverData.Split(New [String]() {vbNullChar}, StringSplitOptions.RemoveEmptyEntries)

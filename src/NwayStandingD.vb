@@ -178,6 +178,7 @@ Public Class NwayStandingD
                     Dim buffer() As Byte
                     Dim bytesIn As Integer
 
+                    Dim dec As Decoder = utile.GetDecoder()
                     Do ' 受信
                         buffer = New Byte(4095) {}
                         ' Read returns 0 when the server closes the connection, which ends the
@@ -187,7 +188,7 @@ Public Class NwayStandingD
                             Exit Do
                         End If
 
-                        receiveData = utile.GetString(buffer) & "" '念のため、空文字を連結
+                        receiveData = decodeutf8(dec, buffer, bytesIn) & "" '念のため、空文字を連結
 
                         receiveData = lastdata & receiveData
                         lastdata = "" '使いきったデータは初期化

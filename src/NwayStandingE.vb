@@ -205,15 +205,14 @@ Public Class NwayStandingE
 
                     Dim flament As String
                     Dim before As String = ""
+                    Dim dec As System.Text.Decoder = enc.GetDecoder()
                     Do
 
-                        ' A new zeroed buffer is used on each pass. The whole buffer is decoded,
-                        ' and the bytes past resSize become NUL characters that the split below
-                        ' discards.
+                        ' Only the bytes read are decoded, and the decoder carries a split character over.
                         Dim resBytes As Byte() = New Byte(4095) {}
                         Dim resSize As Integer = stream.Read(resBytes, 0, resBytes.Length)
                         If resSize = 0 Then Exit Do
-                        flament = enc.GetString(resBytes)
+                        flament = decodeutf8(dec, resBytes, resSize)
 
                         flament = before & flament
 

@@ -181,6 +181,7 @@ Public Class NwayStandingF
                     sendBytes(sendBytes.Length - 1) = 0 '末端NULL
                     ns.Write(sendBytes, 0, sendBytes.Length)
                     Dim oldData As String = ""
+                    Dim dec As Decoder = enc.GetDecoder()
                     Do
 
                         'サーバーから送られたデータを受信する
@@ -196,12 +197,10 @@ Public Class NwayStandingF
 
                         '受信したデータを文字列に変換
 
-                        Dim receiveData As String = enc.GetString(rcvBytes)
+                        Dim receiveData As String = decodeutf8(dec, rcvBytes, bytes)
 
 
-                        ' rcvBytes is new on every pass, so the bytes after the received count are
-                        ' zero; they decode to NUL characters, and the split below drops them as
-                        ' empty entries.
+                        ' Only the bytes read are decoded, and the decoder carries a split character over.
                         receiveData = oldData & receiveData
 
                         '不完全なパケットを処理する

@@ -170,6 +170,7 @@ Public Class NwayStandingG
                     bytes(bytes.Length - 1) = 0
                     ns.Write(bytes, 0, bytes.Length)
                     Dim recvcome As String = ""
+                    Dim dec As Decoder = enc.GetDecoder()
                     Do
                         Dim resBytes As Byte() = New Byte(4095) {}
                         Dim resSize As Integer = ns.Read(resBytes, 0, resBytes.Length)
@@ -178,7 +179,7 @@ Public Class NwayStandingG
                             Exit Do
                         End If
                         ' recvDataは受信した文字列
-                        Dim recvData As String = enc.GetString(resBytes)
+                        Dim recvData As String = decodeutf8(dec, resBytes, resSize)
 
                         ' A fragment left from the previous read is put back in front, so a chat
                         ' element cut across two reads is parsed once it is complete.

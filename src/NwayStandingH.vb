@@ -117,6 +117,7 @@ Public Class NwayStandingH
                     Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(data)
                     bytes(bytes.Length - 1) = 0
                     ns.Write(bytes, 0, bytes.Length)
+                    Dim dec As Decoder = encoding.GetDecoder()
                     Do
                         Dim w As String
                         Dim words() As String
@@ -126,7 +127,7 @@ Public Class NwayStandingH
                         If bytesize = 0 Then
                             Exit Do
                         End If
-                        w = encoding.GetString(readBytes)
+                        w = decodeutf8(dec, readBytes, bytesize)
                         w = buf + w
                         buf = ""
                         words = w.Split(New [String]() {vbNullChar}, StringSplitOptions.RemoveEmptyEntries)

@@ -145,14 +145,14 @@ Public Class NwayStandingI
                     query(query.Length - 1) = 0
                     Response.Write(query, 0, query.Length)
                     Dim sala As String = ""
+                    Dim dec As Decoder = Encode.GetDecoder()
                     Do
                         Dim rbuff(4095) As Byte
                         Dim cnt As Integer = Response.Read(rbuff, 0, rbuff.Length)
                         ' Read returns 0 only when the server closes the connection.
                         If cnt = 0 Then Exit Do
-                        ' The whole 4096-byte buffer is decoded. Unused zero bytes past cnt become
-                        ' null chars, which the split below drops as empty entries.
-                        Dim res As String = Encode.GetString(rbuff)
+                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        Dim res As String = decodeutf8(dec, rbuff, cnt)
                         res = sala + res
                         sala = ""
                         ' Each null char ends one server message.

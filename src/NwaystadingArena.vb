@@ -181,17 +181,16 @@ Public Class NwaystadingArena
                     Stream.Write(sendByte, 0, sendByte.Length)
                     Dim data As String
                     Dim result As String
+                    Dim dec As Decoder = enc.GetDecoder()
                     Do
-                        ' GetString decodes the whole 4096-byte buffer, not just sizeReceived
-                        ' bytes. The unused zero bytes become NUL characters, which the split
-                        ' below drops as empty entries.
+                        ' Only the bytes read are decoded, and the decoder carries a split character over.
                         Dim receivedByte(4096 - 1) As Byte
                         Dim sizeReceived As Integer = Stream.Read(receivedByte, 0, receivedByte.Length)
                         ' Read returns 0 once the server closes the connection.
                         If sizeReceived = 0 Then
                             Exit Do
                         End If
-                        data = enc.GetString(receivedByte)
+                        data = decodeutf8(dec, receivedByte, sizeReceived)
                         data = result & data
                         result = ""
                         ' NUL separates server messages. RemoveEmptyEntries also discards the runs

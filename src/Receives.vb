@@ -79,14 +79,15 @@ Public Class Receives
         End If
         ' The client is kept in the shared field so Recive_Start can close it from another thread.
         ' It connects inside the Try, so a refused room ends only this thread.
-        Arena_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        Arena_tcp = tcp
 
         ' Any exception in the loop falls to this Catch, which closes the connection and lets the
         ' thread end. That covers a failed read, a forced close and a parse error. The room then
         ' receives nothing until Recive_Start starts a new thread.
         Try
-            Arena_tcp.Connect(Arena_Messagesever, Arena_Messageport)
-            Dim ns As NetworkStream = Arena_tcp.GetStream()
+            tcp.Connect(Arena_Messagesever, Arena_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The format string ends with a space, which is one byte in UTF-8. Overwriting that
             ' last byte with 0 ends the request with a NUL terminator instead. If the tail of the
@@ -95,10 +96,10 @@ Public Class Receives
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' New Byte(BUFFER_SIZE) makes 2049 bytes, because Visual Basic takes the upper
-                ' bound, not the length. A fresh array on each pass keeps every byte past dataSize
-                ' at zero, and the decoding below relies on that.
+                ' bound, not the length.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
                 ' Read blocks until data arrives and returns 0 only when the server has closed the
                 ' connection. Closing the client from another thread, as Recive_Start does, makes
@@ -107,11 +108,9 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' The whole array is decoded, not just the dataSize bytes read. The zero tail
-                ' becomes NUL characters, and the split on NUL with RemoveEmptyEntries discards
-                ' them. For example, a 300-byte read leaves 1749 zero bytes that produce no
-                ' entries.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the dataSize bytes read are decoded. The decoder keeps the first bytes of a
+                ' character cut off at the end of a read and joins them to the next read.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 ' A message cut off at the end of the previous read is put back in front of this
                 ' read, so the two halves join before splitting.
                 nowString = leftText & nowString
@@ -124,9 +123,9 @@ Public Class Receives
                     ' With no resolver, LoadXml fetches no external DTDs or entities named in the
                     ' server's data.
                     Xml_Doc.XmlResolver = Nothing
-                    ' This parse expects the read to hold a single XML element. Any exception here
-                    ' ends the reading loop through the Catch.
-                    Xml_Doc.LoadXml(nowString)
+                    ' Only the thread reply is parsed, not the chats that came with it. Any
+                    ' exception here ends the reading loop through the Catch.
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' InStr returns 0 when the text is absent, and comparing an Integer to Nothing
                     ' compares it to 0. This branch therefore runs only when "last_res" appears in
@@ -171,11 +170,11 @@ Public Class Receives
             End While
             ' Only this room's connection is closed, so one room ending does not affect the
             ' others.
-            Arena_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
             ' The connection is closed on every failure path as well, before the thread ends.
-            Arena_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
 
@@ -262,26 +261,27 @@ Public Class Receives
         ' The request names StadingA_thread, and its trailing space becomes the NUL terminator
         ' below.
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingA_thread)
-        StadingA_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingA_tcp = tcp
 
         Try
-            StadingA_tcp.Connect(StadingA_Messagesever, StadingA_Messageport)
-            Dim ns As NetworkStream = StadingA_tcp.GetStream()
+            tcp.Connect(StadingA_Messagesever, StadingA_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' Replaces the final space byte with 0 so the request ends with a NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
-                ' 2049 zeroed bytes per pass. The zero tail decodes to NUL characters that the
-                ' split drops.
+                ' 2049 bytes per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
                 Dim dataSize As Integer = ns.Read(data, 0, data.Length)
                 If dataSize = 0 Then
                     Exit While
                 End If
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 ' A partial message carried over from the last read is joined to this one before
                 ' splitting.
                 nowString = leftText & nowString
@@ -292,7 +292,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' InStr gives 0 when last_res is absent, which equals Nothing for an Integer,
                     ' so this runs only when last_res is present.
@@ -326,10 +326,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingA_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingA_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
 
@@ -396,27 +396,28 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingB_thread)
-        StadingB_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingB_tcp = tcp
 
         Try
-            StadingB_tcp.Connect(StadingB_Messagesever, StadingB_Messageport)
-            Dim ns As NetworkStream = StadingB_tcp.GetStream()
+            tcp.Connect(StadingB_Messagesever, StadingB_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The last byte is the format's trailing space and becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
-                ' A fresh zeroed buffer keeps the unread tail at zero, so it splits away as NUL
-                ' characters.
+                ' A fresh buffer on each pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
                 Dim dataSize As Integer = ns.Read(data, 0, data.Length)
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' The whole buffer is decoded, and the zero tail is removed by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -425,7 +426,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' This runs only when last_res is present, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -458,10 +459,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingB_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingB_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingB_OnReceiveChat(ByVal receiveData As String)
@@ -521,17 +522,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingC_thread)
-        StadingC_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingC_tcp = tcp
 
         Try
-            StadingC_tcp.Connect(StadingC_Messagesever, StadingC_Messageport)
-            Dim ns As NetworkStream = StadingC_tcp.GetStream()
+            tcp.Connect(StadingC_Messagesever, StadingC_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator of the request.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' 2049 zeroed bytes each pass, so bytes past dataSize stay zero.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -539,8 +542,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' The zero tail decodes to NUL characters that the split discards.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -549,7 +552,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' InStr returns 0, equal to Nothing, when last_res is absent.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -582,10 +585,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingC_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingC_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingC_OnReceiveChat(ByVal receiveData As String)
@@ -649,17 +652,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingD_thread)
-        StadingD_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingD_tcp = tcp
 
         Try
-            StadingD_tcp.Connect(StadingD_Messagesever, StadingD_Messageport)
-            Dim ns As NetworkStream = StadingD_tcp.GetStream()
+            tcp.Connect(StadingD_Messagesever, StadingD_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A fresh zeroed buffer on each pass keeps the unread tail at zero.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -667,8 +672,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' The zero tail becomes NUL characters, which RemoveEmptyEntries drops.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -677,7 +682,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res is present, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -705,10 +710,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingD_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingD_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingD_OnReceiveChat(ByVal receiveData As String)
@@ -770,17 +775,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingE_thread)
-        StadingE_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingE_tcp = tcp
 
         Try
-            StadingE_tcp.Connect(StadingE_Messagesever, StadingE_Messageport)
-            Dim ns As NetworkStream = StadingE_tcp.GetStream()
+            tcp.Connect(StadingE_Messagesever, StadingE_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A zeroed 2049-byte buffer per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -788,8 +795,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' Decoded in full, and the zero tail is dropped by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -798,7 +805,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res appears, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -826,10 +833,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingE_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingE_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingE_OnReceiveChat(ByVal receiveData As String)
@@ -891,17 +898,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingF_thread)
-        StadingF_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingF_tcp = tcp
 
         Try
-            StadingF_tcp.Connect(StadingF_Messagesever, StadingF_Messageport)
-            Dim ns As NetworkStream = StadingF_tcp.GetStream()
+            tcp.Connect(StadingF_Messagesever, StadingF_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A zeroed 2049-byte buffer per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -909,8 +918,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' Decoded in full, and the zero tail is dropped by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -919,7 +928,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res appears, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -947,10 +956,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingF_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingF_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingF_OnReceiveChat(ByVal receiveData As String)
@@ -1012,17 +1021,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingG_thread)
-        StadingG_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingG_tcp = tcp
 
         Try
-            StadingG_tcp.Connect(StadingG_Messagesever, StadingG_Messageport)
-            Dim ns As NetworkStream = StadingG_tcp.GetStream()
+            tcp.Connect(StadingG_Messagesever, StadingG_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A zeroed 2049-byte buffer per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -1030,8 +1041,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' Decoded in full, and the zero tail is dropped by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -1040,7 +1051,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res appears, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -1068,10 +1079,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingG_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingG_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingG_OnReceiveChat(ByVal receiveData As String)
@@ -1133,17 +1144,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingH_thread)
-        StadingH_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingH_tcp = tcp
 
         Try
-            StadingH_tcp.Connect(StadingH_Messagesever, StadingH_Messageport)
-            Dim ns As NetworkStream = StadingH_tcp.GetStream()
+            tcp.Connect(StadingH_Messagesever, StadingH_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A zeroed 2049-byte buffer per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -1151,8 +1164,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' Decoded in full, and the zero tail is dropped by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -1161,7 +1174,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res appears, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -1189,10 +1202,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingH_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingH_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingH_OnReceiveChat(ByVal receiveData As String)
@@ -1254,17 +1267,19 @@ Public Class Receives
             Exit Sub
         End If
         Dim Message As String = String.Format("<thread thread=""{0}"" version=""20061206"" res_from=""-1"" /> ", StadingI_thread)
-        StadingI_tcp = New TcpClient
+        Dim tcp As New TcpClient
+        StadingI_tcp = tcp
 
         Try
-            StadingI_tcp.Connect(StadingI_Messagesever, StadingI_Messageport)
-            Dim ns As NetworkStream = StadingI_tcp.GetStream()
+            tcp.Connect(StadingI_Messagesever, StadingI_Messageport)
+            Dim ns As NetworkStream = tcp.GetStream()
             Dim sendBytes As Byte() = Encoding.UTF8.GetBytes(Message)
             ' The trailing space byte becomes the NUL terminator.
             sendBytes(sendBytes.Length - 1) = 0
             ' MessageServerに通信
             ns.Write(sendBytes, 0, sendBytes.Length)
             Dim leftText As String = ""
+            Dim dec As Decoder = Encoding.UTF8.GetDecoder()
             While True
                 ' A zeroed 2049-byte buffer per pass.
                 Dim data As Byte() = New Byte(BUFFER_SIZE) {}
@@ -1272,8 +1287,8 @@ Public Class Receives
                 If dataSize = 0 Then
                     Exit While
                 End If
-                ' Decoded in full, and the zero tail is dropped by the NUL split.
-                Dim nowString As String = Text.Encoding.UTF8.GetString(data)
+                ' Only the bytes read are decoded, and the decoder carries a split character over.
+                Dim nowString As String = decodeutf8(dec, data, dataSize)
                 nowString = leftText & nowString
                 leftText = ""
                 ' \0を区切りとし、取得したデータを分割する
@@ -1282,7 +1297,7 @@ Public Class Receives
                 If InStr(1, nowString, "<thread resultcode=") >= 1 Then
                     Dim Xml_Doc = New System.Xml.XmlDocument()
                     Xml_Doc.XmlResolver = Nothing
-                    Xml_Doc.LoadXml(nowString)
+                    Xml_Doc.LoadXml(chatMessages.First(Function(m) m.StartsWith("<thread resultcode=")))
                     Dim nd As Xml.XmlNode = Xml_Doc("thread")
                     ' Runs only when last_res appears, because InStr returns 0 otherwise.
                     If InStr(1, nowString, "last_res") <> Nothing Then
@@ -1310,10 +1325,10 @@ Public Class Receives
                     Exit While
                 End If
             End While
-            StadingI_tcp.Close()
+            tcp.Close()
 
         Catch ex As Exception
-            StadingI_tcp.Close()
+            tcp.Close()
         End Try
     End Sub
     Private Sub StadingI_OnReceiveChat(ByVal receiveData As String)
@@ -1480,6 +1495,10 @@ Public Class Receives
                     StadingC = New Threading.Thread(AddressOf StadingC_Receive_Start)
                     StadingC.Start()
                 End If
+                Arena.IsBackground = True
+                StadingA.IsBackground = True
+                StadingB.IsBackground = True
+                StadingC.IsBackground = True
             Case 4
                 If Arena.IsAlive = True Then
                     Arena.Abort()
@@ -1521,6 +1540,11 @@ Public Class Receives
                     StadingD = New Threading.Thread(AddressOf StadingD_Receive_Start)
                     StadingD.Start()
                 End If
+                Arena.IsBackground = True
+                StadingA.IsBackground = True
+                StadingB.IsBackground = True
+                StadingC.IsBackground = True
+                StadingD.IsBackground = True
             Case 5
                 If Arena.IsAlive = True Then
                     Arena.Abort()
@@ -1570,6 +1594,12 @@ Public Class Receives
                     StadingE = New Threading.Thread(AddressOf StadingE_Receive_Start)
                     StadingE.Start()
                 End If
+                Arena.IsBackground = True
+                StadingA.IsBackground = True
+                StadingB.IsBackground = True
+                StadingC.IsBackground = True
+                StadingD.IsBackground = True
+                StadingE.IsBackground = True
             Case 6
                 If Arena.IsAlive = True Then
                     Arena.Abort()
@@ -1627,6 +1657,13 @@ Public Class Receives
                     StadingF = New Threading.Thread(AddressOf StadingF_Receive_Start)
                     StadingF.Start()
                 End If
+                Arena.IsBackground = True
+                StadingA.IsBackground = True
+                StadingB.IsBackground = True
+                StadingC.IsBackground = True
+                StadingD.IsBackground = True
+                StadingE.IsBackground = True
+                StadingF.IsBackground = True
             Case 7
                 If Arena.IsAlive = True Then
                     Arena.Abort()
@@ -1692,6 +1729,14 @@ Public Class Receives
                     StadingG = New Threading.Thread(AddressOf StadingG_Receive_Start)
                     StadingG.Start()
                 End If
+                Arena.IsBackground = True
+                StadingA.IsBackground = True
+                StadingB.IsBackground = True
+                StadingC.IsBackground = True
+                StadingD.IsBackground = True
+                StadingE.IsBackground = True
+                StadingF.IsBackground = True
+                StadingG.IsBackground = True
             Case 8
                 If Arena.IsAlive = True Then
                     Arena.Abort()

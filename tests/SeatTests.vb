@@ -95,6 +95,33 @@ Public Class SeatTests
         CallForm("disconnectsyori")
     End Sub
 
+    ''' <summary>Level 210 reads the arena and rooms A to G: long comments cut inside a character between reads come out whole in room G's window and the all-seats window, whose readers end with the program.</summary>
+    <Fact>
+    Public Sub LongCommentsCutBetweenReadsStayWhole()
+        Dim f = App.Main
+        Connect(44)
+        CallForm("tamihantei", 210)
+        Ui(Sub()
+               f.Button4.PerformClick()
+               f.Button73.PerformClick()
+               f.Button71.PerformClick()
+           End Sub)
+        Listening(44, 7)
+        Dim texts = {"", "a", "aa"}.Select(Function(p) p & New String("あ"c, 1400)).ToList()
+        For Each t In texts
+            Post(44, 7, Uri.EscapeDataString(t))
+        Next
+        For Each grid In {({"NwayStandingG", "DataGridView1"}), ({"Nwayallcomment", "Total_DataGridView"})}
+            Assert.True(WaitFor(Function() Rows(grid(0), grid(1)).Split("|"c).Count(Function(r) r.Contains(":あ") OrElse r.Contains(":a")) = 3), grid(0))
+            Assert.All(texts, Sub(t) Assert.Contains(":" & t, Rows(grid(0), grid(1))))
+        Next
+        Dim receive = Ui(Function() Application.OpenForms("Nwayallcomment").GetType().GetProperty("Receive", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Application.OpenForms("Nwayallcomment")))
+        Dim readers = receive.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(x) x.FieldType Is GetType(Threading.Thread)).Select(Function(x) CType(x.GetValue(receive), Threading.Thread))
+        Assert.Equal(8, readers.Count(Function(t) t.IsAlive))
+        Assert.All(readers.Where(Function(t) t.IsAlive), Sub(t) Assert.True(t.IsBackground))
+        CallForm("disconnectsyori")
+    End Sub
+
     ''' <summary>Room D's row menu (the seat rooms D to I share it): items fit the right-clicked row, 名前をつける names every row of the user, /delete/ gives the id back.</summary>
     <Fact>
     Public Sub SeatRowMenuFitsTheRowAndNamesTheUser()
