@@ -878,6 +878,7 @@ Public Class NwayStandingA
             Dim res As System.IO.Stream = gsr.GetResponseStream()
             Dim gsrd As System.IO.StreamReader = New System.IO.StreamReader(res, enc)
             ResultString = gsrd.ReadToEnd()
+            gsr.Close()
         Catch
         End Try
     End Sub

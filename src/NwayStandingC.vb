@@ -1005,6 +1005,7 @@ Public Class NwayStandingC
 
             'レスポンス内容出力
             Dim data As String = sr.ReadToEnd()
+            webRes.Close()
         Catch ex As Exception
         End Try
     End Sub

@@ -878,6 +878,7 @@ Public Class NwayStandingD
             Dim resStream As System.IO.Stream = res.GetResponseStream()
             Dim reader As New System.IO.StreamReader(resStream, enc)
             Dim resString As String = reader.ReadToEnd()
+            res.Close()
 
         Catch
         End Try

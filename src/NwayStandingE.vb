@@ -993,6 +993,7 @@ Public Class NwayStandingE
             Dim myReadStream As System.IO.Stream = myResponse.GetResponseStream()
             Dim mySR As New System.IO.StreamReader(myReadStream, encode)
             Dim response As String = mySR.ReadToEnd() '直ぐに取得
+            myResponse.Close()
 
         Catch
         End Try

@@ -941,6 +941,7 @@ Public Class NwayStandingF
             Dim resStream As System.IO.Stream = res.GetResponseStream()
             Dim sr As System.IO.StreamReader = New System.IO.StreamReader(resStream, enc)
             Dim reshtml As String = sr.ReadToEnd()
+            res.Close()
 
         Catch
         End Try

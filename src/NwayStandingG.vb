@@ -854,6 +854,7 @@ Public Class NwayStandingG
             Dim m_stream_res As Stream = response.GetResponseStream()
             Dim reader As New StreamReader(m_stream_res, enc)
             Dim doc As String = reader.ReadToEnd()
+            response.Close()
 
         Catch ex As Exception
 

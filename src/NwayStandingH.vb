@@ -653,6 +653,7 @@ Public Class NwayStandingH
             resStream = response.GetResponseStream()
             Dim sr As New System.IO.StreamReader(resStream, enc)
             Dim ts As String = sr.ReadToEnd
+            response.Close()
 
         Catch
         End Try

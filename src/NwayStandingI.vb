@@ -748,6 +748,7 @@ Public Class NwayStandingI
             sr2 = New System.IO.StreamReader(stream, encode2)
 
             rsp = sr2.ReadToEnd()
+            response.Close()
         Catch
         End Try
 

@@ -843,6 +843,7 @@ Public Class Nwayallcomment
             Dim sr As System.IO.StreamReader = _
               New System.IO.StreamReader(resStream, enc)
             Dim html As String = sr.ReadToEnd()
+            httpWebRes.Close()
         Catch
 
         End Try

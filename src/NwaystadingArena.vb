@@ -1083,6 +1083,7 @@ System.Net.WebRequest.Create("http://watch.live.nicovideo.jp/api/broadcast/" & l
             Dim sr As New System.IO.StreamReader(resStream, e)
             '内容をすべて読み込む
             doc = sr.ReadToEnd()
+            res.Close()
         Catch ex As Exception
 
         End Try
