@@ -331,6 +331,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub 名前をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Form2.Text = "名前をつける"
         Dim selectedrowindex As Integer = datagridindex
         selectedrowindex = DataGridView1.CurrentRow.Index
@@ -395,6 +396,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim vpos As String
         Dim pickcolor As Color
         Dim colorr As Color
@@ -447,6 +449,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim selectedrowindex1 As Integer
 
         For Each r As DataGridViewRow In DataGridView1.SelectedRows
@@ -480,6 +483,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub IDから名前を取得_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDから名前を取得.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim selectedrowindex As Integer
         For Each r As DataGridViewRow In DataGridView1.SelectedRows
             selectedrowindex = r.Index
@@ -572,6 +576,7 @@ Public Class NwayStandingA
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim selectedrowindex As Integer
         With DataGridView1
             For Each r As DataGridViewRow In DataGridView1.SelectedRows
@@ -628,6 +633,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         If NowcastUser.Visible = True Then
             NowcastUser.Close()
         End If
@@ -686,6 +692,7 @@ Public Class NwayStandingA
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim selectedrowindex As Integer
         For Each r As DataGridViewRow In DataGridView1.SelectedRows
             selectedrowindex = r.Index

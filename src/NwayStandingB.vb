@@ -337,6 +337,7 @@ Public Class NwayStandingB
     End Sub
 
     Private Sub 名前をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Form2.Text = "名前をつける"
         Dim i As Integer
         Dim x As String
@@ -403,6 +404,7 @@ Public Class NwayStandingB
         table = Nothing
     End Sub
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         With DataGridView1
             i = datagridindex
@@ -454,6 +456,7 @@ Public Class NwayStandingB
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim columnIndex As Integer
         For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows   '選択した行のindexを取得
             columnIndex = r.Index
@@ -486,6 +489,7 @@ Public Class NwayStandingB
     End Sub
 
     Private Sub IDから名前を取得_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDから名前を取得.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim name As String
         Dim i As Integer
         For Each r As DataGridViewRow In Me.DataGridView1.SelectedRows
@@ -573,6 +577,7 @@ Public Class NwayStandingB
         End Try
     End Function
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         With DataGridView1
 
             Dim i As Integer
@@ -624,6 +629,7 @@ Public Class NwayStandingB
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         If NowcastUser.Visible = True Then
             NowcastUser.Close()
         End If
@@ -680,6 +686,7 @@ Public Class NwayStandingB
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
 
 
         Dim i As Integer

@@ -412,6 +412,7 @@ Public Class NwayStandingC
     ''' with the row's current colour.
     ''' </summary>
     Private Sub 名前をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Form2.Text = "名前をつける"
 
         Dim i As Integer = datagridindex
@@ -492,6 +493,7 @@ Public Class NwayStandingC
     End Sub
 
     Private Sub 色をつけるToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         With DataGridView1
             Dim i As Integer = datagridindex
             Dim uid As String = .Rows(i).Cells(6).Value
@@ -553,6 +555,7 @@ Public Class NwayStandingC
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             i = row.Index()
@@ -587,6 +590,7 @@ Public Class NwayStandingC
     End Sub
 
     Private Sub IDから名前を取得_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IDから名前を取得.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             i = row.Index()
@@ -686,6 +690,7 @@ Public Class NwayStandingC
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         With DataGridView1
             For Each row As DataGridViewRow In .SelectedRows
@@ -738,6 +743,7 @@ Public Class NwayStandingC
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         ' An open NowcastUser window is closed first so that it is rebuilt for the newly chosen
         ' user.
         If NowcastUser.Visible Then
@@ -797,6 +803,7 @@ Public Class NwayStandingC
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             i = row.Index()

@@ -491,6 +491,7 @@ Public Class NwayStandingD
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim ro As Integer '選択された行インデックスを格納する変数
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows
             ro = dr.Index
@@ -608,6 +609,7 @@ Public Class NwayStandingD
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim id As String
         Dim ro As Integer
         With DataGridView1
@@ -681,6 +683,7 @@ Public Class NwayStandingD
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim come As String
         Dim ro As Integer '選択された行インデックスを格納する変数
         For Each dr As DataGridViewRow In DataGridView1.SelectedRows

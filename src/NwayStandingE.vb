@@ -523,6 +523,7 @@ Public Class NwayStandingE
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim rowIndex As Integer
 
         Dim row As DataGridViewRow
@@ -675,6 +676,7 @@ Public Class NwayStandingE
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
 
         Dim rowindex3 As Integer
         With DataGridView1
@@ -761,6 +763,7 @@ Public Class NwayStandingE
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim rowIndex As Integer
 
         Dim row As DataGridViewRow

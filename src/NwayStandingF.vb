@@ -528,6 +528,7 @@ Public Class NwayStandingF
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer
         For Each row As DataGridViewRow In Me.DataGridView1.SelectedRows
 
@@ -644,6 +645,7 @@ Public Class NwayStandingF
     ''' The ID is escaped so it stays a single path segment.
     ''' </summary>
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim UID As String
         Dim SELECTED As Integer
         With Me.DataGridView1
@@ -713,6 +715,7 @@ Public Class NwayStandingF
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim come As String
         Dim SELECTED As Integer
         For Each row As DataGridViewRow In Me.DataGridView1.SelectedRows

@@ -449,6 +449,7 @@ Public Class NwayStandingG
 #End Region
 #Region "コピー"
     Private Sub コメントをコピーToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim rtnRow As Integer
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             rtnRow = row.Index
@@ -582,6 +583,7 @@ Public Class NwayStandingG
 
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         With Me.DataGridView1
             Dim rtnRow As Integer
             For Each row As DataGridViewRow In DataGridView1.SelectedRows
@@ -636,6 +638,7 @@ Public Class NwayStandingG
 #End Region
 
     Private Sub URLを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim rtnRow As Integer
         For Each row As DataGridViewRow In DataGridView1.SelectedRows
             rtnRow = row.Index

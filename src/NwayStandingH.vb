@@ -337,6 +337,7 @@ Public Class NwayStandingH
         End With
     End Sub
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         Dim r As DataGridViewRow
         For Each r In DataGridView1.SelectedRows
@@ -444,6 +445,7 @@ Public Class NwayStandingH
         End Try
     End Function
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         Dim r As DataGridViewRow
         With DataGridView1
@@ -499,6 +501,7 @@ Public Class NwayStandingH
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         Dim r As DataGridViewRow
         For Each r In DataGridView1.SelectedRows

@@ -395,6 +395,7 @@ Public Class NwayStandingI
     End Sub
 
     Private Sub コメントをコピーToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim selectindex As Integer
         Dim row As DataGridViewRow
         For Each row In DataGridView1.SelectedRows
@@ -496,6 +497,7 @@ Public Class NwayStandingI
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim o As String
         Dim selectindex As Integer
         With DataGridView1
@@ -551,6 +553,7 @@ Public Class NwayStandingI
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
 
         Dim mesE1 As String
         Dim selectindex As Integer

@@ -916,6 +916,7 @@ Public Class Nwayallcomment
     ''' empty result cancels; "/delete/" removes the stored name and puts the ids back in the table.
     ''' </summary>
     Private Sub 名前をつけるToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
 
         Dim id, kotename As String
         Dim sql As New SQL
@@ -996,6 +997,7 @@ Public Class Nwayallcomment
     ''' colour; OK stores the new one and spreads it to every row of the same user.
     ''' </summary>
     Private Sub 色をつけるToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
 
         Dim id, kotename As String
         With Total_DataGridView
@@ -1062,6 +1064,7 @@ Public Class Nwayallcomment
 #Region "その他　メニュー"
 
     Private Sub コメントをコピーToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         For Each i As DataGridViewRow In Total_DataGridView.SelectedRows
             index = CType(i.Index, Integer)
@@ -1099,6 +1102,7 @@ Public Class Nwayallcomment
     End Sub
 
     Private Sub IDから名前を取得_Click(sender As Object, e As EventArgs) Handles IDから名前を取得.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
         Dim sql As New SQL
         sql.sql.Open()
         Dim index As Integer
@@ -1203,6 +1207,7 @@ Public Class Nwayallcomment
     End Function
 
     Private Sub ユーザーページを開くToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         With Total_DataGridView
             For Each datagridviewrow1 As DataGridViewRow In Total_DataGridView.SelectedRows
@@ -1259,6 +1264,7 @@ Public Class Nwayallcomment
     End Sub
 
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
         ' The NowcastUser instance is closed first so that it is rebuilt for this user.
         If NowcastUser.Visible Then NowcastUser.Close()
         Dim index As Integer
@@ -1333,6 +1339,7 @@ Public Class Nwayallcomment
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If Total_DataGridView.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         For Each datagridviewrow1 As DataGridViewRow In Total_DataGridView.SelectedRows
             index = datagridviewrow1.Index

@@ -465,6 +465,7 @@ Public Class NwaystadingArena
     ''' "/delete/" removes the stored name.
     ''' </summary>
     Private Sub 名前をつけるToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 名前をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Form2.Text = "名前をつける"
         Dim index As Integer = datagridindex
         index = DataGridView1.CurrentRow.Index
@@ -547,6 +548,7 @@ Public Class NwaystadingArena
     ''' original back colour.
     ''' </summary>
     Private Sub 色をつけるToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 色をつけるToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         Dim useridrgb As String
         Dim name As String
@@ -606,6 +608,7 @@ Public Class NwaystadingArena
     ''' Either case shows the error form.
     ''' </summary>
     Private Sub コメントをコピーToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles コメントをコピーToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         For Each row2 As DataGridViewRow In Me.DataGridView1.SelectedRows
             index = row2.Index
@@ -646,6 +649,7 @@ Public Class NwaystadingArena
     ''' every row of that id and is stored with the row's current colour.
     ''' </summary>
     Private Sub IDから名前を取得_Click(sender As System.Object, e As System.EventArgs) Handles IDから名前を取得.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         For Each row2 As DataGridViewRow In Me.DataGridView1.SelectedRows
             index = row2.Index
@@ -746,6 +750,7 @@ Public Class NwaystadingArena
     ''' command line.
     ''' </summary>
     Private Sub ユーザーページを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ユーザーページを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         With DataGridView1
             For Each row2 As DataGridViewRow In Me.DataGridView1.SelectedRows
@@ -803,6 +808,7 @@ Public Class NwaystadingArena
     ''' the raw id in column 6.
     ''' </summary>
     Private Sub このユーザーの枠内コメント座席内ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles このユーザーの枠内コメント座席内ToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         If NowcastUser.Visible = True Then NowcastUser.Close()
         Dim index As Integer
         For Each row2 As DataGridViewRow In Me.DataGridView1.SelectedRows
@@ -862,6 +868,7 @@ Public Class NwaystadingArena
     End Sub
 
     Private Sub URLを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles URLを開くToolStripMenuItem.Click
+        If DataGridView1.CurrentRow Is Nothing Then Exit Sub
         Dim index As Integer
         For Each row2 As DataGridViewRow In Me.DataGridView1.SelectedRows
             index = row2.Index

@@ -33,6 +33,7 @@ Module StandingMenu
 
     ''' <summary>名前をつける: asks a name for the current row's user; /delete/ removes it.</summary>
     Public Sub GiveName(ByVal grid As DataGridView, ByVal Sqlclass As SQL, ByVal deleteuser As Action(Of String), ByVal giveaname As Action(Of String, String))
+        If grid.CurrentRow Is Nothing Then Exit Sub
         Form2.Text = "名前をつける"
         Dim i As Integer
         Dim x As String
@@ -79,6 +80,7 @@ Module StandingMenu
 
     ''' <summary>色をつける: colours the user of row datagridindex and stores the colour.</summary>
     Public Sub GiveColor(ByVal grid As DataGridView, ByVal datagridindex As Integer, ByVal Sqlclass As SQL, ByVal givecolor As Action(Of String, Color, String))
+        If grid.CurrentRow Is Nothing Then Exit Sub
         Dim i As Integer = datagridindex
         Dim id As String = grid.Rows(i).Cells(6).Value.ToString
         Dim name As String = grid.Rows(i).Cells(2).Value.ToString
@@ -113,6 +115,7 @@ Module StandingMenu
 
     ''' <summary>IDから名前を取得: the current row's user gets the name the site gives for the id.</summary>
     Public Sub NameFromId(ByVal grid As DataGridView, ByVal Sqlclass As SQL, ByVal getuser As Func(Of String, String), ByVal giveaname As Action(Of String, String))
+        If grid.CurrentRow Is Nothing Then Exit Sub
         Dim name As String
         Dim i As Integer = grid.CurrentRow.Index
         With grid
@@ -134,6 +137,7 @@ Module StandingMenu
 
     ''' <summary>このユーザーの枠内コメント(座席内): the current row's user, its icon and its comments in this room.</summary>
     Public Sub UserComments(ByVal grid As DataGridView, ByVal tbl As DataTable, ByVal Sqlclass As SQL, ByVal room As String)
+        If grid.CurrentRow Is Nothing Then Exit Sub
         If NowcastUser.Visible = True Then
             NowcastUser.Close()
         End If

@@ -122,7 +122,7 @@ Public Class SeatTests
         CallForm("disconnectsyori")
     End Sub
 
-    ''' <summary>Room D's row menu (the seat rooms D to I share it): items fit the right-clicked row, 名前をつける names every row of the user, /delete/ gives the id back.</summary>
+    ''' <summary>Room D's row menu (the seat rooms D to I share it): items fit the right-clicked row, 名前をつける names every row of the user, /delete/ gives the id back, and once a copy has left no row current the items do nothing.</summary>
     <Fact>
     Public Sub SeatRowMenuFitsTheRowAndNamesTheUser()
         Dim f = App.Main
@@ -160,6 +160,10 @@ Public Class SeatTests
             Dim expected = If(name = "太郎", name, "504")
             Assert.True(WaitFor(Function() Ui(Function() grid.Rows.Cast(Of DataGridViewRow).All(Function(r) CStr(r.Cells(2).Value) = expected))), name)
         Next
+        For Each item In {"コメントをコピーToolStripMenuItem", "コメントをコピーToolStripMenuItem", "ユーザーページを開くToolStripMenuItem", "URLを開くToolStripMenuItem"}
+            Ui(Sub() CType(Ctl(d, item), ToolStripItem).PerformClick())
+        Next
+        Assert.Null(Ui(Function() grid.CurrentRow))
         CallForm("disconnectsyori")
     End Sub
 End Class
