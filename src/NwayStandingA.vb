@@ -825,6 +825,7 @@ Public Class NwayStandingA
         DataGridView1.Columns(2).Width = keepdata.kotewidth
         Size = New Size(keepdata.mesizewidth, keepdata.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = keepdata.topmostc
+        TopMost = 常に手前ToolStripMenuItem.Checked
         If keepdata.fontname <> "" And keepdata.fontsize <> 0 Then
             DataGridView1.RowsDefaultCellStyle.Font = New Font(keepdata.fontname, keepdata.fontsize)
             If keepdata.fontb = True Then

@@ -817,6 +817,7 @@ Public Class NwayStandingB
         Me.Size = New Size(saveconfig.mesizewidth, saveconfig.mesizeHeight)
 
         常に手前ToolStripMenuItem.Checked = saveconfig.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
         If saveconfig.fontname <> "" And saveconfig.fontsize <> Nothing Then
 
             DataGridView1.RowsDefaultCellStyle.Font = New Font(saveconfig.fontname, saveconfig.fontsize)

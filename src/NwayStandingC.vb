@@ -950,6 +950,7 @@ Public Class NwayStandingC
         DataGridView1.Columns(2).Width = tatimic.kotewidth
         Me.Size = New Size(tatimic.mesizewidth, tatimic.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = tatimic.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
 
         ' Skipped when the saved font is blank or of size 0, as with a file lacking these fields.
         If tatimic.fontname <> "" And tatimic.fontsize <> Nothing Then

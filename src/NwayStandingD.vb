@@ -830,6 +830,7 @@ Public Class NwayStandingD
 
         Me.Size = New System.Drawing.Size(t1.mesizewidth, t1.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = t1.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
         ' The saved font is applied only when both a name and a nonzero size were stored.
         If t1.fontname <> "" And t1.fontsize <> Nothing Then
             DataGridView1.RowsDefaultCellStyle.Font = New Font(t1.fontname, t1.fontsize)

@@ -944,6 +944,7 @@ Public Class NwayStandingE
 
         MyBase.Size = New Size(tatic.mesizewidth, tatic.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = tatic.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
 
         ' The font is restored only when a name and a non-zero size were saved. Row height follows
         ' the same size-plus-10 rule as the dialog.

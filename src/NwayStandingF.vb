@@ -885,6 +885,7 @@ Public Class NwayStandingF
         Me.DataGridView1.Columns(2).Width = newk.kotewidth
         Me.Size = New Size(newk.mesizewidth, newk.mesizeHeight)
         Me.常に手前ToolStripMenuItem.Checked = newk.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
 
         ' An empty font name or a size of 0 leaves the current font in place.
         If newk.fontname <> "" And newk.fontsize <> 0 Then

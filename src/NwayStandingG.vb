@@ -791,6 +791,7 @@ Public Class NwayStandingG
 
         Me.Size = New Size(datas.mesizewidth, datas.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = datas.topmostc
+        Me.TopMost = Me.常に手前ToolStripMenuItem.Checked
         ' An empty font name or size 0 keeps the current font.
         If datas.fontname <> "" And datas.fontsize <> 0 Then
             DataGridView1.RowsDefaultCellStyle.Font = New Font(datas.fontname, datas.fontsize)

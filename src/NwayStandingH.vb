@@ -619,6 +619,7 @@ Public Class NwayStandingH
         DataGridView1.Columns(2).Width = config.kotewidth
         Me.Size = New System.Drawing.Size(config.mesizewidth, config.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = config.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
         If config.fontname <> "" And config.fontsize <> 0 Then
             DataGridView1.RowsDefaultCellStyle.Font = New System.Drawing.Font(config.fontname, config.fontsize)
 

@@ -693,6 +693,7 @@ Public Class NwayStandingI
         DataGridView1.Columns(2).Width = c.kotewidth
         Me.Size = New System.Drawing.Size(c.mesizewidth, c.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = c.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
 
         ' The font is restored only when both a name and a non-zero size were saved. Each style
         ' check below builds a new Font from name and size, so a later check replaces an earlier

@@ -244,6 +244,7 @@ Public Class Nwayallcomment
 
         Me.Size = New Size(tati.mesizewidth, tati.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = tati.topmostc
+        Me.TopMost = 常に手前ToolStripMenuItem.Checked
         ' A missing name or a zero size keeps the font set in Load.
         If tati.fontname <> "" And tati.fontsize <> 0 Then
             Total_DataGridView.RowsDefaultCellStyle.Font = New Font(tati.fontname, tati.fontsize)

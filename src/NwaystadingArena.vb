@@ -1022,6 +1022,7 @@ Public Class NwaystadingArena
         DataGridView1.Columns(2).Width = p.kotewidth
         Size = New Size(p.mesizewidth, p.mesizeHeight)
         常に手前ToolStripMenuItem.Checked = p.topmostc
+        TopMost = 常に手前ToolStripMenuItem.Checked
         ' An empty font name or a size of 0 keeps the font set in Load.
         If p.fontname <> "" And p.fontsize <> 0 Then
             DataGridView1.RowsDefaultCellStyle.Font = New Font(p.fontname, p.fontsize)

@@ -21,7 +21,7 @@ Public Class SeatLayoutTests
         SetGlobal("keepalivetime", 300)
     End Sub
 
-    ''' <summary>Room B's window as broadcaster of lv33: keep-alive comments go to the arena, its layout is kept in configB.sav.</summary>
+    ''' <summary>Room B's window as broadcaster of lv33: keep-alive comments go to the arena, its layout and always-on-top are kept in configB.sav.</summary>
     <Fact>
     Public Sub SeatWindowKeepsAliveAndKeepsItsLayout()
         Dim f = App.Main
@@ -34,11 +34,13 @@ Public Class SeatLayoutTests
         Dim grid As DataGridView = Ctl(b, "DataGridView1")
         Ui(Sub()
                grid.Columns(1).Width = 321
+               CType(Ctl(b, "常に手前ToolStripMenuItem"), ToolStripItem).PerformClick()
                b.Close()
            End Sub)
         Click(f.Button55)
         b = MyForm("NwayStandingB")
         Assert.Equal(321, Ui(Function() CType(Ctl(b, "DataGridView1"), DataGridView).Columns(1).Width))
+        Assert.True(Ui(Function() b.TopMost))
         Ui(Sub() b.Close())
         IO.File.Delete(ProgramFolder() & "\configB.sav")
         CallForm("disconnectsyori")
