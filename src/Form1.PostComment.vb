@@ -50,11 +50,11 @@ Partial Public Class Form1
 
                 Dim timestamp As DateTime = DateTime.Now
                 ' vpos is in hundredths of a second from base_Time, with the millisecond part
-                ' added as is. For example, if nowtime is 12 s after base_Time and
-                ' nowtime.Millisecond is 340, vpos is 12*100+340 = 1540.
+                ' added in hundredths. For example, if nowtime is 12 s after base_Time and
+                ' nowtime.Millisecond is 340, vpos is 12*100+34 = 1234.
                 Dim vpos As Long = _
                     (DateDiff(DateInterval.Second, base_Time, nowtime) * 100) _
-                    + nowtime.Millisecond
+                    + nowtime.Millisecond \ 10
 
                 Using stream As NetworkStream = tcp.GetStream()
                     ' "&" must be escaped first. If it came later, the "&" inside "&lt;", "&gt;"
@@ -95,7 +95,7 @@ Partial Public Class Form1
                     ' Only one Read is made, so a reply longer than 2048 bytes, or one split
                     ' across packets, is seen only in part.
                     Dim length As Integer = stream.Read(buf, 0, buf.Length)
-                    Dim responseChatResultTag As String = e.GetString(buf)
+                    Dim responseChatResultTag As String = e.GetString(buf, 0, length).Split(ControlChars.NullChar)(0)
                     Dim xmlDoc As New XmlDocument()
                     ' Keeps LoadXml from fetching any external DTD or entity the reply refers to.
                     xmlDoc.XmlResolver = Nothing
@@ -151,9 +151,10 @@ Partial Public Class Form1
                 Dim timestamp As DateTime = DateTime.Now
                 Dim vpos As Long = _
                     (DateDiff(DateInterval.Second, base_Time, nowtime) * 100) _
-                    + nowtime.Millisecond
+                    + nowtime.Millisecond \ 10
 
                 Using stream As NetworkStream = tcp.GetStream()
+                    Dim givencome As String = come
                     come = Replace(come, "&", "&amp;")
                     come = Replace(come, "<", "&lt;")
                     come = Replace(come, ">", "&gt;")
@@ -182,7 +183,7 @@ Partial Public Class Form1
                     stream.Write(sendMessage, 0, sendMessage.Length)
                     Dim buf As Byte() = New Byte(BUFFER_SIZE - 1) {}
                     Dim length As Integer = stream.Read(buf, 0, buf.Length)
-                    Dim responseChatResultTag As String = e.GetString(buf)
+                    Dim responseChatResultTag As String = e.GetString(buf, 0, length).Split(ControlChars.NullChar)(0)
                     Dim xmlDoc As New XmlDocument()
                     xmlDoc.XmlResolver = Nothing
                     If InStr(1, responseChatResultTag, "<chat_result", vbBinaryCompare) = 1 Then
@@ -204,7 +205,7 @@ Partial Public Class Form1
                                 ' goes to postcome2, postcome2 goes to postcomesex, and
                                 ' postcomesex goes to postcomesex2. postcomesex2 makes no further
                                 ' call, so the chain always ends there.
-                                postcomesex2(cmd, come)
+                                postcomesex2(cmd, givencome)
                                 Exit Sub
                             Else
                                 ' With sex set to True, later postcome and postcome2 calls use
@@ -238,9 +239,10 @@ Partial Public Class Form1
                 Dim timestamp As DateTime = DateTime.Now
                 Dim vpos As Long = _
                     (DateDiff(DateInterval.Second, base_Time, nowtime) * 100) _
-                    + nowtime.Millisecond
+                    + nowtime.Millisecond \ 10
 
                 Using stream As NetworkStream = tcp.GetStream()
+                    Dim givencome As String = come
                     come = Replace(come, "&", "&amp;")
                     come = Replace(come, "<", "&lt;")
                     come = Replace(come, ">", "&gt;")
@@ -285,7 +287,7 @@ Partial Public Class Form1
                     stream.Write(sendMessage, 0, sendMessage.Length)
                     Dim buf As Byte() = New Byte(BUFFER_SIZE - 1) {}
                     Dim length As Integer = stream.Read(buf, 0, buf.Length)
-                    Dim responseChatResultTag As String = e.GetString(buf)
+                    Dim responseChatResultTag As String = e.GetString(buf, 0, length).Split(ControlChars.NullChar)(0)
                     Dim xmlDoc As New XmlDocument()
                     xmlDoc.XmlResolver = Nothing
                     If InStr(1, responseChatResultTag, "<chat_result", vbBinaryCompare) = 1 Then
@@ -302,9 +304,9 @@ Partial Public Class Form1
                             End If
                             kousikicomecount = comecount
                             If root.Attributes("status").InnerText = 4 Then
-                                ' Retries in the sex-attribute form. Here come has already been
-                                ' entity-escaped by this method.
-                                postcomesex(cmd, come)
+                                ' Retries in the sex-attribute form with the text as given, which
+                                ' postcomesex escapes itself.
+                                postcomesex(cmd, givencome)
                                 Exit Sub
                             End If
                         Catch
@@ -338,7 +340,7 @@ Partial Public Class Form1
                 Dim timestamp As DateTime = DateTime.Now
                 Dim vpos As Long = _
                     (DateDiff(DateInterval.Second, base_Time, nowtime) * 100) _
-                    + nowtime.Millisecond
+                    + nowtime.Millisecond \ 10
 
                 Using stream As NetworkStream = tcp.GetStream()
                     come = Replace(come, "&", "&amp;")
@@ -384,7 +386,7 @@ Partial Public Class Form1
                     stream.Write(sendMessage, 0, sendMessage.Length)
                     Dim buf As Byte() = New Byte(BUFFER_SIZE - 1) {}
                     Dim length As Integer = stream.Read(buf, 0, buf.Length)
-                    Dim responseChatResultTag As String = e.GetString(buf)
+                    Dim responseChatResultTag As String = e.GetString(buf, 0, length).Split(ControlChars.NullChar)(0)
                     Dim xmlDoc As New XmlDocument()
                     xmlDoc.XmlResolver = Nothing
                     If InStr(1, responseChatResultTag, "<chat_result", vbBinaryCompare) = 1 Then

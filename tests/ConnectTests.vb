@@ -24,9 +24,12 @@ Public Class ConnectTests
                App.Main.Panel1.Visible = True
                App.Main.CheckBox11.Checked = True
                App.Main.TextBox7.Text = "viewer-post"
+               SetGlobal("nowtime", CDate(ModuleField("base_Time").GetValue(Nothing)).AddMilliseconds(12340))
                App.Main.Button14.PerformClick()
            End Sub)
         Assert.True(WaitFor(Function() Stub("/chats?thread=1000012340").Split(vbLf).Any(Function(c) c.Contains(">viewer-post<") AndAlso c.Contains("mail=""184"))))
+        Dim posted = Stub("/chats?thread=1000012340").Split(vbLf).First(Function(c) c.Contains(">viewer-post<"))
+        Assert.Equal(34, CLng(Text.RegularExpressions.Regex.Match(posted, "vpos=""(\d+)""").Groups(1).Value) Mod 100)
         Assert.True(WaitFor(Function() RowsWith("viewer-post") = 1))
     End Sub
 
