@@ -407,9 +407,9 @@ hatuu:
                 Dim zen As String
                 ' This inserts a kotehan attribute just before the comment text, so forwarded
                 ' data carries the nickname. For example <chat no="5">hi</chat> with nickname
-                ' abc becomes <chat no="5" kotehan="abc">hi</chat>. Replace acts on every
-                ' occurrence of ">" followed by the text.
-                zen = receiveData.Replace(">" & comen, " kotehan=""" & kotemeeee & """>" & comen)
+                ' abc becomes <chat no="5" kotehan="abc">hi</chat>, with the nickname's quotes and
+                ' brackets escaped. Replace acts on every occurrence of ">" followed by the text.
+                zen = receiveData.Replace(">" & comen, " kotehan=""" & System.Security.SecurityElement.Escape(kotemeeee) & """>" & comen)
                 jsonstring = zen
 
             End If

@@ -89,6 +89,26 @@ Public Class GridTests
         Assert.Equal({"まだ見える"}, RowsOf("504").Select(Function(r) Ui(Function() CStr(r.Cells(1).Value))).ToArray())
     End Sub
 
+    ''' <summary>A name set with "@" is kept for the user's next comments, and forwarding (localhost:20890) sends it as the chat's kotehan attribute, quotes and brackets included.</summary>
+    <Fact>
+    Public Sub AtNameGoesWithForwardedComments()
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 20890)
+        listener.Start()
+        Try
+            Ui(Sub() App.Main.CheckBox4.Checked = True)
+            Chat("505", "@a<b""c")
+            Ui(Sub() App.Main.CheckBox84.Checked = True)
+            Dim accepted = listener.AcceptTcpClientAsync()
+            Chat("505", "forwarded")
+            Assert.True(accepted.Wait(5000))
+            Dim sent = New IO.StreamReader(accepted.Result.GetStream()).ReadToEnd()
+            Assert.Equal("a<b""c", XElement.Parse(sent).Attribute("kotehan").Value)
+        Finally
+            Ui(Sub() App.Main.CheckBox84.Checked = False)
+            listener.Stop()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ClickingAnLvShowsItsPopupAndClickingThePopupConnects()
         Dim f = App.Main
