@@ -153,6 +153,10 @@ Public Class NwayStandingA
             End Using
         Catch ex1 As SocketException
             MsgBox(ex1.Message)
+        Catch ex1 As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
+            MsgBox(ex1.Message)
         Catch ex As Exception
             Console.WriteLine(ex.Message)
         End Try

@@ -167,6 +167,10 @@ Public Class NwayStandingB
         Catch ex As System.Net.Sockets.SocketException
             MsgBox(ex.Message)
             'エラー処理など
+        Catch ex As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
+            MsgBox(ex.Message)
         Catch ex As System.Exception
             'エラー処理など
         End Try

@@ -220,10 +220,14 @@ Public Class NwayStandingD
 
         Catch ex As System.Net.Sockets.SocketException
 
-            ' Socket errors are reported to the user. Any other exception ends the reader thread
-            ' silently.
+            ' Socket errors are reported to the user, and so is a failed read below. Any other
+            ' exception ends the reader thread silently.
             MsgBox(ex.Message)
 
+        Catch ex As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
+            MsgBox(ex.Message)
         Catch ex As Exception
 
         End Try

@@ -251,6 +251,10 @@ Public Class NwayStandingE
             End Using
         Catch ex As System.Net.Sockets.SocketException
             MsgBox(ex.Message)
+        Catch ex As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
+            MsgBox(ex.Message)
         Catch ex As Exception
 
         End Try

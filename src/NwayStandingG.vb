@@ -209,8 +209,12 @@ Public Class NwayStandingG
                 End Using
             End Using
         Catch ex As System.Net.Sockets.SocketException
-            ' Socket errors are shown to the user; any other exception ends the loop without a
-            ' message.
+            ' Socket errors and failed reads are shown to the user; any other exception ends the
+            ' loop without a message.
+            MsgBox(ex.Message)
+        Catch ex As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
             MsgBox(ex.Message)
         Catch ex As Exception
 

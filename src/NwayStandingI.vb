@@ -176,8 +176,12 @@ Public Class NwayStandingI
                 End Using
             End Using
         Catch ex As SocketException
-            ' Only socket errors are reported, and the MsgBox is shown from this worker thread.
-            ' Any other exception ends reception silently.
+            ' Socket errors and failed reads are reported, and the MsgBox is shown from this
+            ' worker thread. Any other exception ends reception silently.
+            MsgBox(ex.Message)
+        Catch ex As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
             MsgBox(ex.Message)
         Catch ex As Exception
         End Try

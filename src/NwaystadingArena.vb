@@ -214,6 +214,10 @@ Public Class NwaystadingArena
             End Using
         Catch exc As SocketException
             MsgBox(exc.Message)
+        Catch exc As IO.IOException When (Threading.Thread.CurrentThread.ThreadState And Threading.ThreadState.AbortRequested) = 0
+            ' A dropped connection fails the Read with an IOException. It is shown as a socket
+            ' error is, unless the window is closing and has aborted this thread.
+            MsgBox(exc.Message)
         Catch exc As Exception
             ' A ThreadAbortException raised by tr.Abort in FormClosing also lands here. The
             ' runtime raises it again once this block ends.
