@@ -177,7 +177,8 @@ Public Class NwayStandingC
                         If (resSize = 0) Then
                             Exit Do
                         End If
-                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        ' Only the bytes read are decoded, and the decoder carries a character split
+                        ' between two reads over to the next one.
                         serverData = decodeutf8(dec, resBytes, resSize)
                         serverData = RowData2 + serverData
                         RowData2 = ""

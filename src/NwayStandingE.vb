@@ -208,7 +208,8 @@ Public Class NwayStandingE
                     Dim dec As System.Text.Decoder = enc.GetDecoder()
                     Do
 
-                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        ' Only the bytes read are decoded, and the decoder carries a character split
+                        ' between two reads over to the next one.
                         Dim resBytes As Byte() = New Byte(4095) {}
                         Dim resSize As Integer = stream.Read(resBytes, 0, resBytes.Length)
                         If resSize = 0 Then Exit Do

@@ -200,7 +200,8 @@ Public Class NwayStandingF
                         Dim receiveData As String = decodeutf8(dec, rcvBytes, bytes)
 
 
-                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        ' Only the bytes read are decoded, and the decoder carries a character split
+                        ' between two reads over to the next one.
                         receiveData = oldData & receiveData
 
                         '不完全なパケットを処理する

@@ -151,7 +151,8 @@ Public Class NwayStandingI
                         Dim cnt As Integer = Response.Read(rbuff, 0, rbuff.Length)
                         ' Read returns 0 only when the server closes the connection.
                         If cnt = 0 Then Exit Do
-                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        ' Only the bytes read are decoded, and the decoder carries a character split
+                        ' between two reads over to the next one.
                         Dim res As String = decodeutf8(dec, rbuff, cnt)
                         res = sala + res
                         sala = ""

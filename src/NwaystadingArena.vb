@@ -183,7 +183,8 @@ Public Class NwaystadingArena
                     Dim result As String
                     Dim dec As Decoder = enc.GetDecoder()
                     Do
-                        ' Only the bytes read are decoded, and the decoder carries a split character over.
+                        ' Only the bytes read are decoded, and the decoder carries a character split
+                        ' between two reads over to the next one.
                         Dim receivedByte(4096 - 1) As Byte
                         Dim sizeReceived As Integer = Stream.Read(receivedByte, 0, receivedByte.Length)
                         ' Read returns 0 once the server closes the connection.

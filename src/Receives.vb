@@ -78,7 +78,9 @@ Public Class Receives
             Exit Sub
         End If
         ' The client is kept in the shared field so Recive_Start can close it from another thread.
-        ' It connects inside the Try, so a refused room ends only this thread.
+        ' This thread closes only its own client, so an old reader that ends after a restart
+        ' leaves the new reader's connection open. It connects inside the Try, so a refused room
+        ' ends only this thread.
         Dim tcp As New TcpClient
         Arena_tcp = tcp
 
