@@ -181,7 +181,7 @@ Partial Public Class Form1
 
         Try
             If livestatus <> "ok" Then
-                Timer1.Enabled = False
+                Invoke(Sub() Timer1.Enabled = False)
             End If
             ' saab is the number of seconds since start_time and is negative before the start. VB
             ' Mod keeps the sign, so the periodic checks below also fire at negative multiples.
@@ -206,7 +206,7 @@ Partial Public Class Form1
                 If info.gethartbeat(LIVEID, cookies) = "ok" Then
 
                 Else
-                    Timer1.Enabled = False
+                    Invoke(Sub() Timer1.Enabled = False)
                     Exit Sub
                 End If
             End If
@@ -232,9 +232,9 @@ Partial Public Class Form1
             Select Case nusi
                 Case False
                     If harat = "fail" Then
-                        Form8.Close()
+                        Invoke(_previewclose)
                         If info.livest = "fail" Then
-                            Timer1.Enabled = False
+                            Invoke(Sub() Timer1.Enabled = False)
                         End If
                     Else
                         ' While the heartbeat is good, a receiver thread that has ended is
@@ -245,27 +245,31 @@ Partial Public Class Form1
                         End If
                     End If
                     Dim syame As String = hhmmss(saab)
-                    If saab < 0 Then
-                        Label4.Text = "経過時間:-" + syame
-                        StatusBar1.Refresh()
-                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
-                        StatusBar1.Refresh()
-                    Else
-                        StatusBar1.Refresh()
-                        Label4.Text = "経過時間:" + syame
-                        StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
-                        StatusBar1.Refresh()
-                    End If
+                    Invoke(Sub()
+                               If saab < 0 Then
+                                   Label4.Text = "経過時間:-" + syame
+                                   StatusBar1.Refresh()
+                                   StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
+                                   StatusBar1.Refresh()
+                               Else
+                                   StatusBar1.Refresh()
+                                   Label4.Text = "経過時間:" + syame
+                                   StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人 " & seet & "-" & zaseki & "番"
+                                   StatusBar1.Refresh()
+                               End If
+                           End Sub)
 
                 Case True
                     If harat = "fail" Then
-                        Label4.Text = "残り時間:" & TimeSerial(0, 0, 0)
-                        StatusBar1.Refresh()
-                        StatusBar1.Text = Label4.Text
-                        StatusBar1.Refresh()
-                        Form8.Close()
+                        Invoke(Sub()
+                                   Label4.Text = "残り時間:" & TimeSerial(0, 0, 0)
+                                   StatusBar1.Refresh()
+                                   StatusBar1.Text = Label4.Text
+                                   StatusBar1.Refresh()
+                                   Form8.Close()
+                               End Sub)
                         If info.livest = "fail" Then
-                            Timer1.Enabled = False
+                            Invoke(Sub() Timer1.Enabled = False)
                         End If
                     Else
                         If Not thread.IsAlive Then
@@ -279,30 +283,31 @@ Partial Public Class Form1
                         Call getapi(LIVEID, cookies)
                     End If
 
-                    ' The label turns red when less than three minutes remain.
-                    If saan < 180 Then
-                        Label4.ForeColor = Color.Red
-                    Else
-                        Label4.ForeColor = Color.Black
-                    End If
+                    Invoke(Sub()
+                               ' The label turns red when less than three minutes remain.
+                               If saan < 180 Then
+                                   Label4.ForeColor = Color.Red
+                               Else
+                                   Label4.ForeColor = Color.Black
+                               End If
 
-                    Label4.Text = "残り時間:" + hhmmss(saan)
-                    StatusBar1.Refresh()
-                    StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人"
-                    ' Once end_time has passed, the timer stops and the remaining time is shown as
-                    ' zero.
-                    If saan < 0 Then
-                        Timer1.Enabled = False
-                        Label4.Text = "残り時間:" & TimeSerial(0, 0, 0)
-                        StatusBar1.Refresh()
-                        StatusBar1.Text = Label4.Text
-                    End If
+                               Label4.Text = "残り時間:" + hhmmss(saan)
+                               StatusBar1.Refresh()
+                               StatusBar1.Text = Label4.Text & " " & raijyou & " " & activecount & " " & "総コメント人数" & CStr(active.Rows.Count) & "人"
+                               ' Once end_time has passed, the timer stops and the remaining time is
+                               ' shown as zero.
+                               If saan < 0 Then
+                                   Timer1.Enabled = False
+                                   Label4.Text = "残り時間:" & TimeSerial(0, 0, 0)
+                                   StatusBar1.Refresh()
+                                   StatusBar1.Text = Label4.Text
+                               End If
+                           End Sub)
             End Select
         Catch
-            ' Any failure during a tick stops the timer for good.
-            Timer1.Enabled = False
+            ' A failed tick is dropped, and the next tick tries again.
         End Try
-        StatusBar1.Refresh()
+        Invoke(Sub() StatusBar1.Refresh())
     End Sub
 
     Private Sub BackgroundWorker5_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
